@@ -1,0 +1,130 @@
+Imports System.IO
+Imports System.Xml
+
+
+Public Class iAdminLog
+	Public Function ReadLog() As Collection
+		Dim xmlSettings As New System.Xml.XmlDocument
+		Dim xmlReader As System.Xml.XmlNode
+		Dim LogEntries As System.Xml.XmlNodeList
+		Dim LogEntry As New iAdminLogEntry
+		Dim sReturn As New Collection
+		Dim idx As Integer = 0
+		' Stops Load from fetching external resources named in the file.
+		xmlSettings.XmlResolver = Nothing
+		Try
+			' The file name is today's date, so each day gets its own log file.
+			xmlSettings.Load(Application.StartupPath & "\Logs\" & Format(Now, "yyyy-MM-dd") & ".xml")
+		Catch
+			CreateNewLog()
+		Finally
+			' Finally runs even after a successful first load, so the file made in Catch is loaded
+			' here; an error on this load is not caught.
+			xmlSettings.Load(Application.StartupPath & "\Logs\" & Format(Now, "yyyy-MM-dd") & ".xml")
+		End Try
+		LogEntries = xmlSettings.SelectNodes("//Entry")
+		For Each xmlReader In LogEntries
+			LogEntry = New iAdminLogEntry
+			' Fields are read by child position, so the order must match WriteLogEntry: Date,
+			' Time, Type, Source, Message.
+			LogEntry.EntryDate = xmlReader.ChildNodes(0).InnerText
+			LogEntry.EntryTime = xmlReader.ChildNodes(1).InnerText
+			LogEntry.EntryType = xmlReader.ChildNodes(2).InnerText
+			LogEntry.EntrySource = xmlReader.ChildNodes(3).InnerText
+			LogEntry.EntryMessage = xmlReader.ChildNodes(4).InnerText
+			' Keys are the running index as text ("0", "1", ...), which keeps them unique within
+			' the Collection.
+			sReturn.Add(LogEntry, CStr(idx))
+			idx = idx + 1
+		Next
+		Return sReturn
+	End Function
+	Public Function WriteLogEntry(ByVal Type As String, ByVal Source As String, ByVal Message As String)
+		Dim xmlSettings As New System.Xml.XmlDocument
+		Dim xmlShortcut As System.Xml.XmlNode
+		Dim xmlElement As System.Xml.XmlNode
+		Dim xmlLog As System.Xml.XmlNode
+
+		xmlSettings.XmlResolver = Nothing
+		Try
+			xmlSettings.Load(Application.StartupPath & "\Logs\" & Format(Now, "yyyy-MM-dd") & ".xml")
+		Catch
+			CreateNewLog()
+		Finally
+			xmlSettings.Load(Application.StartupPath & "\Logs\" & Format(Now, "yyyy-MM-dd") & ".xml")
+		End Try
+
+		' Appends under the root element that CreateNewLog writes as <Log>.
+		xmlLog = xmlSettings.SelectSingleNode("Log")
+		xmlElement = xmlSettings.CreateElement("Entry")
+
+		xmlShortcut = xmlSettings.CreateElement("Date")
+		xmlShortcut.AppendChild(xmlSettings.CreateTextNode(Format(Now, "MM/dd/yyyy")))
+		xmlElement.AppendChild(xmlShortcut)
+
+		xmlShortcut = xmlSettings.CreateElement("Time")
+		xmlShortcut.AppendChild(xmlSettings.CreateTextNode(Format(Now, "HH:mm:ss")))
+		xmlElement.AppendChild(xmlShortcut)
+
+		xmlShortcut = xmlSettings.CreateElement("Type")
+		xmlShortcut.AppendChild(xmlSettings.CreateTextNode(Type))
+		xmlElement.AppendChild(xmlShortcut)
+
+		xmlShortcut = xmlSettings.CreateElement("Source")
+		xmlShortcut.AppendChild(xmlSettings.CreateTextNode(Source))
+		xmlElement.AppendChild(xmlShortcut)
+
+		xmlShortcut = xmlSettings.CreateElement("Message")
+		xmlShortcut.AppendChild(xmlSettings.CreateTextNode(Message))
+		xmlElement.AppendChild(xmlShortcut)
+
+		xmlLog.AppendChild(xmlElement)
+		xmlSettings.Save(Application.StartupPath & "\Logs\" & Format(Now, "yyyy-MM-dd") & ".xml")
+
+
+	End Function
+	Public Function SetDebugValue(ByVal DebugValue As Boolean) As Boolean
+
+		Dim DebugSetting As System.Xml.XmlNode
+		Dim xmlSettings As New System.Xml.XmlDocument
+
+		xmlSettings.XmlResolver = Nothing
+		xmlSettings.Load(Application.StartupPath & "\ServerConfig.xml")
+		DebugSetting = xmlSettings.SelectSingleNode("//DebugValue")
+		' The Boolean is stored as its text form, "True" or "False", which GetDebugValue returns
+		' unchanged.
+		DebugSetting.InnerText = DebugValue
+		xmlSettings.Save(Application.StartupPath & "\ServerConfig.xml")
+	End Function
+	Public Function GetDebugValue() As String
+		Dim DebugSetting As System.Xml.XmlNode
+		Dim xmlSettings As New System.Xml.XmlDocument
+
+		xmlSettings.XmlResolver = Nothing
+		xmlSettings.Load(Application.StartupPath & "\ServerConfig.xml")
+		DebugSetting = xmlSettings.SelectSingleNode("//DebugValue")
+		Return (DebugSetting.InnerText)
+
+	End Function
+	Private Function CreateNewLog()
+		Dim LogFile As System.IO.FileStream
+		Dim LogStream As System.IO.StreamWriter
+		LogFile = New FileStream(Application.StartupPath & "\Logs\" & Format(Now, "yyyy-MM-dd") & ".xml", System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.ReadWrite)
+		LogStream = New StreamWriter(LogFile)
+		' The file is opened with OpenOrCreate, so writing starts at its end.
+		LogStream.BaseStream.Seek(0, SeekOrigin.End)
+		LogStream.WriteLine("<?xml version=""1.0"" encoding=""utf-8"" ?>")
+		LogStream.WriteLine("<Log></Log>")
+		LogStream.Flush()
+		LogStream.Close()
+
+	End Function
+End Class
+
+Public Class iAdminLogEntry
+	Public EntryDate As String
+	Public EntryTime As String
+	Public EntryType As String
+	Public EntrySource As String
+	Public EntryMessage As String
+End Class
