@@ -31,5 +31,6 @@ namespace activelock1884
         public virtual extern void DecryptFile([In, Out, MarshalAs(UnmanagedType.BStr)] ref string SourceFile, [In, Out, MarshalAs(UnmanagedType.BStr)] ref string DestFile, [In, Out, Optional, MarshalAs(UnmanagedType.BStr)] ref string Key);
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030008)]
         public virtual extern void DecryptByte([In, Out] ref Array ByteArray, [In, Out, Optional, MarshalAs(UnmanagedType.BStr)] ref string Key);
+        public virtual extern event __BlowFish_ProgressEventHandler Progress;
     }
 }
