@@ -101,7 +101,7 @@ Public Class IM_ConfigureSSL
     End Sub
 
     Private Sub SSL_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SSL_Close.Click
-        Me.Dispose(True)
+        Close()
     End Sub
 End Class
 End Namespace

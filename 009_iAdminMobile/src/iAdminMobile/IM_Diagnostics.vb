@@ -20,7 +20,7 @@ Public Class IM_Diagnostics
     End Sub
 
     Private Sub Diag_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Diag_Close.Click
-        Me.Dispose()
+        Close()
     End Sub
 
     ''' <summary>

@@ -456,13 +456,13 @@ Partial Public Class IM_GUI
     'And delete the ones for this device
 
     Dim ACENode As XmlNodeList
-    ' Searches ACE entries in every user's ACL and removes those whose text equals the selected
-    ' device key.
+    ' Searches ACE entries in every user's ACL and removes those whose text equals the device's
+    ' display name.
     ACENode = xmlNewDoc.SelectNodes("//ACE")
 
     For Each MyNode In ACENode
 
-      If MyNode.InnerText = SelectedUserDevice Then
+      If MyNode.InnerText = Me.UD_DisplayName.Text Then
         MyNode.RemoveAll()
         ParentNode2 = MyNode.ParentNode
         ParentNode2.RemoveChild(MyNode)

@@ -141,7 +141,7 @@ Partial Public Class IM_GUI
 
             Dim w As New System.Xml.XmlDocument
             With w
-                .Load(MMPList.SelectedItems(0).Tag)
+                .Load(MMP_Path(CType(UD_MMP.SelectedItem, String)))
             End With
 
             'Declare our assembly
@@ -284,7 +284,7 @@ Partial Public Class IM_GUI
         Select Case SC_UseDefault.CheckState
             Case CheckState.Checked
                 ' Set the port number
-                SC_PortNumber.Text = "80"
+                SC_PortNumber.Text = "1980"
                 ' The port box is locked while the default is in use, so only unchecking allows a
                 ' custom value.
                 SC_PortNumber.Enabled = False
@@ -372,6 +372,7 @@ Partial Public Class IM_GUI
             SC_LoggedOnAs.Text = CType(key.GetValue("ObjectName"), String)
         Catch ex As Exception
             ' Set the default state to unknown
+            StatusBar1.Text = "iAdmin Mobile: Unknown"
             SC_Status.Text = "Unknown"
             SC_Status.ForeColor = System.Drawing.Color.Black
             SC_LoggedOnAs.Text = "Unknown"

@@ -42,7 +42,7 @@ Public Class IM_GettingStartedWizard
         For Each item As String In System.IO.Directory.GetDirectories(Application.StartupPath & "\MMP", "*.*")
             ' One level of subfolders under MMP is scanned, and each .xml entry in them is treated
             ' as a pack description.
-            lsMMPFiles = System.IO.Directory.GetFileSystemEntries(item, "*.xml")
+            lsMMPFiles = Array.ConvertAll(System.IO.Directory.GetFileSystemEntries(item, "*.xml"), Function(f) f.Replace("/", "\"))
             ' UBound of an empty array is -1, so a folder with no .xml files adds nothing.
             For x = 0 To UBound(lsMMPFiles)
                 iDoc.Load(lsMMPFiles(x))
@@ -83,9 +83,9 @@ Public Class IM_GettingStartedWizard
     End Sub
 
     Private Sub One_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles One_Cancel.Click
-        ' Disposing closes the wizard. Changes already saved to ServerConfig.xml in earlier steps
+        ' Closing ends the wizard. Changes already saved to ServerConfig.xml in earlier steps
         ' remain.
-        Me.Dispose()
+        Close()
     End Sub
 #End Region
 
@@ -111,7 +111,7 @@ Public Class IM_GettingStartedWizard
     End Sub
 
     Private Sub Two_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Two_Cancel.Click
-        Me.Dispose()
+        Close()
     End Sub
 
     Private Sub Two_Next_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Two_Next.Click
@@ -132,7 +132,7 @@ Public Class IM_GettingStartedWizard
 #Region " Three "
 
     Private Sub Three_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Three_Cancel.Click
-        Me.Dispose()
+        Close()
     End Sub
 
     Private Sub Three_Next_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Three_Next.Click
@@ -217,7 +217,7 @@ Public Class IM_GettingStartedWizard
             If item.ChildNodes(1).InnerText = UD_IPAddress.Text Then
                 'Purpose: Clear the current ServerConfig.xml device of any MMP's before re-adding the ListBox
                 Node_Temp = item.ChildNodes.Item(2)
-                For Each Item_Temp As Xml.XmlNode In Node_Temp
+                For Each Item_Temp As Xml.XmlNode In Node_Temp.ChildNodes.Cast(Of Xml.XmlNode)().ToList()
                     Item_Temp.RemoveAll()
                     Node_Temp_02 = Item_Temp.ParentNode()
                     Node_Temp_02.RemoveChild(Item_Temp)
@@ -247,7 +247,7 @@ Public Class IM_GettingStartedWizard
     End Sub
 
     Private Sub Four_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Four_Cancel.Click
-        Me.Dispose()
+        Close()
     End Sub
 
 #End Region
@@ -263,7 +263,7 @@ Public Class IM_GettingStartedWizard
     End Sub
 
     Private Sub Five_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Five_Cancel.Click
-        Me.Dispose()
+        Close()
     End Sub
 
     Private Sub Five_Next_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Five_Next.Click
@@ -409,7 +409,7 @@ Public Class IM_GettingStartedWizard
     End Sub
 
     Private Sub Six_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Six_Cancel.Click
-        Me.Dispose()
+        Close()
     End Sub
 
 #End Region
@@ -417,7 +417,7 @@ Public Class IM_GettingStartedWizard
 #Region " Seven "
 
     Private Sub Seven_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Seven_Close.Click
-        Me.Dispose()
+        Close()
     End Sub
 
 #End Region
@@ -488,7 +488,7 @@ Public Class IM_GettingStartedWizard
 
                     'Purpose: Create an index array for all of the avilable MMP's to choose from.
                     For Each item As String In System.IO.Directory.GetDirectories(Application.StartupPath & "\MMP", "*.*")
-                        Dim lsMMPFiles() As String = System.IO.Directory.GetFileSystemEntries(item, "*.xml")
+                        Dim lsMMPFiles() As String = Array.ConvertAll(System.IO.Directory.GetFileSystemEntries(item, "*.xml"), Function(f) f.Replace("/", "\"))
                         For x = 0 To UBound(lsMMPFiles)
                             iDoc.Load(lsMMPFiles(x))
                             _iNode = iDoc.SelectSingleNode("//Type")

@@ -95,7 +95,7 @@ Public Class IM_Licensing
     End Sub
 
     Private Sub Lic_Close_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Lic_Close.Click
-        Me.Dispose(True)
+        Close()
     End Sub
 
     Private Sub Lic_Key_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Lic_Key.TextChanged

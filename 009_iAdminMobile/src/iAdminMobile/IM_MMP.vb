@@ -31,7 +31,7 @@ Public Class IM_MMP
         MMPS = Directory.GetDirectories(Application.StartupPath & "\MMP", "*.*")
 
         For Each MMP In MMPS
-            ModuleList = Directory.GetFileSystemEntries(MMP, "*.xml")
+            ModuleList = Array.ConvertAll(Directory.GetFileSystemEntries(MMP, "*.xml"), Function(f) f.Replace("/", "\"))
             For i = 0 To UBound(ModuleList)
                 doc.Load(ModuleList(i))
                 'Check Module
@@ -64,7 +64,7 @@ Public Class IM_MMP
 
     Private Sub Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel.Click
         ' This is the Cancel button
-        Dispose()
+        Close()
     End Sub
 
     Private Sub Register_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Register.Click
@@ -129,7 +129,7 @@ Public Class IM_MMP
 
         ' This runs only after the save succeeded, and if Save throws the form stays open.
         theCaller.UD_Refresh()
-        Dispose()
+        Close()
 
     End Sub
 End Class

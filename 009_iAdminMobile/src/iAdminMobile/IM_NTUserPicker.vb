@@ -65,11 +65,11 @@ Partial Public Class IM_NTUserPicker
         If DomUserList.SelectedItems.Count = 0 Then Return
         theCaller.Text = DomList.Text & "\" & DomUserList.SelectedItems(0).SubItems(1).Text
         theCaller.Tag = "NTAD"
-        Me.Dispose(True)
+        Close()
     End Sub
 
     Private Sub Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel.Click
-        Me.Dispose(True)
+        Close()
 
     End Sub
 
@@ -98,7 +98,7 @@ Partial Public Class IM_NTUserPicker
 
     Private Sub DomUserList_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DomUserList.DoubleClick
         theCaller.Text = DomList.Text & "\" & DomUserList.SelectedItems(0).SubItems(1).Text
-        Me.Dispose(True)
+        Close()
 
     End Sub
 

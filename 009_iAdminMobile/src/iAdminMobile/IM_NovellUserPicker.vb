@@ -27,11 +27,11 @@ Public Class IM_NovellUserPicker
     Private Sub OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK.Click
         theCaller.Text = User.Text
         theCaller.Tag = "NDS"
-        Me.Dispose(True)
+        Close()
     End Sub
 
     Private Sub Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel.Click
-        Me.Dispose(True)
+        Close()
     End Sub
 
     ''' <summary>

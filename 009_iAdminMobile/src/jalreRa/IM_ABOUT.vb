@@ -9,7 +9,7 @@ Public Class IM_About
 
     Private Sub ABOUT_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ABOUT_Close.Click
         ' Disposing the form also closes it, ending the About dialog.
-        Dispose(True)
+        Close()
     End Sub
 End Class
 End Namespace

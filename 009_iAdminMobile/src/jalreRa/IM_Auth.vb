@@ -42,7 +42,7 @@ Public Class IM_Auth
             ' not being installed.
             If Err.Number Then
                 MsgBox("Novell Client Not Installed.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly)
-                ' Leaving here skips Dispose below, so this dialog stays open for another choice.
+                ' Leaving here skips Close below, so this dialog stays open for another choice.
                 Exit Sub
             Else
                 If Err.Number = 0 Then
@@ -54,7 +54,7 @@ Public Class IM_Auth
 
         End If
         ' Closes this dialog after a picker has returned.
-        Dispose()
+        Close()
     End Sub
 
 #Region "Novell"
