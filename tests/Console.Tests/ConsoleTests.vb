@@ -1,0 +1,186 @@
+Imports Console.Tests.ConsoleDriver
+
+' The console's jobs through its own handlers, from a ServerConfig.xml each test writes.
+Public Class ConsoleTests
+    Private Const Device As String = "<Device><DisplayName>FS1 server</DisplayName><DeviceIP>FS1</DeviceIP><MMPs><MMP>Test Pack</MMP></MMPs></Device>"
+    Private Const User As String = "<User><FirstName>Ann</FirstName><LastName>Lee</LastName><E-Mail>ann@example.com</E-Mail><UserID>DOM\ann</UserID><ACL><ACE>FS1 server</ACE></ACL></User>"
+
+    ' A module pack of the console's kind in the install folder's MMP folder; its registered path.
+    Private Shared Function TestPack() As String
+        Dim Pack As String = Path.Combine(Folder, "MMP", "TestPack")
+        Directory.CreateDirectory(Pack)
+        File.WriteAllText(Path.Combine(Pack, "TestPack.xml"), "<MMP><Type>Server</Type><DisplayName>Test Pack</DisplayName><Name>Test</Name><Version>1.0</Version><Assembly>TestPack.dll</Assembly><Instance>TestPack.MMP</Instance></MMP>")
+        Return Folder & "\MMP\TestPack\TestPack.xml"
+    End Function
+
+    <Fact>
+    Public Sub ConsoleOpensBehindTheExpiredTrial()
+        WriteConfig()
+        Run(Sub(D)
+                D.Open()
+                Assert.Contains("trial period has expired", D.Messages(0))
+                Assert.Equal({"MessageBoxForm", "IM_Licensing"}, D.Seen)
+                Assert.Equal({"Users", "Managed Devices"}, Ctl(Of TreeView)(D.Gui, "UD_Tree").Nodes.Cast(Of TreeNode)().Select(Function(N) N.Text))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TrialIsOverAndAMadeUpKeyDoesNotValidate()
+        WriteConfig()
+        Dim Status As String = Nothing
+        Run(Sub(D)
+                D.Answers("IM_Licensing") = Sub(F)
+                                                Fill(F, "Lic_Key", "AAAA-BBBB-CCCC")
+                                                Status = Ctl(Of Label)(F, "stat_status").Text
+                                                Click(F, "Lic_Close")
+                                            End Sub
+                D.Open()
+                Dim LicSec As Object = Activator.CreateInstance(System.Type.GetType("iAdminMobile.IM_LicSec, App"), D.Gui)
+                Assert.True(LicSec.GetType().GetMethod("IsTrialOver", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(LicSec, Nothing))
+            End Sub)
+        Assert.Equal("License Status: ERROR", Status)
+        Assert.Equal("AAAA-BBBB-CCCC", Config().SelectSingleNode("//LicenseKey").InnerText)
+    End Sub
+
+    <Fact>
+    Public Sub UserIsAddedEditedAndDeletedWithDevicePermissions()
+        WriteConfig(Licenses:=1, Devices:=Device.Replace("Test Pack", ""), Modules:="")
+        Run(Sub(D)
+                D.Open()
+                Click(D.Gui, "UD_CreateNewUser")
+                Fill(D.Gui, "UD_FirstName", "Bob")
+                Fill(D.Gui, "UD_LastName", "Ray")
+                Fill(D.Gui, "UD_UserID", "DOM\bob")
+                Check(Ctl(Of CheckedListBox)(D.Gui, "UD_PermissionsList"), "FS1 server")
+                Click(D.Gui, "UD_UserSave")
+                Assert.Contains("The new user Bob Ray was created successfully.", D.Messages)
+                Assert.Equal("FS1 server", Config().SelectSingleNode("//User[UserID='DOM\bob']/ACL/ACE").InnerText)
+                Assert.Contains("Bob Ray", D.Nodes(0))
+
+                D.SelectNode("Bob Ray")
+                Fill(D.Gui, "UD_LastName", "Roy")
+                Click(D.Gui, "UD_UserSave")
+                Assert.Equal("Roy", Config().SelectSingleNode("//User[UserID='DOM\bob']/LastName").InnerText)
+
+                D.SelectNode("Bob Roy")
+                Click(D.Gui, "UD_UserDelete")
+                Assert.Null(Config().SelectSingleNode("//User"))
+                Assert.Empty(D.Nodes(0))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DeviceIsAddedEditedAndDeletedWithModulesBehindTheLicenceGate()
+        WriteConfig(Licenses:=1, Users:=User, Modules:="<Module>" & TestPack() & "</Module>")
+        Run(Sub(D)
+                D.Open()
+                Click(D.Gui, "UD_AddNewDevice")
+                Fill(D.Gui, "UD_DisplayName", "FS1 server")
+                Fill(D.Gui, "UD_IPAddress", "FS1")
+                Check(Ctl(Of CheckedListBox)(D.Gui, "UD_MMP"), "Test Pack")
+                Click(D.Gui, "UD_DeviceSave")
+                Assert.Equal("Test Pack", Config().SelectSingleNode("//Device[DeviceIP='FS1']/MMPs/MMP").InnerText)
+
+                Click(D.Gui, "UD_AddNewDevice")
+                Fill(D.Gui, "UD_DisplayName", "FS2 server")
+                Fill(D.Gui, "UD_IPAddress", "FS2")
+                Click(D.Gui, "UD_DeviceSave")
+                Assert.Contains("Sorry, you do not have any available licenses left.", D.Messages.Last())
+                Assert.Equal(1, Config().SelectNodes("//Device").Count)
+
+                D.SelectNode("FS1 server")
+                Fill(D.Gui, "UD_IPAddress", "10.0.0.5")
+                Click(D.Gui, "UD_DeviceSave")
+                Assert.Equal("FS1 server", Config().SelectSingleNode("//Device[DeviceIP='10.0.0.5']/DisplayName").InnerText)
+
+                ' The user's permission goes with the device: ACEs hold the display name.
+                D.SelectNode("FS1 server")
+                Click(D.Gui, "UD_DeviceDelete")
+                Assert.Null(Config().SelectSingleNode("//Device"))
+                Assert.Null(Config().SelectSingleNode("//ACE"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DefaultPortIsSavedAsItIsRead()
+        WriteConfig()
+        Run(Sub(D)
+                D.Open()
+                Click(D.Gui, "MENU_ServerConfig")
+                Assert.True(Ctl(Of CheckBox)(D.Gui, "SC_UseDefault").Checked)
+                Click(D.Gui, "SC_UpdateConfig")
+                Assert.Equal("1980", Config().SelectSingleNode("//ServerPort").InnerText)
+
+                Ctl(Of CheckBox)(D.Gui, "SC_UseDefault").Checked = False
+                Fill(D.Gui, "SC_PortNumber", "8080")
+                Click(D.Gui, "SC_UpdateConfig")
+                Assert.Equal("8080", Config().SelectSingleNode("//ServerPort").InnerText)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TodaysLogIsListed()
+        WriteConfig()
+        Call New iAdminLog.iAdminLog().WriteLogEntry("INFO", "ConsoleTests", "entry for the console")
+        Run(Sub(D)
+                D.Open()
+                Click(D.Gui, "MENU_ServerConfig")
+                Dim Rows = Ctl(Of ListView)(D.Gui, "iAdminLogView").Items.Cast(Of ListViewItem)()
+                Assert.Contains(Rows, Function(R) R.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Any(Function(S) S.Text = "entry for the console"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ModuleIsRegisteredListedAndRemoved()
+        Dim Registered As String = TestPack()
+        WriteConfig()
+        Run(Sub(D)
+                D.Answers("IM_MMP") = Sub(F)
+                                          Ctl(Of ListView)(F, "MMPList").Items(0).Selected = True
+                                          Click(F, "Register")
+                                      End Sub
+                D.Open()
+                Click(D.Gui, "MENU_MMP")
+                Click(D.Gui, "MMP_RegisterMMP")
+                ' The descriptor's folder is cut at its last backslash, by the console and the web dispatch.
+                Assert.Equal(Registered.Replace("/", "\"), Config().SelectSingleNode("//Module").InnerText)
+                Dim List As ListView = Ctl(Of ListView)(D.Gui, "MMPList")
+                Assert.Equal("Test Pack", List.Items(0).Text)
+
+                List.Items(0).Selected = True
+                Click(D.Gui, "MMP_RemoveMMP")
+                Assert.Null(Config().SelectSingleNode("//Module"))
+                Assert.Equal(0, List.Items.Count)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AboutOpensAndExitCloses()
+        WriteConfig()
+        Run(Sub(D)
+                D.Answers("IM_About") = Sub(F) Click(F, "ABOUT_Close")
+                D.Open()
+                Click(D.Gui, "MENU_About")
+                Assert.Contains("IM_About", D.Seen)
+                Assert.True(D.Gui.Enabled)
+                Click(D.Gui, "MENU_Exit")
+                Assert.True(D.Gui.IsDisposed)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StatusBarSaysUnknownWhenTheServiceIsNotKnown()
+        WriteConfig()
+        Dim Services As String = Path.Combine(Folder, "Services.txt")
+        Dim Listed As String = File.ReadAllText(Services)
+        Try
+            File.WriteAllText(Services, "")
+            Run(Sub(D)
+                    D.Open()
+                    Assert.Equal("iAdmin Mobile: Unknown", Ctl(Of StatusBar)(D.Gui, "StatusBar1").Text)
+                End Sub)
+        Finally
+            File.WriteAllText(Services, Listed)
+        End Try
+    End Sub
+End Class
