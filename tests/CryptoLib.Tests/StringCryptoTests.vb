@@ -1,0 +1,44 @@
+' StringCrypto (002) over the Blowfish library, as the licence check and the NetWare module use it.
+Imports CryptoLib
+
+Public Class StringCryptoTests
+    <Theory>
+    <InlineData("8 chars!")>
+    <InlineData("admin.staff.acme.FS1")>
+    Public Sub EncryptedTextDecryptsBack(Text As String)
+        Dim Encrypted As String = StringCrypto.EncryptString(Text)
+        Assert.NotEqual(Text, Encrypted)
+        Assert.Equal(0, Convert.FromBase64String(Encrypted).Length Mod 8)
+        Assert.Equal(Text, StringCrypto.DecryptString(Encrypted))
+    End Sub
+
+    <Fact>
+    Public Sub EmptyTextPassesThroughUnencrypted()
+        Assert.Equal("", StringCrypto.EncryptString(""))
+        Assert.Equal("", StringCrypto.DecryptString(""))
+    End Sub
+
+    <Fact>
+    Public Sub TextThatIsNotCiphertextFailsToDecrypt()
+        Assert.ThrowsAny(Of Exception)(Function() StringCrypto.DecryptString(Convert.ToBase64String(New Byte() {1, 2, 3})))
+        Assert.ThrowsAny(Of Exception)(Function() StringCrypto.DecryptString(Convert.ToBase64String(New Byte(7) {})))
+    End Sub
+
+    ' IM_LicSec.Validate: a key is valid when decrypting it twice gives what decrypting the ID gives.
+    ' A key not made by the vendor must not validate: the ID itself, the ID merely Base64-encoded
+    ' (valid were the cipher an identity), or plain text.
+    <Fact>
+    Public Sub KeyNotMadeByTheVendorIsRefused()
+        Dim Id As String = StringCrypto.EncryptString("Reg Name|HOST|10")
+        Dim Expected As String = StringCrypto.DecryptString(Id)
+        For Each Key As String In New String() {Id, Convert.ToBase64String(Text.Encoding.ASCII.GetBytes(Id)), "Reg Name|HOST|10"}
+            Dim Accepted As Boolean
+            Try
+                Accepted = StringCrypto.DecryptString(StringCrypto.DecryptString(Key)) = Expected
+            Catch
+                Accepted = False
+            End Try
+            Assert.False(Accepted, Key)
+        Next
+    End Sub
+End Class
