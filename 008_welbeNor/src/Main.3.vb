@@ -77,7 +77,7 @@ Partial Public Class Main
         Dim notePad As New Process
         notePad.StartInfo.FileName = "notepad.exe"
         ' This must stay the same log path that msiInstall_Click writes.
-        notePad.StartInfo.Arguments = Application.StartupPath & "\Install.log"
+        notePad.StartInfo.Arguments = """" & Application.StartupPath & "\Install.log"""
         notePad.StartInfo.WindowStyle = ProcessWindowStyle.Maximized
         notePad.Start()
     End Sub

@@ -12,14 +12,14 @@ Partial Public Class Main
         If servClass.Text <> "" Then
 
             logOpen.StartInfo.FileName = "notepad.exe"
-            logOpen.StartInfo.Arguments = Application.StartupPath & "\" & servClass.Text & ".log"
+            logOpen.StartInfo.Arguments = """" & Application.StartupPath & "\" & servClass.Text & ".log"""
             logOpen.StartInfo.WindowStyle = ProcessWindowStyle.Maximized
             logOpen.Start()
 
         ElseIf servName.Text <> "" Then
 
             logOpen.StartInfo.FileName = "notepad.exe"
-            logOpen.StartInfo.Arguments = Application.StartupPath & "\" & servName.Text & ".log"
+            logOpen.StartInfo.Arguments = """" & Application.StartupPath & "\" & servName.Text & ".log"""
             logOpen.StartInfo.WindowStyle = ProcessWindowStyle.Maximized
             logOpen.Start()
 
@@ -89,7 +89,7 @@ Partial Public Class Main
         Dim logOpen As New Process
 
         logOpen.StartInfo.FileName = "notepad.exe"
-        logOpen.StartInfo.Arguments = Application.StartupPath & "\ServerConfig.log"
+        logOpen.StartInfo.Arguments = """" & Application.StartupPath & "\ServerConfig.log"""
         logOpen.StartInfo.WindowStyle = ProcessWindowStyle.Maximized
         logOpen.Start()
 

@@ -26,6 +26,7 @@ Partial Public Class Main
 		' No error ever leaves this handler early, so the only ways out are the two places that
 		' put the default cursor back. Any new exit has to reset the cursor the same way.
 		Cursor = Cursors.WaitCursor
+		servResult.Text = ""
 
 		'Namespace and class specified
 		If servNamespace.Text <> "" And servClass.Text <> "" Then
@@ -33,7 +34,7 @@ Partial Public Class Main
 			Dim objClasses As Object
 			' This is the collection of instances of the chosen class, read from servNamespace
 			' under root on the computer in servName.
-			objClasses = GetObject("winmgmts:{impersonationLevel=impersonate}//" & servName.Text & "/root/" & servNamespace.Text & ":" & servClass.Text).Instances_
+			objClasses = GetObject("winmgmts:{impersonationLevel=impersonate}!//" & servName.Text & "/root/" & servNamespace.Text & ":" & servClass.Text).Instances_
 
 			' Err.Erl only reports numbered source lines, and this handler numbers none, so the
 			' "Line:" field always shows 0.
@@ -51,10 +52,8 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			' This line assigns rather than appends, so the box starts fresh for this run. Error
-			' lines written by the three checks above are replaced too, and never reach the box or
-			' the log.
-			servResult.Text = "----- " & servClass.Text & " Results -----" & vbCrLf
+			' Appended, so error lines written by the three checks above stay in the box and the log.
+			servResult.Text = servResult.Text & "----- " & servClass.Text & " Results -----" & vbCrLf
 
 			' Each instance prints every property of the class definition, in the same order, so
 			' all instances show the same names. For example, a class with 5 properties and 3
@@ -105,8 +104,6 @@ Partial Public Class Main
 
 		End If
 
-		' The box is cleared just before the settings header. Anything recorded by this check and
-		' by the checks after the two connections below is therefore discarded.
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
 		' The root connection is used only to list namespaces. The root\cimv2 connection below
@@ -120,7 +117,6 @@ Partial Public Class Main
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
 		'Enumerate WMI settings
-		servResult.Text = ""
 		servResult.Text = servResult.Text & "----- Enumerate WMI Settings -----" & vbCrLf
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
