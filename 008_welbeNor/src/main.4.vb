@@ -364,7 +364,7 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "Roles: " & objComputer.Roles & vbCrLf
+			servResult.Text = servResult.Text & "Roles: " & Join(objComputer.Roles, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -420,7 +420,7 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "DefaultIPGateway: " & objNetworkAdapterConfig.DefaultIPGateway & vbCrLf
+			servResult.Text = servResult.Text & "DefaultIPGateway: " & Join(objNetworkAdapterConfig.DefaultIPGateway, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -448,7 +448,7 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "DNSDomainSuffixSearchOrder: " & objNetworkAdapterConfig.DNSDomainSuffixSearchOrder & vbCrLf
+			servResult.Text = servResult.Text & "DNSDomainSuffixSearchOrder: " & Join(objNetworkAdapterConfig.DNSDomainSuffixSearchOrder, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -460,7 +460,7 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "DNSServerSearchOrder: " & objNetworkAdapterConfig.DNSServerSearchOrder & vbCrLf
+			servResult.Text = servResult.Text & "DNSServerSearchOrder: " & Join(objNetworkAdapterConfig.DNSServerSearchOrder, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -472,7 +472,7 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "IPAddress: " & objNetworkAdapterConfig.IPAddress & vbCrLf
+			servResult.Text = servResult.Text & "IPAddress: " & Join(objNetworkAdapterConfig.IPAddress, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -488,19 +488,19 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "IPSecPermitIPProtocols: " & objNetworkAdapterConfig.IPSecPermitIPProtocols & vbCrLf
+			servResult.Text = servResult.Text & "IPSecPermitIPProtocols: " & Join(objNetworkAdapterConfig.IPSecPermitIPProtocols, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "IPSecPermitTCPPorts: " & objNetworkAdapterConfig.IPSecPermitTCPPorts & vbCrLf
+			servResult.Text = servResult.Text & "IPSecPermitTCPPorts: " & Join(objNetworkAdapterConfig.IPSecPermitTCPPorts, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "IPSecPermitUDPPorts: " & objNetworkAdapterConfig.IPSecPermitUDPPorts & vbCrLf
+			servResult.Text = servResult.Text & "IPSecPermitUDPPorts: " & Join(objNetworkAdapterConfig.IPSecPermitUDPPorts, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "IPSubnet: " & objNetworkAdapterConfig.IPSubnet & vbCrLf
+			servResult.Text = servResult.Text & "IPSubnet: " & Join(objNetworkAdapterConfig.IPSubnet, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
