@@ -26,6 +26,7 @@ Partial Public Class Main
 		' No error ever leaves this handler early, so the only ways out are the two places that
 		' put the default cursor back. Any new exit has to reset the cursor the same way.
 		Cursor = Cursors.WaitCursor
+		servResult.Text = ""
 
 		'Namespace and class specified
 		If servNamespace.Text <> "" And servClass.Text <> "" Then
@@ -33,7 +34,7 @@ Partial Public Class Main
 			Dim objClasses As Object
 			' This is the collection of instances of the chosen class, read from servNamespace
 			' under root on the computer in servName.
-			objClasses = GetObject("winmgmts:{impersonationLevel=impersonate}//" & servName.Text & "/root/" & servNamespace.Text & ":" & servClass.Text).Instances_
+			objClasses = GetObject("winmgmts:{impersonationLevel=impersonate}!//" & servName.Text & "/root/" & servNamespace.Text & ":" & servClass.Text).Instances_
 
 			' Err.Erl only reports numbered source lines, and this handler numbers none, so the
 			' "Line:" field always shows 0.
@@ -51,10 +52,8 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			' This line assigns rather than appends, so the box starts fresh for this run. Error
-			' lines written by the three checks above are replaced too, and never reach the box or
-			' the log.
-			servResult.Text = "----- " & servClass.Text & " Results -----" & vbCrLf
+			' Appended, so error lines written by the three checks above stay in the box and the log.
+			servResult.Text = servResult.Text & "----- " & servClass.Text & " Results -----" & vbCrLf
 
 			' Each instance prints every property of the class definition, in the same order, so
 			' all instances show the same names. For example, a class with 5 properties and 3
@@ -105,8 +104,6 @@ Partial Public Class Main
 
 		End If
 
-		' The box is cleared just before the settings header. Anything recorded by this check and
-		' by the checks after the two connections below is therefore discarded.
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
 		' The root connection is used only to list namespaces. The root\cimv2 connection below
@@ -120,7 +117,6 @@ Partial Public Class Main
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
 		'Enumerate WMI settings
-		servResult.Text = ""
 		servResult.Text = servResult.Text & "----- Enumerate WMI Settings -----" & vbCrLf
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -368,7 +364,7 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "Roles: " & objComputer.Roles & vbCrLf
+			servResult.Text = servResult.Text & "Roles: " & Join(objComputer.Roles, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -424,7 +420,7 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "DefaultIPGateway: " & objNetworkAdapterConfig.DefaultIPGateway & vbCrLf
+			servResult.Text = servResult.Text & "DefaultIPGateway: " & Join(objNetworkAdapterConfig.DefaultIPGateway, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -452,7 +448,7 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "DNSDomainSuffixSearchOrder: " & objNetworkAdapterConfig.DNSDomainSuffixSearchOrder & vbCrLf
+			servResult.Text = servResult.Text & "DNSDomainSuffixSearchOrder: " & Join(objNetworkAdapterConfig.DNSDomainSuffixSearchOrder, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -464,7 +460,7 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "DNSServerSearchOrder: " & objNetworkAdapterConfig.DNSServerSearchOrder & vbCrLf
+			servResult.Text = servResult.Text & "DNSServerSearchOrder: " & Join(objNetworkAdapterConfig.DNSServerSearchOrder, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -476,7 +472,7 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "IPAddress: " & objNetworkAdapterConfig.IPAddress & vbCrLf
+			servResult.Text = servResult.Text & "IPAddress: " & Join(objNetworkAdapterConfig.IPAddress, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -492,19 +488,19 @@ Partial Public Class Main
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "IPSecPermitIPProtocols: " & objNetworkAdapterConfig.IPSecPermitIPProtocols & vbCrLf
+			servResult.Text = servResult.Text & "IPSecPermitIPProtocols: " & Join(objNetworkAdapterConfig.IPSecPermitIPProtocols, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "IPSecPermitTCPPorts: " & objNetworkAdapterConfig.IPSecPermitTCPPorts & vbCrLf
+			servResult.Text = servResult.Text & "IPSecPermitTCPPorts: " & Join(objNetworkAdapterConfig.IPSecPermitTCPPorts, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "IPSecPermitUDPPorts: " & objNetworkAdapterConfig.IPSecPermitUDPPorts & vbCrLf
+			servResult.Text = servResult.Text & "IPSecPermitUDPPorts: " & Join(objNetworkAdapterConfig.IPSecPermitUDPPorts, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-			servResult.Text = servResult.Text & "IPSubnet: " & objNetworkAdapterConfig.IPSubnet & vbCrLf
+			servResult.Text = servResult.Text & "IPSubnet: " & Join(objNetworkAdapterConfig.IPSubnet, ", ") & vbCrLf
 
 			If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
