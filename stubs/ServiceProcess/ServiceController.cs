@@ -8,6 +8,7 @@ using System.ComponentModel;
 using System.Diagnostics;
 using System.IO;
 using System.Threading;
+using Microsoft.Win32;
 
 namespace System.ServiceProcess
 {
@@ -38,8 +39,11 @@ namespace System.ServiceProcess
             foreach (string line in File.ReadAllLines(Path.Combine(Folder, "Services.txt")))
             {
                 int bar = line.IndexOf('|');
-                if (!line.StartsWith("#") && bar > 0)
-                    commands[line.Substring(0, bar).Trim()] = line.Substring(bar + 1).Trim();
+                if (line.StartsWith("#") || bar <= 0)
+                    continue;
+                commands[line.Substring(0, bar).Trim()] = line.Substring(bar + 1).Trim();
+                // The account a service runs under, where the console reads it.
+                Registry.LocalMachine.CreateSubKey(@"System\CurrentControlSet\Services\" + line.Substring(0, bar).Trim()).SetValue("ObjectName", Environment.UserName);
             }
             return commands;
         }

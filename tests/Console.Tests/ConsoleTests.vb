@@ -183,4 +183,22 @@ Public Class ConsoleTests
             File.WriteAllText(Services, Listed)
         End Try
     End Sub
+    <Fact>
+    Public Sub RestartReportsAServiceThatCannotStart()
+        WriteConfig()
+        Dim Services As String = Path.Combine(Folder, "Services.txt")
+        Dim Listed As String = File.ReadAllText(Services)
+        Try
+            File.WriteAllText(Services, "iAdminMobile|false")
+            Run(Sub(D)
+                    D.Open()
+                    Click(D.Gui, "MENU_ServerConfig")
+                    Assert.Equal("Offline", Ctl(Of Label)(D.Gui, "SC_Status").Text)
+                    Click(D.Gui, "SC_RestartiAdmin")
+                    Assert.StartsWith("The iAdmin Mobile service could not be restarted", D.Messages.Last())
+                End Sub)
+        Finally
+            File.WriteAllText(Services, Listed)
+        End Try
+    End Sub
 End Class

@@ -381,7 +381,8 @@ Partial Public Class IM_GUI
 
     Private Sub SC_RestartiAdmin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SC_RestartiAdmin.Click
 
-        ' An error in any step is skipped and execution continues with the next statement.
+        ' An error in stopping is skipped, so a stopped service is started; a failure to start is
+        ' reported.
         On Error Resume Next
 
         ' Stop the service
@@ -389,10 +390,14 @@ Partial Public Class IM_GUI
         ' Both waits have no timeout and run on the UI thread. The form stays unresponsive until
         ' the service reaches each state.
         SC.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped)
+        On Error GoTo Failed
         SC.Start()
         SC.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running)
 
         MsgBox("The iAdmin Mobile service has been restarted successfully.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Success")
+        Exit Sub
+Failed:
+        MsgBox("The iAdmin Mobile service could not be restarted: " & Err.Description, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Error")
     End Sub
 
     Private Sub SC_LoadiAdminLog()
