@@ -201,4 +201,25 @@ Public Class ConsoleTests
             File.WriteAllText(Services, Listed)
         End Try
     End Sub
+    <Fact>
+    Public Sub SslStepOneMakesTheServerCertificate()
+        WriteConfig()
+        Dim SSL As String = Path.Combine(Folder, "SSL")
+        If Directory.Exists(Path.Combine(SSL, "ssl.crt")) Then Directory.Delete(Path.Combine(SSL, "ssl.crt"), True)
+        Run(Sub(D)
+                D.Answers("IM_ConfigureSSL") = Sub(F)
+                                                   Click(F, "SSL_Step1")
+                                                   Click(F, "SSL_Close")
+                                               End Sub
+                D.Open()
+                Click(D.Gui, "MENU_ServerConfig")
+                Click(D.Gui, "SC_ConfigureSSL")
+            End Sub)
+        Dim Server As New Security.Cryptography.X509Certificates.X509Certificate2(Path.Combine(SSL, "ssl.crt", "server.crt"))
+        Dim Authority As New Security.Cryptography.X509Certificates.X509Certificate2(Path.Combine(SSL, "ssl.crt", "ca.crt"))
+        Assert.Equal(Authority.Subject, Server.Issuer)
+        Assert.Equal("CN=" & Environment.MachineName, Server.Subject, ignoreCase:=True)
+        Assert.StartsWith("-----BEGIN PRIVATE KEY-----", File.ReadAllText(Path.Combine(SSL, "ssl.key", "server.key")))
+        Assert.False(Directory.Exists(Path.Combine(SSL, "myca")))
+    End Sub
 End Class

@@ -38,7 +38,7 @@ Public Class IM_ConfigureSSL
         Dim p As New System.Diagnostics.Process
         p.StartInfo.FileName = Application.StartupPath & "\SSL\gencert.exe"
         p.StartInfo.Arguments = "-gen -0 -f"
-        p.StartInfo.WorkingDirectory = Application.StartupPath & "\SSL\"
+        p.StartInfo.WorkingDirectory = IO.Path.Combine(Application.StartupPath, "SSL")
         p.Start()
         ' Wait for gencert to exit so the files under myca exist before they are copied.
         p.WaitForExit()
@@ -59,7 +59,7 @@ Public Class IM_ConfigureSSL
         Dim p As New System.Diagnostics.Process
         p.StartInfo.FileName = "notepad.exe"
         p.StartInfo.Arguments = Application.StartupPath & "\SSL\sproxy.conf"
-        p.StartInfo.WorkingDirectory = Application.StartupPath & "\SSL\"
+        p.StartInfo.WorkingDirectory = IO.Path.Combine(Application.StartupPath, "SSL")
         p.StartInfo.WindowStyle = ProcessWindowStyle.Normal
         p.Start()
         p.WaitForExit()
@@ -80,7 +80,7 @@ Public Class IM_ConfigureSSL
         Dim p As New System.Diagnostics.Process
         p.StartInfo.FileName = Application.StartupPath & "\SSL\orenosp.exe"
         p.StartInfo.Arguments = "-kc iAdminMobileSSL"
-        p.StartInfo.WorkingDirectory = Application.StartupPath & "\SSL\"
+        p.StartInfo.WorkingDirectory = IO.Path.Combine(Application.StartupPath, "SSL")
         p.StartInfo.WindowStyle = ProcessWindowStyle.Normal
         p.Start()
         p.WaitForExit()

@@ -129,7 +129,7 @@ Partial Public Class IM_GUI
 
     Proc.StartInfo.FileName = "notepad.exe"
     Proc.StartInfo.Arguments = Application.StartupPath & "\SSL\event.log"
-    Proc.StartInfo.WorkingDirectory = Application.StartupPath & "\SSL\"
+    Proc.StartInfo.WorkingDirectory = IO.Path.Combine(Application.StartupPath, "SSL")
     Proc.StartInfo.WindowStyle = ProcessWindowStyle.Normal
     Proc.Start()
   End Sub

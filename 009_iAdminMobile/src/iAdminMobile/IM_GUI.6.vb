@@ -652,7 +652,7 @@ Failed:
         Dim p As New System.Diagnostics.Process
         ' Setup our process to load the install guide
         p.StartInfo.FileName = Application.StartupPath & "\Doc\iAdminMobile-InstallGuide.pdf"
-        p.StartInfo.WorkingDirectory = Application.StartupPath & "\Doc\"
+        p.StartInfo.WorkingDirectory = IO.Path.Combine(Application.StartupPath, "Doc")
         p.StartInfo.WindowStyle = ProcessWindowStyle.Normal
         p.Start()
     End Sub
@@ -661,7 +661,7 @@ Failed:
         Dim p As New System.Diagnostics.Process
         ' Setup our process to load the install guide
         p.StartInfo.FileName = Application.StartupPath & "\Doc\iAdminMobile-InstallGuide.pdf"
-        p.StartInfo.WorkingDirectory = Application.StartupPath & "\Doc\"
+        p.StartInfo.WorkingDirectory = IO.Path.Combine(Application.StartupPath, "Doc")
         p.StartInfo.WindowStyle = ProcessWindowStyle.Normal
         p.Start()
     End Sub
