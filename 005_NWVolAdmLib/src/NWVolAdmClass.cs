@@ -23,5 +23,34 @@ namespace NWVolAdmLib
 		[DispId(-552), PreserveSig, MethodImpl(MethodImplOptions.InternalCall)]
 		public virtual extern void AboutBox();
 		
+		[DispId(1)]
+		public virtual extern string FullName { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: MarshalAs(UnmanagedType.BStr)] set; }
+		
+		[DispId(2)]
+		public virtual extern string HostServer { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+		
+		[DispId(3)]
+		public virtual extern string LastModified { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+		
+		[DispId(4)]
+		public virtual extern bool Loaded { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		
+		[DispId(5)]
+		public virtual extern int PurgeableSpace { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		
+		[DispId(6)]
+		public virtual extern bool Removable { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		
+		[DispId(7)]
+		public virtual extern string ShortName { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+		
+		[DispId(8)]
+		public virtual extern int TotalSpace { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		
+		[DispId(9)]
+		public virtual extern int UnusableSpace { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		
+		[DispId(10)]
+		public virtual extern int UsedSpace { [MethodImpl(MethodImplOptions.InternalCall)] get; }
 	}
 }

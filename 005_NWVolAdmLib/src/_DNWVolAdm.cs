@@ -28,5 +28,43 @@ namespace NWVolAdmLib
 		[PreserveSig, DispId(-552), MethodImpl(MethodImplOptions.InternalCall)]
 		void AboutBox();
 		
+		/// <summary>
+		/// The volume the control administers, as "\\server\volume".
+		/// </summary>
+		[DispId(1)]
+		string FullName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		
+		[DispId(2)]
+		string HostServer { [return: MarshalAs(UnmanagedType.BStr)] get; }
+		
+		[DispId(3)]
+		string LastModified { [return: MarshalAs(UnmanagedType.BStr)] get; }
+		
+		/// <summary>
+		/// True while the volume is mounted.
+		/// </summary>
+		[DispId(4)]
+		bool Loaded { get; }
+		
+		/// <summary>
+		/// Sizes are in KB.
+		/// </summary>
+		[DispId(5)]
+		int PurgeableSpace { get; }
+		
+		[DispId(6)]
+		bool Removable { get; }
+		
+		[DispId(7)]
+		string ShortName { [return: MarshalAs(UnmanagedType.BStr)] get; }
+		
+		[DispId(8)]
+		int TotalSpace { get; }
+		
+		[DispId(9)]
+		int UnusableSpace { get; }
+		
+		[DispId(10)]
+		int UsedSpace { get; }
 	}
 }

@@ -1,0 +1,9 @@
+namespace NWVolAdmLib
+{
+	using System.Runtime.InteropServices;
+
+	[CoClass(typeof(NWTrusteesClass)), Guid("59B79488-7528-11D1-A149-00401C6047E4"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+	public interface NWTrustees : INWTrustees
+	{
+	}
+}
