@@ -151,7 +151,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
 
     End Function
@@ -189,9 +189,9 @@ Module Logic
             NWE.Description = Err.Description
             NWE.Number = Err.Number
             NWE.Source = Err.Source
-            NWE.Operation = "L_NLM_Enumerate"
+            NWE.Operation = "L_Disk_VolumeEnum"
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
 
     End Function
@@ -225,9 +225,9 @@ Module Logic
                    "<tr><td width='105' height='18' align='right'><font size='2'>Loaded:</font></td><td width='110' height='18'>"
 
             If retVS.Loaded Then
-                retStr += "<font size='2'>True (<a href='IAM.aspx?MMP=Novell NetWare Server&Action=Disk_VolumeLoad&Args=" & ServerName & "|" & VolumeName & "'>UnLoad</a>)</font></td>"
+                retStr += "<font size='2'>True (<a href='IAM.aspx?MMP=Novell NetWare Server&Action=Disk_VolumeUnload&Args=" & ServerName & "|" & VolumeName & "'>UnLoad</a>)</font></td>"
             ElseIf retVS.Loaded = False Then
-                retStr += "<font size='2'>False (<a href='IAM.aspx?MMP=Novell NetWare Server&Action=Disk_VolumeUnload&Args=" & ServerName & "|" & VolumeName & "'>Load</a>)</font></td>"
+                retStr += "<font size='2'>False (<a href='IAM.aspx?MMP=Novell NetWare Server&Action=Disk_VolumeLoad&Args=" & ServerName & "|" & VolumeName & "'>Load</a>)</font></td>"
             Else
                 retStr += "<font size='2'>Unknown</font></td>"
             End If
@@ -251,7 +251,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
     End Function
 
@@ -275,7 +275,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
     End Function
 
@@ -299,7 +299,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
     End Function
 
@@ -356,7 +356,7 @@ Module Logic
             NWE.Source = Err.Source
             NWE.Operation = "L_NLM_Enumerate"
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
 
     End Function
@@ -403,7 +403,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
 
     End Function
@@ -427,7 +427,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
 
     End Function
@@ -451,7 +451,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
 
     End Function
@@ -550,6 +550,8 @@ Module Logic
                                         retNWP.ParameterName, _
                                         "|", _
                                         retNWP.ParameterData, _
+                                        "|", _
+                                        Parameter, _
                                         "'>", _
                                         retNWP.ParameterData, _
                                         "</a></font></td></tr>")
@@ -574,14 +576,15 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
     End Function
 
-    Friend Function L_Parameter_Set_Display(ByVal ServerName As String, ByVal Parameter As String, ByVal CurrentValue As String)
+    Friend Function L_Parameter_Set_Display(ByVal ServerName As String, ByVal Parameter As String, ByVal CurrentValue As String, ByVal Category As String)
 
         ResetVariables()
         ServerName = HtmlText(ServerName)
+        Category = HtmlText(Category)
         Parameter = HtmlText(Parameter)
         CurrentValue = HtmlText(CurrentValue)
         Return String.Concat("<html><body topmargin='0' leftmargin='0' rightmargin='0' bottommargin='0' style='font-family: Arial'>", _
@@ -608,7 +611,7 @@ Module Logic
                              "<tr><td height='18' width='41'><font size='2'>&nbsp;<a href='/IAM.aspx?MMP=Novell NetWare Server&Action=Parameter_Detail&Args=", _
                              ServerName, _
                              "|", _
-                             Parameter, _
+                             Category, _
                              "'>Back</a></font></td><td height='18' width='167' valign='bottom'><p align='right'><font size='1'><i>Server: <a href='/IAM.aspx?MMP=Novell NetWare Server&Action=Default&Args=", _
                              ServerName, _
                              "'>", _
@@ -642,7 +645,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
 
     End Function
@@ -663,9 +666,10 @@ Module Logic
                 If retObj.GetType().Name = "NWError" Then
                     retStr = NW_MMP_Error(CType(retObj, NWError))
                     Return retStr
+                Else
+                    retCol = CType(retObj, Collection) 'Downcast to Collection
                 End If
             Catch
-                retCol = CType(retObj, Collection) 'Downcast to Collection
             End Try
             For Each retVal In retCol
                 retStr = retStr & retVal & "~"c
@@ -679,7 +683,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
             Exit Function
         End Try
         Return retStr
@@ -711,7 +715,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
             Exit Function
         End Try
         Return retStr
@@ -740,7 +744,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
     End Function
 
@@ -804,7 +808,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
 
     End Function
@@ -859,9 +863,9 @@ Module Logic
             NWE.Description = Err.Description
             NWE.Number = Err.Number
             NWE.Source = Err.Source
-            NWE.Operation = "L_NLM_Enumerate"
+            NWE.Operation = "L_User_CurrentConnections_Detail"
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
 
     End Function
@@ -897,7 +901,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
     End Function
 
@@ -919,7 +923,7 @@ Module Logic
             NWE.Number = Err.Number
             NWE.Source = Err.Source
 
-            Call NW_MMP_Error(NWE)
+            Return NW_MMP_Error(NWE)
         End Try
     End Function
 

@@ -48,10 +48,10 @@ Public Class MMP
             Case "Parameter_Detail"
                 Return Logic.L_Parameter_Detail(MMP_Args2(0), MMP_Args2(1))
             Case "Parameter_Set_Display"
-                Return Logic.L_Parameter_Set_Display(MMP_Args2(0), MMP_Args2(1), MMP_Args2(2))
+                Return Logic.L_Parameter_Set_Display(MMP_Args2(0), MMP_Args2(1), MMP_Args2(2), MMP_Args2(3))
             Case "Parameter_Set"
                 Logic.L_Parameter_Set(MMP_Args2(0), MMP_Args2(1), MMP_Form("ParameterValue"))
-                Return Logic.L_Parameter_Enumerate(MMP_Args2(1))
+                Return Logic.L_Parameter_Enumerate(MMP_Args2(0))
             Case "Console_Enumerate"
                 Return Logic.L_Console_Enumerate(MMP_Args2(0))
             Case "Console_View"

@@ -63,12 +63,12 @@ Module Operations
             ' Both helper assemblies are loaded by path from the application folder. Their members
             ' are reached by late binding on an Object, so a missing file or type surfaces as an
             ' error caught below.
-            AsmBase = System.Reflection.Assembly.LoadFrom(Application.StartupPath & "\obnoRoLib.dll")
-            CryptObj = AsmBase.CreateInstance("obnoRoLib.ServerConfig")
+            AsmBase = System.Reflection.Assembly.LoadFrom(Application.StartupPath & "\iAdminLib.dll")
+            CryptObj = AsmBase.CreateInstance("iAdminLib.ServerConfig")
             XMLPath = CryptObj.Path("NetWareServer.xml")
 
             'Reset Our pointer
-            AsmBase = System.Reflection.Assembly.LoadFrom(Application.StartupPath & "\obnoRoCL.dll")
+            AsmBase = System.Reflection.Assembly.LoadFrom(Application.StartupPath & "\CryptoLib.dll")
             CryptObj = AsmBase.CreateInstance("CryptoLib.StringCrypto")
 
             'Open the XML Document
@@ -301,9 +301,9 @@ Module Operations
             src.FullName = "\\" & ServerName & "\" & VolumeName
 
             If src.Unload() Then
-                MsgBox(src.ShortName() & " has been successfully mounted.")
+                MsgBox(src.ShortName() & " has been successfully dismounted.")
             Else
-                MsgBox(src.ShortName() & " failed to mount.")
+                MsgBox(src.ShortName() & " failed to dismount.")
             End If
 
         Catch
@@ -406,7 +406,7 @@ Module Operations
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
-                progError.Operation = "NLM_Enumerate"
+                progError.Operation = "NLM_Detail"
                 Return progError
             Else
                 progError.Description = Err.Description
@@ -448,7 +448,7 @@ Module Operations
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
-                progError.Operation = "NLM_Enumerate"
+                progError.Operation = "NLM_Load"
                 Return progError
             Else
                 progError.Description = Err.Description
@@ -484,7 +484,7 @@ Module Operations
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
-                progError.Operation = "NLM_Enumerate"
+                progError.Operation = "NLM_Unload"
                 Return progError
             Else
                 progError.Description = Err.Description
@@ -530,7 +530,7 @@ Module Operations
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
-                progError.Operation = "NLM_Enumerate"
+                progError.Operation = "Parameter_Enumerate"
                 Return progError
             Else
                 progError.Description = Err.Description
@@ -603,7 +603,7 @@ Module Operations
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
-                progError.Operation = "NLM_Enumerate"
+                progError.Operation = "Parameter_Detail"
                 Return progError
             Else
                 progError.Description = Err.Description
@@ -697,7 +697,7 @@ Module Operations
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
-                progError.Operation = "NLM_Enumerate"
+                progError.Operation = "Console_Enumerate"
                 Return progError
             Else
                 progError.Description = Err.Description
@@ -733,6 +733,8 @@ Module Operations
             Catch
             End Try
             src.FullName = "\\" & ServerName
+            Dim ret As Boolean
+            ret = src.Call("NMX:Lib:Load", "SCREEN")
             i = 0
             Dim Name As Object
             Name = src.Call("SCREEN:First")
@@ -748,8 +750,6 @@ Module Operations
                 i = i + 1
             Loop
 
-            Dim ret As Boolean
-            ret = src.Call("NMX:Lib:Load", "SCREEN")
             ScreenText = src.Call("SCREEN:Text", Name)
 
         Catch
@@ -759,7 +759,7 @@ Module Operations
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
-                progError.Operation = "NLM_Enumerate"
+                progError.Operation = "Console_View"
                 Return progError
             Else
                 progError.Description = Err.Description
@@ -799,7 +799,7 @@ Module Operations
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
-                progError.Operation = "NLM_Enumerate"
+                progError.Operation = "NCF_Execute"
                 Return progError
             Else
                 progError.Description = Err.Description
@@ -870,7 +870,7 @@ Module Operations
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
-                progError.Operation = "NLM_Enumerate"
+                progError.Operation = "User_CurrentConnections"
                 Return progError
             Else
                 Dim progError As New NWError
@@ -912,7 +912,7 @@ Module Operations
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
-                progError.Operation = "NLM_Enumerate"
+                progError.Operation = "Broadcast_Send"
                 Return progError
             Else
                 Dim progError As New NWError
@@ -945,7 +945,7 @@ Module Operations
         ReDim ErrorMessage(8)
         ErrorMessage(0) = "<html><body topmargin='0' leftmargin='0' rightmargin='0' bottommargin='0' style='font-family: Arial'>" & _
         "<table border='0' width='190' id='table1' height='124'><tr><td height='23' width='184' colspan='2'><p align='left'>" & _
-        "<font size='1'><a href='/IAM.aspx?MMP=IAM&Action=List'><img border='0' src='obnoRoLogoSm.gif' width='116' height='17' align='right'></a></font></td>" & _
+        "<font size='1'><a href='/IAM.aspx?MMP=IAM&Action=List'><img border='0' src='iAdminLogoSm.gif' width='116' height='17' align='right'></a></font></td>" & _
         "</tr><tr><td width='184' height='20' colspan='2'><b><i>Error</i></b></td></tr><tr><td width='184' colspan='2' height='15'>" & _
         "<font size='1'>&nbsp;</font></td></tr><tr><td width='180' colspan='2'><font size='2'><b>Source: </b>" & WebUtility.HtmlEncode(progError.Source) & ":" & WebUtility.HtmlEncode(progError.Operation) & _
         "</font></td></tr><tr><td width='184' height='15' colspan='2'><b><font size='2'>Description: </b>" & _
