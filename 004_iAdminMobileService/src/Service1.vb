@@ -125,7 +125,7 @@ Public Class Service1
         ' always returns normally.
         Try
             iAdminLog.WriteLogEntry("INFO", "IAM Service", "The iAdminWWW Services are stopping...")
-            iAdminWWW.Stop()
+            If iAdminWWW Is Nothing Then iAdminSecureWWW.Stop() Else iAdminWWW.Stop()
             iAdminLog.WriteLogEntry("INFO", "IAM Service", "The iAdminWWW Serives have stopped successfully.")
         Catch
         End Try
