@@ -42,10 +42,10 @@ public static extern int LogonUserA([MarshalAs(UnmanagedType.VBByRefStr)] ref st
         int ImpersonationLevel, ref IntPtr DuplicateTokenHandle);
 
     [DllImport("advapi32.dll", CharSet=CharSet.Auto, SetLastError=true)]
-    public static extern long RevertToSelf();
+    public static extern int RevertToSelf();
 
     [DllImport("kernel32.dll", CharSet=CharSet.Auto, SetLastError=true)]
-    public static extern long CloseHandle(IntPtr handle);
+    public static extern int CloseHandle(IntPtr handle);
 
     System.Security.Principal.WindowsImpersonationContext impersonationContext;
    
