@@ -1,0 +1,112 @@
+// Stand-in (stubs/WindowsHost): a Windows server as VB's GetObject reaches it, WMI ("winmgmts:")
+// and ADSI ("WinNT:"), for the callers in 014, 008 and 009. All state is in one XML data file,
+// read at each GetObject and saved by each call that changes it; the environment variable
+// WINDOWSHOST_DATA names the file, else WindowsHost.xml beside this library.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.Dynamic;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Runtime.InteropServices;
+using System.Xml.Linq;
+
+namespace WindowsHost
+{
+    public static class Host
+    {
+        public static object GetObject(string pathName, string className)
+        {
+            var store = new Store();
+            if (pathName != null && pathName.StartsWith("winmgmts:", StringComparison.OrdinalIgnoreCase))
+                return Wmi.Bind(store, pathName.Substring(9));
+            if (pathName != null && pathName.StartsWith("WinNT:", StringComparison.OrdinalIgnoreCase))
+                return WinNT.Bind(store, pathName.Substring(6));
+            throw Store.Fail(unchecked((int)0x800A01AD), "Cannot create ActiveX component.");
+        }
+    }
+
+    // The data file: its root holds the computer, the WMI namespaces, the accounts and the ACLs.
+    public class Store
+    {
+        public readonly XDocument Doc;
+        readonly string file;
+
+        public Store()
+        {
+            file = Environment.GetEnvironmentVariable("WINDOWSHOST_DATA");
+            if (string.IsNullOrEmpty(file))
+                file = Path.Combine(Path.GetDirectoryName(new Uri(typeof(Store).Assembly.CodeBase).LocalPath), "WindowsHost.xml");
+            Doc = XDocument.Load(file);
+        }
+
+        public XElement Root { get { return Doc.Root; } }
+        public XElement Computer { get { return Root.Element("Computer"); } }
+
+        public void Save() { Doc.Save(file); }
+
+        // The server names this machine answers to: its own, the data file's, its domain's.
+        public void CheckServer(string name)
+        {
+            name = (name ?? "").Trim();
+            var names = new[] { "", ".", "localhost", "127.0.0.1", Environment.MachineName,
+                (string)Computer.Attribute("Name"), (string)Computer.Attribute("Domain") };
+            if (!names.Any(n => string.Equals(n, name, StringComparison.OrdinalIgnoreCase)))
+                throw Fail(unchecked((int)0x800706BA), "The RPC server is unavailable.");
+        }
+
+        public static COMException Fail(int hresult, string message) { return new COMException(message, hresult); }
+    }
+
+    // An object reached by late binding: a member read, a call and a member write come here.
+    public abstract class LateObject : DynamicObject
+    {
+        public abstract object Invoke(string name, object[] args);
+        public virtual void Set(string name, object value) { throw Missing(name); }
+
+        protected static MissingMemberException Missing(string name)
+        {
+            return new MissingMemberException("Object doesn't support this property or method: " + name);
+        }
+
+        // Omitted arguments of a late call arrive as Missing.
+        protected static object Arg(object[] args, int i)
+        {
+            return i < args.Length && !(args[i] is Missing) ? args[i] : null;
+        }
+
+        public override bool TryGetMember(GetMemberBinder binder, out object result)
+        {
+            result = Invoke(binder.Name, new object[0]);
+            return true;
+        }
+
+        public override bool TryInvokeMember(InvokeMemberBinder binder, object[] args, out object result)
+        {
+            result = Invoke(binder.Name, args);
+            return true;
+        }
+
+        public override bool TrySetMember(SetMemberBinder binder, object value)
+        {
+            Set(binder.Name, value);
+            return true;
+        }
+    }
+
+    // A late-bound collection, as WMI and ADSI hand them out.
+    public class LateList : LateObject, IEnumerable
+    {
+        readonly List<object> items;
+        public LateList(IEnumerable<object> items) { this.items = items.ToList(); }
+
+        public IEnumerator GetEnumerator() { return items.GetEnumerator(); }
+
+        public override object Invoke(string name, object[] args)
+        {
+            if (string.Equals(name, "Count", StringComparison.OrdinalIgnoreCase)) return items.Count;
+            throw Missing(name);
+        }
+    }
+}
