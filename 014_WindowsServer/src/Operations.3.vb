@@ -361,10 +361,10 @@ Network_EnableDHCPError:
                     If Result.Index = DeviceID Then
                         ' The WMI return codes of both calls are not passed back; the caller
                         ' learns of a failure only through an exception.
-                        Results = Result.EnableStatic(IPAddress, SubnetMask)
+                        Results = Result.EnableStatic(New String() {IPAddress}, New String() {SubnetMask})
                         ' SetGateways runs whatever EnableStatic returned; GatewayMetric defaults
                         ' to 1 when omitted.
-                        Results1 = Result.SetGateways(Gateway, GatewayMetric)
+                        Results1 = Result.SetGateways(New String() {Gateway}, New Integer() {GatewayMetric})
                         If Results = 0 Then
                         Else
                         End If

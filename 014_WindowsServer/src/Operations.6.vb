@@ -94,7 +94,7 @@ Partial Module Operations
                 UserFlagsNew = UserFlagsCurrent Or 64
                 objUser.Put("userFlags", UserFlagsNew)
             ElseIf Value = False Then
-                UserFlagsNew = UserFlagsCurrent Xor 64
+                UserFlagsNew = UserFlagsCurrent And Not 64
                 objUser.Put("userFlags", UserFlagsNew)
             End If
 
@@ -144,7 +144,7 @@ Partial Module Operations
                 UserFlagsNew = UserFlagsCurrent Or 65536
                 objUser.Put("userFlags", UserFlagsNew)
             ElseIf Value = False Then
-                UserFlagsNew = UserFlagsCurrent Xor 65536
+                UserFlagsNew = UserFlagsCurrent And Not 65536
                 objUser.Put("userFlags", UserFlagsNew)
             End If
 
@@ -414,7 +414,7 @@ Partial Module Operations
 
         Try
             'Reset
-            objUser = GetObject("WinNT:// " & ServerName & "/" & UserName)
+            objUser = GetObject("WinNT://" & ServerName & "/" & UserName)
             ' SetPassword writes the new password immediately; no SetInfo is needed.
             objUser.SetPassword(Password)
 
@@ -446,7 +446,7 @@ Partial Module Operations
         Dim Result As WinError
 
         Try
-            objUser = GetObject("WinNT:// " & ServerName & "/" & UserName)
+            objUser = GetObject("WinNT://" & ServerName & "/" & UserName)
             ' Through ADSI, IsAccountLocked can only be cleared, not set. The change is saved by
             ' the SetInfo that follows.
             objUser.IsAccountLocked = False

@@ -31,13 +31,14 @@ Partial Module Operations
             'Win32_ScheduledJob.JobTime="YYYYMMDDHHMMSS.MMMMMM+000" for example:
             'jobTime = "20000812090000.000000-300 03"
             Select Case HH
-                ' Each hour is moved two back ("15" becomes "13"), except "01" and "02", which
-                ' wrap to "23" and "24". Any other string, such as "00" or "1", passes through
-                ' unchanged.
+                ' Each hour is moved two back ("15" becomes "13"); "00" and "01" wrap to "22" and
+                ' "23". Any other string, such as "1", passes through unchanged.
+                Case "00"
+                    HH = "22"
                 Case "01"
                     HH = "23"
                 Case "02"
-                    HH = "24"
+                    HH = "00"
                 Case "03"
                     HH = "01"
                 Case "04"
@@ -322,6 +323,7 @@ Partial Module Operations
 
         For Each objEntry As Object In dacl
             IsACEinDACL = False
+            ExistingIndex = 1
             ' Trustees are matched after trimming and case-sensitively. Several ACEs for one
             ' trustee are merged into a single NTFSACE.
             For Each Entry As NTFSACE In objNTFSACECollection

@@ -205,8 +205,8 @@ Partial Module Operations
             'requires WMI extension for the selected computer
             ws = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
-            ' Name in Win32_Directory is the full path. Only the single quote is escaped here.
-            WMICompress = ws.ExecQuery("Select * from Win32_Directory where name = '" & Replace(Path, "'", "\'") & "'")
+            ' Name in Win32_Directory is the full path; backslashes and single quotes are escaped.
+            WMICompress = ws.ExecQuery("Select * from Win32_Directory where name = '" & Replace(Replace(Path, "\", "\\"), "'", "\'") & "'")
 
             'enumerate through wmicompress (should only match 1)
             For Each Compress In WMICompress
@@ -237,7 +237,7 @@ Partial Module Operations
             'requires WMI extension for the selected computer
             ws = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
-            WMICompress = ws.ExecQuery("Select * from Win32_Directory where name = '" & Replace(Path, "'", "\'") & "'")
+            WMICompress = ws.ExecQuery("Select * from Win32_Directory where name = '" & Replace(Replace(Path, "\", "\\"), "'", "\'") & "'")
 
             ' Same matching rule as Compress_Compress, but calls Uncompress.
             For Each Compress In WMICompress
@@ -414,7 +414,7 @@ Partial Module Operations
         End Select
 
         ' Every field is HTML-encoded before it is placed into the page text.
-        Dim error_Dim As String = "<html><body topmargin='0' leftmargin='0' rightmargin='0' bottommargin='0' style='font-family: Arial'><table border='0' width='190' id='table1' height='124'><tr><td height='23' width='184' colspan='2'><p align='left'><font size='1'><img border='0' src='obnoRoLogoSm.gif' width='116' height='17' align='right'></font></td></tr><tr><td width='184' height='20' colspan='2'><b><i>Error</i></b></td></tr><tr><td width='184' colspan='2' height='15'><font size='1'>&nbsp;</font></td></tr><tr><td width='180' colspan='2'><font size='2'><b>Source: </b>" & WebUtility.HtmlEncode(CStr(progError.Source)) & ":" & WebUtility.HtmlEncode(CStr(progError.Operation)) & _
+        Dim error_Dim As String = "<html><body topmargin='0' leftmargin='0' rightmargin='0' bottommargin='0' style='font-family: Arial'><table border='0' width='190' id='table1' height='124'><tr><td height='23' width='184' colspan='2'><p align='left'><font size='1'><img border='0' src='iAdminLogoSm.gif' width='116' height='17' align='right'></font></td></tr><tr><td width='184' height='20' colspan='2'><b><i>Error</i></b></td></tr><tr><td width='184' colspan='2' height='15'><font size='1'>&nbsp;</font></td></tr><tr><td width='180' colspan='2'><font size='2'><b>Source: </b>" & WebUtility.HtmlEncode(CStr(progError.Source)) & ":" & WebUtility.HtmlEncode(CStr(progError.Operation)) & _
         "</font></td></tr><tr><td width='184' height='15' colspan='2'><b><font size='2'>Description: </b>" & _
         WebUtility.HtmlEncode(CStr(progError.Number)) & _
         ": " & _

@@ -1,7 +1,8 @@
 // Stand-in (stubs/WindowsHost): a Windows server as VB's GetObject reaches it, WMI ("winmgmts:")
 // and ADSI ("WinNT:"), for the callers in 014, 008 and 009. All state is in one XML data file,
 // read at each GetObject and saved by each call that changes it; the environment variable
-// WINDOWSHOST_DATA names the file, else WindowsHost.xml beside this library.
+// WINDOWSHOST_DATA names the file, else the WindowsHost.xml nearest above this library is used
+// (the install folder's, for every program and module there).
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -36,8 +37,9 @@ namespace WindowsHost
         public Store()
         {
             file = Environment.GetEnvironmentVariable("WINDOWSHOST_DATA");
-            if (string.IsNullOrEmpty(file))
-                file = Path.Combine(Path.GetDirectoryName(new Uri(typeof(Store).Assembly.CodeBase).LocalPath), "WindowsHost.xml");
+            for (var folder = Path.GetDirectoryName(new Uri(typeof(Store).Assembly.CodeBase).LocalPath);
+                 string.IsNullOrEmpty(file) && folder != null; folder = Path.GetDirectoryName(folder))
+                if (File.Exists(Path.Combine(folder, "WindowsHost.xml"))) file = Path.Combine(folder, "WindowsHost.xml");
             Doc = XDocument.Load(file);
         }
 
@@ -49,7 +51,7 @@ namespace WindowsHost
         // The server names this machine answers to: its own, the data file's, its domain's.
         public void CheckServer(string name)
         {
-            name = (name ?? "").Trim();
+            name = name ?? "";
             var names = new[] { "", ".", "localhost", "127.0.0.1", Environment.MachineName,
                 (string)Computer.Attribute("Name"), (string)Computer.Attribute("Domain") };
             if (!names.Any(n => string.Equals(n, name, StringComparison.OrdinalIgnoreCase)))

@@ -86,7 +86,7 @@ namespace WindowsHost
             {
                 string value = m.Groups[3].Value;
                 if (value.StartsWith("'") && value.EndsWith("'"))
-                    value = value.Substring(1, value.Length - 2).Replace("\\'", "'").Replace("\\\\", "\\");
+                    value = Regex.Replace(value.Substring(1, value.Length - 2), @"\\(.)", "$1");
                 found = found.Where(i => Wmi.Same(Convert.ToString(i.Read(m.Groups[2].Value)), value));
             }
             return new LateList(found.ToList());
