@@ -65,7 +65,8 @@ namespace WindowsHost
     public abstract class LateObject : DynamicObject
     {
         public abstract object Invoke(string name, object[] args);
-        public virtual void Set(string name, object value) { throw Missing(name); }
+        // False for a member that can't be written: VB's copy-back of an argument then skips it.
+        public virtual bool Set(string name, object value) { return false; }
 
         protected static MissingMemberException Missing(string name)
         {
@@ -92,8 +93,7 @@ namespace WindowsHost
 
         public override bool TrySetMember(SetMemberBinder binder, object value)
         {
-            Set(binder.Name, value);
-            return true;
+            return Set(binder.Name, value);
         }
     }
 

@@ -61,10 +61,11 @@ namespace WindowsHost
             throw Store.Fail(unchecked((int)0x800708AD), "The user name could not be found.");
         }
 
-        public override void Set(string name, object value)
+        public override bool Set(string name, object value)
         {
-            if (!WinNT.Same(name, "Filter")) throw Missing(name);
+            if (!WinNT.Same(name, "Filter")) return false;
             filter = value is Array ? ((Array)value).Cast<object>().Select(Convert.ToString).ToArray() : new[] { Convert.ToString(value) };
+            return true;
         }
 
         public override object Invoke(string name, object[] args)
@@ -138,7 +139,11 @@ namespace WindowsHost
             else Element.SetAttributeValue(WinNT.Same(name, "FullName") ? "FullName" : WinNT.Same(name, "Description") ? "Description" : name, value);
         }
 
-        public override void Set(string name, object value) { Write(name, value); }
+        public override bool Set(string name, object value)
+        {
+            Write(name, value);
+            return true;
+        }
 
         IEnumerable<XElement> Groups()
         {

@@ -239,10 +239,11 @@ namespace WindowsHost
             else element.SetAttributeValue(name, Convert.ToString(value, CultureInfo.InvariantCulture));
         }
 
-        public override void Set(string name, object value)
+        public override bool Set(string name, object value)
         {
             var known = PropertyNames().FirstOrDefault(n => Wmi.Same(n, name));
             Write(known ?? name, value);
+            return true;
         }
 
         bool Flag(string name) { return Wmi.Same(Convert.ToString(Read(name)), "True"); }
