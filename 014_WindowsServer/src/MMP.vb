@@ -150,7 +150,7 @@ Public Class MMP
         If TypeOf Value Is Collection Then
             Dim Items As String = ""
             For Each Item As Object In CType(Value, Collection)
-                Items &= Render(Item) & Row("<hr>")
+                Items &= Render(Item) & If(TypeOf Item Is String, "", Row("<hr>"))
             Next
             Return If(Items = "", Row("(none)"), Items)
         End If
