@@ -95,6 +95,8 @@ namespace System.ServiceProcess
             string command = Command();
             if (Status == ServiceControllerStatus.Running)
                 throw new InvalidOperationException("An instance of the service " + ServiceName + " is already running.");
+            // A lock left by a service that did not stop cleanly would keep mono-service from starting.
+            File.Delete(Path.Combine(Folder, ServiceName + ".lock"));
             var info = new ProcessStartInfo("/bin/sh", "-c \"" + command.Replace("\"", "\\\"") + "\"");
             info.WorkingDirectory = Folder;
             info.UseShellExecute = false;

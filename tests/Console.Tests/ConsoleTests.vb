@@ -222,4 +222,46 @@ Public Class ConsoleTests
         Assert.StartsWith("-----BEGIN PRIVATE KEY-----", File.ReadAllText(Path.Combine(SSL, "ssl.key", "server.key")))
         Assert.False(Directory.Exists(Path.Combine(SSL, "myca")))
     End Sub
+    <Fact>
+    Public Sub ServiceIsSeenRunningAndRestarted()
+        WriteConfig(Port:="19481")
+        Dim Before As Integer = Starts()
+        Run(Sub(D)
+                D.Open()
+                Click(D.Gui, "MENU_ServerConfig")
+                Assert.Equal("Offline", Ctl(Of Label)(D.Gui, "SC_Status").Text)
+                Click(D.Gui, "SC_RestartiAdmin")
+                Assert.Equal("The iAdmin Mobile service has been restarted successfully.", D.Messages.Last())
+            End Sub)
+        Dim Service As New System.ServiceProcess.ServiceController("iAdminMobile")
+        Try
+            WaitForStart(Before)
+            Before = Starts()
+            Run(Sub(D)
+                    D.Open()
+                    Assert.Equal("Online", Ctl(Of Label)(D.Gui, "SC_Status").Text)
+                    Assert.Equal("iAdmin Mobile: Online", Ctl(Of StatusBar)(D.Gui, "StatusBar1").Text)
+                    Click(D.Gui, "MENU_ServerConfig")
+                    Click(D.Gui, "SC_RestartiAdmin")
+                    Assert.Equal("The iAdmin Mobile service has been restarted successfully.", D.Messages.Last())
+                End Sub)
+            WaitForStart(Before)
+            Assert.Equal(System.ServiceProcess.ServiceControllerStatus.Running, Service.Status)
+        Finally
+            Service.Stop()
+            Service.WaitForStatus(System.ServiceProcess.ServiceControllerStatus.Stopped)
+        End Try
+    End Sub
+    ' The service's log entries of a completed start.
+    Private Shared Function Starts() As Integer
+        Return New iAdminLog.iAdminLog().ReadLog().Cast(Of iAdminLog.iAdminLogEntry)().Count(Function(E) E.EntryMessage = "The iAdminWWW Services have started successfully.")
+    End Function
+
+    Private Shared Sub WaitForStart(Before As Integer)
+        For Wait As Integer = 1 To 100
+            If Starts() > Before Then Return
+            Threading.Thread.Sleep(100)
+        Next
+        Throw New TimeoutException("The service logged no start.")
+    End Sub
 End Class
