@@ -9,6 +9,7 @@ Friend Class ConsoleDriver
     Public ReadOnly Answers As New Dictionary(Of String, Action(Of Form))
     Public ReadOnly Seen As New List(Of String)
     Public Gui As Form
+    Private AnswerFailure As Exception
     Private ReadOnly Handled As New HashSet(Of Form)
     Private WithEvents Watch As New System.Windows.Forms.Timer With {.Interval = 50}
 
@@ -22,6 +23,7 @@ Friend Class ConsoleDriver
                                 Try
                                     Driver.Watch.Start()
                                     Body(Driver)
+                                    If Driver.AnswerFailure IsNot Nothing Then Throw Driver.AnswerFailure
                                 Catch ex As Exception
                                     Failure = ex
                                 Finally
@@ -70,7 +72,16 @@ Friend Class ConsoleDriver
                 Messages.Add(CStr(Text.GetValue(F)))
                 F.Close()
             ElseIf Answers.ContainsKey(F.GetType().Name) Then
-                Answers(F.GetType().Name)(F)
+                ' Posted, so that a dialog the answer opens is answered in turn.
+                Dim Answer As Action(Of Form) = Answers(F.GetType().Name)
+                F.BeginInvoke(Sub()
+                                  Try
+                                      Answer(F)
+                                  Catch ex As Exception
+                                      If AnswerFailure Is Nothing Then AnswerFailure = ex
+                                      F.Close()
+                                  End Try
+                              End Sub)
             End If
         Next
     End Sub

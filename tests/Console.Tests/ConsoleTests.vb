@@ -252,6 +252,53 @@ Public Class ConsoleTests
             Service.WaitForStatus(System.ServiceProcess.ServiceControllerStatus.Stopped)
         End Try
     End Sub
+    <Fact>
+    Public Sub NtUserPickerListsTheDomainsAndWritesTheChosenUser()
+        WriteConfig()
+        Dim Domains As List(Of String) = Nothing
+        Run(Sub(D)
+                D.Answers("IM_Auth") = Sub(F)
+                                           Ctl(Of RadioButton)(F, "NTAD").Checked = True
+                                           Click(F, "OK")
+                                       End Sub
+                D.Answers("IM_NTUserPicker") = Sub(F)
+                                                   Dim List As ComboBox = Ctl(Of ComboBox)(F, "DomList")
+                                                   Domains = List.Items.Cast(Of Object)().Select(Function(I) CStr(I)).ToList()
+                                                   List.SelectedItem = "WORKGROUP"
+                                                   Dim Users As ListView = Ctl(Of ListView)(F, "DomUserList")
+                                                   Users.Items.Cast(Of ListViewItem)().First(Function(U) U.SubItems(1).Text = "backup").Selected = True
+                                                   Click(F, "OK")
+                                               End Sub
+                D.Open()
+                Click(D.Gui, "UD_CreateNewUser")
+                Click(D.Gui, "UD_UserPicker")
+                Assert.Equal("WORKGROUP\backup", Ctl(Of TextBox)(D.Gui, "UD_UserID").Text)
+            End Sub)
+        Assert.Contains("WORKGROUP", Domains)
+        Assert.Contains("EXAMPLE", Domains)
+    End Sub
+
+    <Fact>
+    Public Sub NovellUserPickerWritesTheNdsName()
+        WriteConfig()
+        Run(Sub(D)
+                D.Answers("IM_Auth") = Sub(F)
+                                           Ctl(Of RadioButton)(F, "NDS").Checked = True
+                                           Click(F, "OK")
+                                       End Sub
+                D.Answers("IM_NovellUserPicker") = Sub(F)
+                                                       Fill(F, "NDSUser", "admin")
+                                                       Fill(F, "NDSPath", "sales.ACME")
+                                                       Click(F, "OK")
+                                                   End Sub
+                D.Open()
+                Click(D.Gui, "UD_CreateNewUser")
+                Click(D.Gui, "UD_UserPicker")
+                Assert.Equal("admin.sales.ACME", Ctl(Of TextBox)(D.Gui, "UD_UserID").Text)
+                Assert.DoesNotContain("Novell Client Not Installed.", D.Messages)
+            End Sub)
+    End Sub
+
     ' The service's log entries of a completed start.
     Private Shared Function Starts() As Integer
         Return New iAdminLog.iAdminLog().ReadLog().Cast(Of iAdminLog.iAdminLogEntry)().Count(Function(E) E.EntryMessage = "The iAdminWWW Services have started successfully.")
