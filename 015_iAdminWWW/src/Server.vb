@@ -1,11 +1,14 @@
 ' The service's embedded web server: it serves the ASP.NET application in PhysicalPath at
-' VirtualPath on the framework's own hosting (ApplicationHost), taking requests from an HttpListener.
+' VirtualPath on the framework's own hosting (ApplicationHost). The listener stays in the service's
+' domain; each request is handed to the application's domain, which is made anew when ASP.NET
+' recycles it.
 Namespace iAdminWWW
 
     Public Class Server
         ' Every address of the machine; iAdminSecureWWW narrows it to the loopback address.
         Protected Address As String = "*"
         Private Port As Integer, VirtualPath As String, PhysicalPath As String
+        Private Listener As New HttpListener
         Private Host As Host
 
         Public Sub New(ByVal Port As Integer, ByVal VirtualPath As String, ByVal PhysicalPath As String)
@@ -16,23 +19,7 @@ Namespace iAdminWWW
 
         Public Sub Start()
             Host = ApplicationHost.CreateApplicationHost(GetType(Host), VirtualPath, PhysicalPath)
-            Host.Start("http://" & Address & ":" & Port & VirtualPath.TrimEnd("/"c) & "/")
-        End Sub
-
-        Public Sub [Stop]()
-            Host.Stop()
-        End Sub
-
-    End Class
-
-    ' Lives in the application's domain and hands each request to HttpRuntime.
-    Public Class Host
-        Inherits MarshalByRefObject
-
-        Private Listener As New HttpListener
-
-        Public Sub Start(ByVal Prefix As String)
-            Listener.Prefixes.Add(Prefix)
+            Listener.Prefixes.Add("http://" & Address & ":" & Port & VirtualPath.TrimEnd("/"c) & "/")
             Listener.Start()
             Listener.BeginGetContext(AddressOf Accept, Nothing)
         End Sub
@@ -42,14 +29,29 @@ Namespace iAdminWWW
         End Sub
 
         Private Sub Accept(ByVal Result As IAsyncResult)
-            Dim Context As HttpListenerContext
+            Dim Connection As Connection
             Try
-                Context = Listener.EndGetContext(Result)
+                Connection = New Connection(Listener.EndGetContext(Result))
             Catch
                 Exit Sub ' the listener was closed
             End Try
             Listener.BeginGetContext(AddressOf Accept, Nothing)
-            HttpRuntime.ProcessRequest(New WorkerRequest(Context))
+            Try
+                Host.Process(Connection)
+            Catch ex As AppDomainUnloadedException
+                Host = ApplicationHost.CreateApplicationHost(GetType(Host), VirtualPath, PhysicalPath)
+                Host.Process(Connection)
+            End Try
+        End Sub
+
+    End Class
+
+    ' Lives in the application's domain and hands each request to HttpRuntime.
+    Public Class Host
+        Inherits MarshalByRefObject
+
+        Public Sub Process(ByVal Connection As Connection)
+            HttpRuntime.ProcessRequest(New WorkerRequest(Connection))
         End Sub
 
         Public Overrides Function InitializeLifetimeService() As Object
@@ -58,19 +60,79 @@ Namespace iAdminWWW
 
     End Class
 
-    ' One request and its response, over the listener's context.
+    ' One request of the listener and its response, reached from the application's domain.
+    Public Class Connection
+        Inherits MarshalByRefObject
+
+        Private Context As HttpListenerContext
+
+        Public Sub New(ByVal Context As HttpListenerContext)
+            Me.Context = Context
+        End Sub
+
+        Public Function Request() As String()
+            Return {Context.Request.HttpMethod, Context.Request.RawUrl, "HTTP/" & Context.Request.ProtocolVersion.ToString()}
+        End Function
+
+        Public Function Header(ByVal Name As String) As String
+            Return Context.Request.Headers(Name)
+        End Function
+
+        Public Function EndPoints() As IPEndPoint()
+            Return {Context.Request.LocalEndPoint, Context.Request.RemoteEndPoint}
+        End Function
+
+        Public Function Body() As Byte()
+            Dim Input As New MemoryStream
+            Context.Request.InputStream.CopyTo(Input)
+            Return Input.ToArray()
+        End Function
+
+        Public Sub Status(ByVal Code As Integer, ByVal Description As String)
+            Context.Response.StatusCode = Code
+            Context.Response.StatusDescription = Description
+        End Sub
+
+        Public Sub Header(ByVal Name As String, ByVal Value As String)
+            Select Case Name
+                Case "Content-Length"
+                    Context.Response.ContentLength64 = CLng(Value)
+                Case "Content-Type"
+                    Context.Response.ContentType = Value
+                Case Else
+                    Context.Response.Headers.Add(Name, Value)
+            End Select
+        End Sub
+
+        Public Sub Write(ByVal Data As Byte(), ByVal Offset As Integer, ByVal Length As Integer)
+            Context.Response.OutputStream.Write(Data, Offset, Length)
+        End Sub
+
+        Public Sub Close()
+            Context.Response.Close()
+        End Sub
+
+    End Class
+
+    ' The request as ASP.NET asks for it, over the listener's connection.
     Friend Class WorkerRequest
         Inherits SimpleWorkerRequest
 
-        Private Context As HttpListenerContext
+        Private Connection As Connection
+        Private Request As String()
+        Private EndPoints As IPEndPoint()
         Private Body As Byte()
 
-        Public Sub New(ByVal Context As HttpListenerContext)
-            MyBase.New(Page(Context.Request.RawUrl), Query(Context.Request.RawUrl), Nothing)
-            Me.Context = Context
-            Dim Input As New MemoryStream
-            Context.Request.InputStream.CopyTo(Input)
-            Body = Input.ToArray()
+        Public Sub New(ByVal Connection As Connection)
+            Me.New(Connection, Connection.Request())
+        End Sub
+
+        Private Sub New(ByVal Connection As Connection, ByVal Request As String())
+            MyBase.New(Page(Request(1)), Query(Request(1)), Nothing)
+            Me.Connection = Connection
+            Me.Request = Request
+            EndPoints = Connection.EndPoints()
+            Body = Connection.Body()
         End Sub
 
         ' The page relative to the application; the application's root is IAM.aspx.
@@ -86,39 +148,39 @@ Namespace iAdminWWW
         End Function
 
         Public Overrides Function GetHttpVerbName() As String
-            Return Context.Request.HttpMethod
-        End Function
-
-        Public Overrides Function GetHttpVersion() As String
-            Return "HTTP/" & Context.Request.ProtocolVersion.ToString()
+            Return Request(0)
         End Function
 
         Public Overrides Function GetRawUrl() As String
-            Return Context.Request.RawUrl
+            Return Request(1)
+        End Function
+
+        Public Overrides Function GetHttpVersion() As String
+            Return Request(2)
         End Function
 
         Public Overrides Function GetKnownRequestHeader(ByVal Index As Integer) As String
-            Return Context.Request.Headers(GetKnownRequestHeaderName(Index))
+            Return Connection.Header(GetKnownRequestHeaderName(Index))
         End Function
 
         Public Overrides Function GetUnknownRequestHeader(ByVal Name As String) As String
-            Return Context.Request.Headers(Name)
-        End Function
-
-        Public Overrides Function GetRemoteAddress() As String
-            Return Context.Request.RemoteEndPoint.Address.ToString()
-        End Function
-
-        Public Overrides Function GetRemotePort() As Integer
-            Return Context.Request.RemoteEndPoint.Port
+            Return Connection.Header(Name)
         End Function
 
         Public Overrides Function GetLocalAddress() As String
-            Return Context.Request.LocalEndPoint.Address.ToString()
+            Return EndPoints(0).Address.ToString()
         End Function
 
         Public Overrides Function GetLocalPort() As Integer
-            Return Context.Request.LocalEndPoint.Port
+            Return EndPoints(0).Port
+        End Function
+
+        Public Overrides Function GetRemoteAddress() As String
+            Return EndPoints(1).Address.ToString()
+        End Function
+
+        Public Overrides Function GetRemotePort() As Integer
+            Return EndPoints(1).Port
         End Function
 
         Public Overrides Function GetPreloadedEntityBody() As Byte()
@@ -130,39 +192,30 @@ Namespace iAdminWWW
         End Function
 
         Public Overrides Sub SendStatus(ByVal StatusCode As Integer, ByVal StatusDescription As String)
-            Context.Response.StatusCode = StatusCode
-            Context.Response.StatusDescription = StatusDescription
+            Connection.Status(StatusCode, StatusDescription)
         End Sub
 
         Public Overrides Sub SendKnownResponseHeader(ByVal Index As Integer, ByVal Value As String)
-            SendUnknownResponseHeader(GetKnownResponseHeaderName(Index), Value)
+            Connection.Header(GetKnownResponseHeaderName(Index), Value)
         End Sub
 
         Public Overrides Sub SendUnknownResponseHeader(ByVal Name As String, ByVal Value As String)
-            Select Case Name
-                Case "Content-Length"
-                    Context.Response.ContentLength64 = CLng(Value)
-                Case "Content-Type"
-                    Context.Response.ContentType = Value
-                Case Else
-                    Context.Response.Headers.Add(Name, Value)
-            End Select
+            Connection.Header(Name, Value)
         End Sub
 
         Public Overrides Sub SendResponseFromMemory(ByVal Data As Byte(), ByVal Length As Integer)
-            Context.Response.OutputStream.Write(Data, 0, Length)
+            Connection.Write(Data, 0, Length)
         End Sub
 
         Public Overrides Sub SendResponseFromFile(ByVal Filename As String, ByVal Offset As Long, ByVal Length As Long)
-            Dim Data As Byte() = File.ReadAllBytes(Filename)
-            Context.Response.OutputStream.Write(Data, CInt(Offset), CInt(Length))
+            Connection.Write(File.ReadAllBytes(Filename), CInt(Offset), CInt(Length))
         End Sub
 
         Public Overrides Sub FlushResponse(ByVal FinalFlush As Boolean)
         End Sub
 
         Public Overrides Sub EndOfRequest()
-            Context.Response.Close()
+            Connection.Close()
         End Sub
 
     End Class

@@ -107,6 +107,13 @@ Public Class WebTests
     End Sub
 
     <Fact>
+    Public Sub TheApplicationIsServedAgainAfterASPNETRecyclesIt()
+        File.SetLastWriteTime(Path.Combine(Application.StartupPath, "MMP", "web.config"), Now)
+        Threading.Thread.Sleep(3000)
+        Assert.Contains("name='UserName'", Fetch(""))
+    End Sub
+
+    <Fact>
     Public Sub StaticFilesAreServedWithTheirContentTypeAndMissingOnesAre404()
         Dim Request As HttpWebRequest = WebRequest.Create("http://127.0.0.1:" & Port & "/iAdminLogo.gif")
         Request.Proxy = Nothing
