@@ -18,11 +18,6 @@ Public Class WebTests
             File.WriteAllText(Path.Combine(Application.StartupPath, "NetWare.test.xml"), "<NetWare><Tree Name='T'>" &
                 "<User Name='jdoe' Context='ops' Password='nw-pw' /></Tree><Server Name='NW1' /></NetWare>")
             Environment.SetEnvironmentVariable("NETWARE_DATA", Path.Combine(Application.StartupPath, "NetWare.test.xml"))
-            Dim Descriptor As String = Path.Combine(Application.StartupPath, "MMP", "NetWareServer", "NetWareServer.xml")
-            If Not File.Exists(Descriptor) Then
-                Directory.CreateDirectory(Path.GetDirectoryName(Descriptor))
-                File.WriteAllText(Descriptor, "<MMP />")
-            End If
             WriteConfig(Port, False)
             Server.Start()
         End Sub
