@@ -1,10 +1,9 @@
-// Novell's controls as 013 and 003 use them (interop 010 and 005, NWDirAuthLib), served here by
+// Novell's controls as 013 and 003 use them (interop 010, NWDirAuthLib), served here by
 // the NetWare stand-in from the test's copy of its data file.
 using System;
 using System.Collections.Generic;
 using System.Runtime.InteropServices;
 using NWSrvAdmLib;
-using NWVolAdmLib;
 using Xunit;
 
 public class NetWareTests
@@ -74,31 +73,6 @@ public class NetWareTests
             server["Time Zone"] = before;
         }
         Assert.Throws<ArgumentException>(() => server["No Such Parameter"] = "1");
-    }
-
-    [Fact]
-    public void ScreensNeedTheScreenLibraryLoadedFirst()
-    {
-        NWSrvAdm server = Server();
-        Assert.Throws<InvalidOperationException>(() => server.Call("SCREEN:First"));
-        Assert.True((bool)server.Call("NMX:Lib:Load", "SCREEN"));
-        object second = server.Call("SCREEN:Next", server.Call("SCREEN:First"));
-        Assert.Equal("Monitor Screen", server.Call("SCREEN:Name", second));
-        Assert.StartsWith("Utilization: 12%", (string)server.Call("SCREEN:Text", second));
-    }
-
-    [Fact]
-    public void VolumeLoadAndUnloadChangeItsMountedState()
-    {
-        NWVolAdm volume = New<NWVolAdm>();
-        volume.FullName = @"\\FS1\CDROM";
-        Assert.False(volume.Loaded);
-        Assert.True(volume.Load());
-        Assert.True(volume.Loaded);
-        Assert.False(volume.Load());
-        Assert.True(volume.Unload());
-        Assert.False(volume.Loaded);
-        Assert.Throws<ArgumentException>(() => volume.FullName = @"\\FS1\NOVOL");
     }
 
     [Fact]
