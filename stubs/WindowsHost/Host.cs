@@ -105,10 +105,6 @@ namespace WindowsHost
 
         public IEnumerator GetEnumerator() { return items.GetEnumerator(); }
 
-        public override object Invoke(string name, object[] args)
-        {
-            if (string.Equals(name, "Count", StringComparison.OrdinalIgnoreCase)) return items.Count;
-            throw Missing(name);
-        }
+        public override object Invoke(string name, object[] args) { throw Missing(name); }
     }
 }
