@@ -72,10 +72,6 @@ namespace WindowsHost
         {
             switch (name.ToLowerInvariant())
             {
-                case "name": return server ?? "WinNT:";
-                case "class": return server == null ? "Namespace" : "Computer";
-                case "adspath": return "WinNT://" + server;
-                case "filter": return filter;
                 case "getobject": return Find(Convert.ToString(args[0]), Convert.ToString(args[1]));
                 case "create":
                     // A new user or group is added by its SetInfo.
@@ -145,11 +141,6 @@ namespace WindowsHost
             return true;
         }
 
-        IEnumerable<XElement> Groups()
-        {
-            return store.Root.Elements("Group").Where(g => g.Elements("Member").Any(m => WinNT.Same(m.Value, Name)));
-        }
-
         static string LastName(object adsPath)
         {
             string path = Convert.ToString(adsPath);
@@ -181,8 +172,6 @@ namespace WindowsHost
                         .Select(m => store.Root.Elements("User").Concat(store.Root.Elements("Group"))
                             .FirstOrDefault(e => WinNT.Same((string)e.Attribute("Name"), m.Value)))
                         .Where(e => e != null).Select(e => (object)new AdsObject(store, e, e.Name.LocalName)));
-                case "groups":
-                    return new LateList(Groups().Select(g => (object)new AdsObject(store, g, "Group")));
                 case "add":
                     if (Element.Elements("Member").Any(m => WinNT.Same(m.Value, LastName(args[0]))))
                         throw Store.Fail(unchecked((int)0x80070562), "The specified account name is already a member of the group.");

@@ -269,7 +269,6 @@ namespace WindowsHost
                 case "properties_":
                     if (args.Length > 0) return new WmiProperty(Convert.ToString(args[0]), Read(Convert.ToString(args[0])));
                     return new LateList(PropertyNames().Select(n => (object)new WmiProperty(n, Read(n))));
-                case "path_": return new WmiPath(element.Name.LocalName);
                 case "put_": services.Store.Save(); return null;
                 case "delete":
                 case "terminate":
