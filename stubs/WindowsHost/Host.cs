@@ -48,12 +48,12 @@ namespace WindowsHost
 
         public void Save() { Doc.Save(file); }
 
-        // The server names this machine answers to: its own, the data file's, its domain's.
+        // The server names this machine answers to: its own, the data file's, its domains'.
         public void CheckServer(string name)
         {
             name = name ?? "";
-            var names = new[] { "", ".", "localhost", "127.0.0.1", Environment.MachineName,
-                (string)Computer.Attribute("Name"), (string)Computer.Attribute("Domain") };
+            var names = new[] { "", ".", "localhost", "127.0.0.1", Environment.MachineName, (string)Computer.Attribute("Name") }
+                .Concat(Root.Elements("Domain").Select(d => (string)d.Attribute("Name")));
             if (!names.Any(n => string.Equals(n, name, StringComparison.OrdinalIgnoreCase)))
                 throw Fail(unchecked((int)0x800706BA), "The RPC server is unavailable.");
         }
