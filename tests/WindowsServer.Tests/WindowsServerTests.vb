@@ -117,7 +117,9 @@ Public Class WindowsServerTests
         Assert.DoesNotContain("E:", Volumes)
         Request("Hardware_Volume_ChangeName", Server, Posted("DeviceID", "D:", "VolumeName", "ARCHIVE"))
         Assert.Contains("ARCHIVE", Request("Hardware_Volume_Enumerate", Server))
-        Assert.Contains("Single-bit ECC", Request("Hardware_Memory_Enumerate", Server))
+        Dim Memory As String = Request("Hardware_Memory_Enumerate", Server)
+        Assert.Contains("Single-bit ECC", Memory)
+        Assert.Contains("PCI add-on card", Memory)
         Assert.Contains("D:\pagefile.sys", Request("Hardware_PageFile_Enumerate", Server))
     End Sub
 
