@@ -299,6 +299,61 @@ Public Class ConsoleTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ConfigureOpensTheNetWareCredentialFormFromTheDevice()
+        WriteConfig(Licenses:=1, Devices:=Device.Replace("Test Pack", "Novell NetWare Server"),
+                    Modules:="<Module>" & Folder & "\MMP\NetWareServer\NetWareServer.xml</Module>")
+        Run(Sub(D)
+                D.Answers("Configure") = Sub(F) Click(F, "Cancel")
+                D.Open()
+                D.SelectNode("FS1 server")
+                Ctl(Of Object)(D.Gui, "UD_Tab_DevMMP").Selected = True
+                Ctl(Of CheckedListBox)(D.Gui, "UD_MMP").SelectedItem = "Novell NetWare Server"
+                Click(D.Gui, "UD_Configure")
+                Assert.Contains("Configure", D.Seen)
+                Assert.DoesNotContain(D.Messages, Function(M) M.StartsWith("Error"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GettingStartedWizardRunsEndToEnd()
+        TestPack()
+        ' A device of the same address with modules: the wizard's module step sets all of them.
+        WriteConfig(Licenses:=5, GettingStarted:="True",
+                    Devices:="<Device><DisplayName>Old server</DisplayName><DeviceIP>FS1</DeviceIP><MMPs><MMP>Old A</MMP><MMP>Old B</MMP></MMPs></Device>")
+        Run(Sub(D)
+                D.Answers("IM_GettingStartedWizard") =
+                    Sub(F)
+                        Click(F, "One_Next")
+                        Ctl(Of ListView)(F, "Two_MMP").Items.Cast(Of ListViewItem)().First(Function(I) I.Text = "Test Pack").Selected = True
+                        Click(F, "Two_Register")
+                        Click(F, "Two_Next")
+                        Fill(F, "UD_DisplayName", "FS1 server")
+                        Fill(F, "UD_IPAddress", "FS1")
+                        Click(F, "Three_Next")
+                        Check(Ctl(Of CheckedListBox)(F, "UD_MMP"), "Test Pack")
+                        Click(F, "Four_Next")
+                        Fill(F, "UD_FirstName", "Ann")
+                        Fill(F, "UD_LastName", "Lee")
+                        Fill(F, "UD_UserID", "DOM\ann")
+                        Click(F, "Five_Next")
+                        Check(Ctl(Of CheckedListBox)(F, "UD_PermissionsList"), "FS1 server")
+                        Click(F, "Six_Next")
+                        Click(F, "Seven_Close")
+                    End Sub
+                D.Open()
+                Assert.Contains("IM_GettingStartedWizard", D.Seen)
+                Assert.Contains("Ann Lee", D.Nodes(0))
+            End Sub)
+        Dim Config As XmlDocument = ConsoleDriver.Config()
+        Assert.Equal("False", Config.SelectSingleNode("//ShowGettingStarted").InnerText)
+        Assert.EndsWith("\MMP\TestPack\TestPack.xml", Config.SelectSingleNode("//Module").InnerText)
+        For Each Modules As XmlNode In Config.SelectNodes("//Device[DeviceIP='FS1']/MMPs")
+            Assert.Equal("<MMP>Test Pack</MMP>", Modules.InnerXml)
+        Next
+        Assert.Equal("FS1 server", Config.SelectSingleNode("//User[UserID='DOM\ann']/ACL/ACE").InnerText)
+    End Sub
+
     ' The service's log entries of a completed start.
     Private Shared Function Starts() As Integer
         Return New iAdminLog.iAdminLog().ReadLog().Cast(Of iAdminLog.iAdminLogEntry)().Count(Function(E) E.EntryMessage = "The iAdminWWW Services have started successfully.")
