@@ -356,7 +356,15 @@ Public Class ConsoleTests
 
     ' The service's log entries of a completed start.
     Private Shared Function Starts() As Integer
-        Return New iAdminLog.iAdminLog().ReadLog().Cast(Of iAdminLog.iAdminLogEntry)().Count(Function(E) E.EntryMessage = "The iAdminWWW Services have started successfully.")
+        For Attempt As Integer = 1 To 50
+            Try
+                Return New iAdminLog.iAdminLog().ReadLog().Cast(Of iAdminLog.iAdminLogEntry)().Count(Function(E) E.EntryMessage = "The iAdminWWW Services have started successfully.")
+            Catch ex As XmlException
+                ' Read while the service was writing it.
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+        Throw New TimeoutException("The log could not be read.")
     End Function
 
     Private Shared Sub WaitForStart(Before As Integer)
