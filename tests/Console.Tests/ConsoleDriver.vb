@@ -48,6 +48,18 @@ Friend Class ConsoleDriver
             "<Devices>" & Devices & "</Devices></ServerConfig>")
     End Sub
 
+    ' Runs Body with these lines as the service list of the ServiceController stand-in.
+    Public Shared Sub WithServices(Listed As String, Body As Action)
+        Dim Services As String = Path.Combine(Folder, "Services.txt")
+        Dim Shipped As String = File.ReadAllText(Services)
+        Try
+            File.WriteAllText(Services, Listed)
+            Body()
+        Finally
+            File.WriteAllText(Services, Shipped)
+        End Try
+    End Sub
+
     Public Shared Function Config() As XmlDocument
         Dim Doc As New XmlDocument
         Doc.Load(Path.Combine(Folder, "ServerConfig.xml"))

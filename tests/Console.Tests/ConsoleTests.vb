@@ -171,35 +171,22 @@ Public Class ConsoleTests
     <Fact>
     Public Sub StatusBarSaysUnknownWhenTheServiceIsNotKnown()
         WriteConfig()
-        Dim Services As String = Path.Combine(Folder, "Services.txt")
-        Dim Listed As String = File.ReadAllText(Services)
-        Try
-            File.WriteAllText(Services, "")
-            Run(Sub(D)
-                    D.Open()
-                    Assert.Equal("iAdmin Mobile: Unknown", Ctl(Of StatusBar)(D.Gui, "StatusBar1").Text)
-                End Sub)
-        Finally
-            File.WriteAllText(Services, Listed)
-        End Try
+        WithServices("", Sub() Run(Sub(D)
+                                       D.Open()
+                                       Assert.Equal("iAdmin Mobile: Unknown", Ctl(Of StatusBar)(D.Gui, "StatusBar1").Text)
+                                   End Sub))
     End Sub
+
     <Fact>
     Public Sub RestartReportsAServiceThatCannotStart()
         WriteConfig()
-        Dim Services As String = Path.Combine(Folder, "Services.txt")
-        Dim Listed As String = File.ReadAllText(Services)
-        Try
-            File.WriteAllText(Services, "iAdminMobile|false")
-            Run(Sub(D)
-                    D.Open()
-                    Click(D.Gui, "MENU_ServerConfig")
-                    Assert.Equal("Offline", Ctl(Of Label)(D.Gui, "SC_Status").Text)
-                    Click(D.Gui, "SC_RestartiAdmin")
-                    Assert.StartsWith("The iAdmin Mobile service could not be restarted", D.Messages.Last())
-                End Sub)
-        Finally
-            File.WriteAllText(Services, Listed)
-        End Try
+        WithServices("iAdminMobile|false", Sub() Run(Sub(D)
+                                                         D.Open()
+                                                         Click(D.Gui, "MENU_ServerConfig")
+                                                         Assert.Equal("Offline", Ctl(Of Label)(D.Gui, "SC_Status").Text)
+                                                         Click(D.Gui, "SC_RestartiAdmin")
+                                                         Assert.StartsWith("The iAdmin Mobile service could not be restarted", D.Messages.Last())
+                                                     End Sub))
     End Sub
     <Fact>
     Public Sub SslStepOneMakesTheServerCertificate()
