@@ -141,7 +141,7 @@ Partial Public Class IM_GUI
 
             Dim w As New System.Xml.XmlDocument
             With w
-                .Load(MMPList.SelectedItems(0).Tag)
+                .Load(MMP_Path(CType(UD_MMP.SelectedItem, String)))
             End With
 
             'Declare our assembly
@@ -284,7 +284,7 @@ Partial Public Class IM_GUI
         Select Case SC_UseDefault.CheckState
             Case CheckState.Checked
                 ' Set the port number
-                SC_PortNumber.Text = "80"
+                SC_PortNumber.Text = "1980"
                 ' The port box is locked while the default is in use, so only unchecking allows a
                 ' custom value.
                 SC_PortNumber.Enabled = False
@@ -372,6 +372,7 @@ Partial Public Class IM_GUI
             SC_LoggedOnAs.Text = CType(key.GetValue("ObjectName"), String)
         Catch ex As Exception
             ' Set the default state to unknown
+            StatusBar1.Text = "iAdmin Mobile: Unknown"
             SC_Status.Text = "Unknown"
             SC_Status.ForeColor = System.Drawing.Color.Black
             SC_LoggedOnAs.Text = "Unknown"
@@ -380,7 +381,8 @@ Partial Public Class IM_GUI
 
     Private Sub SC_RestartiAdmin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SC_RestartiAdmin.Click
 
-        ' An error in any step is skipped and execution continues with the next statement.
+        ' An error in stopping is skipped, so a stopped service is started; a failure to start is
+        ' reported.
         On Error Resume Next
 
         ' Stop the service
@@ -388,10 +390,14 @@ Partial Public Class IM_GUI
         ' Both waits have no timeout and run on the UI thread. The form stays unresponsive until
         ' the service reaches each state.
         SC.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped)
+        On Error GoTo Failed
         SC.Start()
         SC.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running)
 
         MsgBox("The iAdmin Mobile service has been restarted successfully.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Success")
+        Exit Sub
+Failed:
+        MsgBox("The iAdmin Mobile service could not be restarted: " & Err.Description, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Error")
     End Sub
 
     Private Sub SC_LoadiAdminLog()
@@ -646,7 +652,7 @@ Partial Public Class IM_GUI
         Dim p As New System.Diagnostics.Process
         ' Setup our process to load the install guide
         p.StartInfo.FileName = Application.StartupPath & "\Doc\iAdminMobile-InstallGuide.pdf"
-        p.StartInfo.WorkingDirectory = Application.StartupPath & "\Doc\"
+        p.StartInfo.WorkingDirectory = IO.Path.Combine(Application.StartupPath, "Doc")
         p.StartInfo.WindowStyle = ProcessWindowStyle.Normal
         p.Start()
     End Sub
@@ -655,7 +661,7 @@ Partial Public Class IM_GUI
         Dim p As New System.Diagnostics.Process
         ' Setup our process to load the install guide
         p.StartInfo.FileName = Application.StartupPath & "\Doc\iAdminMobile-InstallGuide.pdf"
-        p.StartInfo.WorkingDirectory = Application.StartupPath & "\Doc\"
+        p.StartInfo.WorkingDirectory = IO.Path.Combine(Application.StartupPath, "Doc")
         p.StartInfo.WindowStyle = ProcessWindowStyle.Normal
         p.Start()
     End Sub
