@@ -24,21 +24,16 @@ Public Class StringCryptoTests
         Assert.ThrowsAny(Of Exception)(Function() StringCrypto.DecryptString(Convert.ToBase64String(New Byte(7) {})))
     End Sub
 
-    ' IM_LicSec.Validate: a key is valid when decrypting it twice gives what decrypting the ID gives.
-    ' A key not made by the vendor must not validate: the ID itself, the ID merely Base64-encoded
-    ' (valid were the cipher an identity), or plain text.
+    ' The console's licence check (IM_LicSec.Validate): a key not made by the vendor must not
+    ' validate, such as the ID itself, the ID merely Base64-encoded (valid were the cipher an
+    ' identity), or plain text.
     <Fact>
     Public Sub KeyNotMadeByTheVendorIsRefused()
-        Dim Id As String = StringCrypto.EncryptString("Reg Name|HOST|10")
-        Dim Expected As String = StringCrypto.DecryptString(Id)
+        Dim LicSec As Object = Activator.CreateInstance(Type.GetType("iAdminMobile.IM_LicSec, App"), New Object() {Nothing})
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim Id As String = LicSec.GetType().GetMethod("EnumLicenseID", Flags).Invoke(LicSec, New Object() {"Reg Name", "HOST", "10"})
         For Each Key As String In New String() {Id, Convert.ToBase64String(Text.Encoding.ASCII.GetBytes(Id)), "Reg Name|HOST|10"}
-            Dim Accepted As Boolean
-            Try
-                Accepted = StringCrypto.DecryptString(StringCrypto.DecryptString(Key)) = Expected
-            Catch
-                Accepted = False
-            End Try
-            Assert.False(Accepted, Key)
+            Assert.False(LicSec.GetType().GetMethod("Validate", Flags).Invoke(LicSec, New Object() {Key, Id}), Key)
         Next
     End Sub
 End Class
