@@ -169,6 +169,19 @@ Public Class ConsoleTests
     End Sub
 
     <Fact>
+    Public Sub HelpMenuHandsTheInstallGuideToTheDocumentOpenerAndTheSslLogToNotepad()
+        WriteConfig()
+        Dim Shown As List(Of String) = Nothing
+        Dim Opened As List(Of String) = Started("xdg-open", Sub() Shown = Started("notepad.exe", Sub() Run(Sub(D)
+                                                                                                             D.Open()
+                                                                                                             Click(D.Gui, "Menu_Contents")
+                                                                                                             Click(D.Gui, "MENU_SSLLog")
+                                                                                                         End Sub)))
+        Assert.Equal({Path.Combine(Folder, "Doc", "iAdminMobile-InstallGuide.pdf")}, Opened)
+        Assert.Equal({Folder & "\SSL\event.log"}, Shown)
+    End Sub
+
+    <Fact>
     Public Sub StatusBarSaysUnknownWhenTheServiceIsNotKnown()
         WriteConfig()
         WithServices("", Sub() Run(Sub(D)
@@ -189,19 +202,21 @@ Public Class ConsoleTests
                                                      End Sub))
     End Sub
     <Fact>
-    Public Sub SslStepOneMakesTheServerCertificate()
+    Public Sub SslStepOneMakesTheServerCertificateAndStepTwoShowsTheProxySettings()
         WriteConfig()
         Dim SSL As String = Path.Combine(Folder, "SSL")
         If Directory.Exists(Path.Combine(SSL, "ssl.crt")) Then Directory.Delete(Path.Combine(SSL, "ssl.crt"), True)
-        Run(Sub(D)
-                D.Answers("IM_ConfigureSSL") = Sub(F)
-                                                   Click(F, "SSL_Step1")
-                                                   Click(F, "SSL_Close")
-                                               End Sub
-                D.Open()
-                Click(D.Gui, "MENU_ServerConfig")
-                Click(D.Gui, "SC_ConfigureSSL")
-            End Sub)
+        Dim Shown As List(Of String) = Started("notepad.exe", Sub() Run(Sub(D)
+                                                                          D.Answers("IM_ConfigureSSL") = Sub(F)
+                                                                                                             Click(F, "SSL_Step1")
+                                                                                                             Click(F, "SSL_Step2")
+                                                                                                             Click(F, "SSL_Close")
+                                                                                                         End Sub
+                                                                          D.Open()
+                                                                          Click(D.Gui, "MENU_ServerConfig")
+                                                                          Click(D.Gui, "SC_ConfigureSSL")
+                                                                      End Sub))
+        Assert.Equal({Folder & "\SSL\sproxy.conf"}, Shown)
         Dim Server As New Security.Cryptography.X509Certificates.X509Certificate2(Path.Combine(SSL, "ssl.crt", "server.crt"))
         Dim Authority As New Security.Cryptography.X509Certificates.X509Certificate2(Path.Combine(SSL, "ssl.crt", "ca.crt"))
         Assert.Equal(Authority.Subject, Server.Issuer)

@@ -58,7 +58,7 @@ Public Class IM_ConfigureSSL
         'Step TWO!
         Dim p As New System.Diagnostics.Process
         p.StartInfo.FileName = "notepad.exe"
-        p.StartInfo.Arguments = Application.StartupPath & "\SSL\sproxy.conf"
+        p.StartInfo.Arguments = """" & Application.StartupPath & "\SSL\sproxy.conf"""
         p.StartInfo.WorkingDirectory = IO.Path.Combine(Application.StartupPath, "SSL")
         p.StartInfo.WindowStyle = ProcessWindowStyle.Normal
         p.Start()

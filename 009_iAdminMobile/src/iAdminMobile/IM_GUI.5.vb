@@ -128,7 +128,7 @@ Partial Public Class IM_GUI
     Dim Proc As New System.Diagnostics.Process
 
     Proc.StartInfo.FileName = "notepad.exe"
-    Proc.StartInfo.Arguments = Application.StartupPath & "\SSL\event.log"
+    Proc.StartInfo.Arguments = """" & Application.StartupPath & "\SSL\event.log"""
     Proc.StartInfo.WorkingDirectory = IO.Path.Combine(Application.StartupPath, "SSL")
     Proc.StartInfo.WindowStyle = ProcessWindowStyle.Normal
     Proc.Start()
