@@ -5,8 +5,9 @@
 Namespace iAdminWWW
 
     Public Class Server
-        ' Every address of the machine; iAdminSecureWWW narrows it to the loopback address.
-        Protected Address As String = "*"
+        ' Every address of the machine; iAdminSecureWWW answers only what reaches it on a loopback
+        ' address, whatever host name the request carries.
+        Protected LoopbackOnly As Boolean
         Private Port As Integer, VirtualPath As String, PhysicalPath As String
         Private Listener As New HttpListener
         Private Host As Host
@@ -19,7 +20,7 @@ Namespace iAdminWWW
 
         Public Sub Start()
             Host = ApplicationHost.CreateApplicationHost(GetType(Host), VirtualPath, PhysicalPath)
-            Listener.Prefixes.Add("http://" & Address & ":" & Port & VirtualPath.TrimEnd("/"c) & "/")
+            Listener.Prefixes.Add("http://*:" & Port & VirtualPath.TrimEnd("/"c) & "/")
             Listener.Start()
             Listener.BeginGetContext(AddressOf Accept, Nothing)
         End Sub
@@ -29,13 +30,18 @@ Namespace iAdminWWW
         End Sub
 
         Private Sub Accept(ByVal Result As IAsyncResult)
-            Dim Connection As Connection
+            Dim Context As HttpListenerContext
             Try
-                Connection = New Connection(Listener.EndGetContext(Result))
+                Context = Listener.EndGetContext(Result)
             Catch
                 Exit Sub ' the listener was closed
             End Try
             Listener.BeginGetContext(AddressOf Accept, Nothing)
+            If LoopbackOnly AndAlso Not IPAddress.IsLoopback(Context.Request.LocalEndPoint.Address) Then
+                Context.Response.Abort()
+                Exit Sub
+            End If
+            Dim Connection As New Connection(Context)
             Try
                 Host.Process(Connection)
             Catch ex As AppDomainUnloadedException
@@ -224,14 +230,14 @@ End Namespace
 
 Namespace iAdminSecureWWW
 
-    ' The same server on the loopback address only: the SSL proxy the console installs in front of
+    ' The same server for the loopback address only: the SSL proxy the console installs in front of
     ' it (iAdminMobileSSL) is its one client.
     Public Class Server
         Inherits iAdminWWW.Server
 
         Public Sub New(ByVal Port As Integer, ByVal VirtualPath As String, ByVal PhysicalPath As String)
             MyBase.New(Port, VirtualPath, PhysicalPath)
-            Address = "127.0.0.1"
+            LoopbackOnly = True
         End Sub
 
     End Class

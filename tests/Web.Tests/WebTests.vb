@@ -69,9 +69,10 @@ Public Class WebTests
     End Function
 
     ' The body of the page at Url (relative to the site), posting Form when given.
-    Private Function Fetch(ByVal Url As String, Optional ByVal Form As String = Nothing, Optional ByVal At As Integer = 0) As String
+    Private Function Fetch(ByVal Url As String, Optional ByVal Form As String = Nothing, Optional ByVal At As Integer = 0, Optional ByVal Host As String = Nothing) As String
         Dim Request As HttpWebRequest = WebRequest.Create("http://127.0.0.1:" & If(At = 0, Port, At) & "/" & Url)
         Request.Proxy = Nothing
+        If Host IsNot Nothing Then Request.Host = Host
         Request.CookieContainer = Cookies
         If Form IsNot Nothing Then
             Request.Method = "POST"
@@ -175,7 +176,8 @@ Public Class WebTests
         Dim Service As New Service
         Try
             Service.Run()
-            Assert.Contains("name='UserName'", Fetch("", At:=SecurePort))
+            ' Through the SSL proxy the request carries the host name the browser was given.
+            Assert.Contains("name='UserName'", Fetch("", At:=SecurePort, Host:=Environment.MachineName))
             Service.Halt()
             Assert.Throws(Of WebException)(Function() Fetch("", At:=SecurePort))
         Finally
