@@ -78,6 +78,7 @@ Friend Class ConsoleDriver
             Return File.ReadAllLines(Noted).ToList()
         Finally
             Environment.SetEnvironmentVariable("PATH", Searched)
+            Directory.Delete(Bin, True)
         End Try
     End Function
 
