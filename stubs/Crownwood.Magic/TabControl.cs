@@ -165,11 +165,6 @@ namespace Crownwood.Magic.Controls
             get { return (TabPage) List[index]; }
         }
 
-        public void Add(TabPage page)
-        {
-            List.Add(page);
-        }
-
         public void AddRange(TabPage[] pages)
         {
             foreach (TabPage page in pages)
@@ -184,11 +179,6 @@ namespace Crownwood.Magic.Controls
         public int IndexOf(TabPage page)
         {
             return List.IndexOf(page);
-        }
-
-        public bool Contains(TabPage page)
-        {
-            return List.Contains(page);
         }
 
         protected override void OnInsertComplete(int index, object value)

@@ -59,7 +59,7 @@ namespace ADSSECURITYLib
     {
         static XElement Acl(Store store, string path)
         {
-            var acl = store.Root.Elements("Acl").FirstOrDefault(a => string.Equals((string)a.Attribute("Path"), path, StringComparison.OrdinalIgnoreCase));
+            var acl = store.Root.Elements("Acl").FirstOrDefault(a => Store.Same((string)a.Attribute("Path"), path));
             if (acl == null) throw Store.Fail(unchecked((int)0x80070002), "The system cannot find the file specified.");
             return acl;
         }

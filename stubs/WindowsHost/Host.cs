@@ -54,9 +54,12 @@ namespace WindowsHost
             name = name ?? "";
             var names = new[] { "", ".", "localhost", "127.0.0.1", Environment.MachineName, (string)Computer.Attribute("Name") }
                 .Concat(Root.Elements("Domain").Select(d => (string)d.Attribute("Name")));
-            if (!names.Any(n => string.Equals(n, name, StringComparison.OrdinalIgnoreCase)))
+            if (!names.Any(n => Same(n, name)))
                 throw Fail(unchecked((int)0x800706BA), "The RPC server is unavailable.");
         }
+
+        // Names compare as Windows compares them, without case.
+        public static bool Same(string a, string b) { return string.Equals(a, b, StringComparison.OrdinalIgnoreCase); }
 
         public static COMException Fail(int hresult, string message) { return new COMException(message, hresult); }
     }

@@ -26,8 +26,6 @@ namespace WindowsHost
             if (parts.Length == 1) return container;
             return container.Find(kind, parts[parts.Length - 1]);
         }
-
-        public static bool Same(string a, string b) { return string.Equals(a, b, StringComparison.OrdinalIgnoreCase); }
     }
 
     // The namespace object (server null: its children are the domains) or a computer or domain,
@@ -47,23 +45,23 @@ namespace WindowsHost
             IEnumerable<AdsObject> children = server == null
                 ? store.Root.Elements("Domain").Select(e => new AdsObject(store, e, "Domain"))
                 : store.Root.Elements().Where(e => Classes.Contains(e.Name.LocalName)).Select(e => new AdsObject(store, e, e.Name.LocalName));
-            return children.Where(c => filter.Length == 0 || filter.Any(f => WinNT.Same(f, c.ClassName))).ToList().GetEnumerator();
+            return children.Where(c => filter.Length == 0 || filter.Any(f => Store.Same(f, c.ClassName))).ToList().GetEnumerator();
         }
 
         internal AdsObject Find(string kind, string name)
         {
             var found = store.Root.Elements()
-                .Where(e => kind == null ? Classes.Contains(e.Name.LocalName) : WinNT.Same(e.Name.LocalName, kind))
-                .FirstOrDefault(e => WinNT.Same((string)e.Attribute("Name"), name));
+                .Where(e => kind == null ? Classes.Contains(e.Name.LocalName) : Store.Same(e.Name.LocalName, kind))
+                .FirstOrDefault(e => Store.Same((string)e.Attribute("Name"), name));
             if (found != null) return new AdsObject(store, found, found.Name.LocalName);
-            if (WinNT.Same(kind, "group")) throw Store.Fail(unchecked((int)0x800708AC), "The group name could not be found.");
-            if (WinNT.Same(kind, "printQueue")) throw Store.Fail(unchecked((int)0x80070709), "The printer name is invalid.");
+            if (Store.Same(kind, "group")) throw Store.Fail(unchecked((int)0x800708AC), "The group name could not be found.");
+            if (Store.Same(kind, "printQueue")) throw Store.Fail(unchecked((int)0x80070709), "The printer name is invalid.");
             throw Store.Fail(unchecked((int)0x800708AD), "The user name could not be found.");
         }
 
         public override bool Set(string name, object value)
         {
-            if (!WinNT.Same(name, "Filter")) return false;
+            if (!Store.Same(name, "Filter")) return false;
             filter = value is Array ? ((Array)value).Cast<object>().Select(Convert.ToString).ToArray() : new[] { Convert.ToString(value) };
             return true;
         }
@@ -75,8 +73,8 @@ namespace WindowsHost
                 case "getobject": return Find(Convert.ToString(args[0]), Convert.ToString(args[1]));
                 case "create":
                     // A new user or group is added by its SetInfo.
-                    string kind = Classes.First(c => WinNT.Same(c, Convert.ToString(args[0])));
-                    if (store.Root.Elements(kind).Any(e => WinNT.Same((string)e.Attribute("Name"), Convert.ToString(args[1]))))
+                    string kind = Classes.First(c => Store.Same(c, Convert.ToString(args[0])));
+                    if (store.Root.Elements(kind).Any(e => Store.Same((string)e.Attribute("Name"), Convert.ToString(args[1]))))
                         throw Store.Fail(unchecked((int)0x800708B0), "The account already exists.");
                     var element = new XElement(kind, new XAttribute("Name", args[1]));
                     if (kind == "User") element.SetAttributeValue("UserFlags", 0x201);
@@ -84,7 +82,7 @@ namespace WindowsHost
                 case "delete":
                     var gone = Find(Convert.ToString(args[0]), Convert.ToString(args[1]));
                     gone.Element.Remove();
-                    foreach (var member in store.Root.Elements("Group").Elements("Member").Where(m => WinNT.Same(m.Value, gone.Name)).ToList())
+                    foreach (var member in store.Root.Elements("Group").Elements("Member").Where(m => Store.Same(m.Value, gone.Name)).ToList())
                         member.Remove();
                     store.Save();
                     return null;
@@ -118,11 +116,11 @@ namespace WindowsHost
         {
             int bit;
             if (ClassName == "User" && FlagProperties.TryGetValue(name, out bit))
-                return WinNT.Same(name, "PasswordExpired") ? (object)((Flags & bit) != 0 ? 1 : 0) : (Flags & bit) != 0;
-            if (WinNT.Same(name, "UserFlags")) return Flags;
-            var attribute = Element.Attributes().FirstOrDefault(a => WinNT.Same(a.Name.LocalName, name));
+                return Store.Same(name, "PasswordExpired") ? (object)((Flags & bit) != 0 ? 1 : 0) : (Flags & bit) != 0;
+            if (Store.Same(name, "UserFlags")) return Flags;
+            var attribute = Element.Attributes().FirstOrDefault(a => Store.Same(a.Name.LocalName, name));
             if (attribute != null) return attribute.Value;
-            if (WinNT.Same(name, "FullName") || WinNT.Same(name, "Description")) return "";
+            if (Store.Same(name, "FullName") || Store.Same(name, "Description")) return "";
             throw Missing(name);
         }
 
@@ -131,8 +129,8 @@ namespace WindowsHost
             int bit;
             if (ClassName == "User" && FlagProperties.TryGetValue(name, out bit))
                 Flags = Convert.ToBoolean(value) ? Flags | bit : Flags & ~bit;
-            else if (WinNT.Same(name, "UserFlags")) Flags = Convert.ToInt32(value);
-            else Element.SetAttributeValue(WinNT.Same(name, "FullName") ? "FullName" : WinNT.Same(name, "Description") ? "Description" : name, value);
+            else if (Store.Same(name, "UserFlags")) Flags = Convert.ToInt32(value);
+            else Element.SetAttributeValue(Store.Same(name, "FullName") ? "FullName" : Store.Same(name, "Description") ? "Description" : name, value);
         }
 
         public override bool Set(string name, object value)
@@ -170,16 +168,16 @@ namespace WindowsHost
                 case "members":
                     return new LateList(Element.Elements("Member")
                         .Select(m => store.Root.Elements("User").Concat(store.Root.Elements("Group"))
-                            .FirstOrDefault(e => WinNT.Same((string)e.Attribute("Name"), m.Value)))
+                            .FirstOrDefault(e => Store.Same((string)e.Attribute("Name"), m.Value)))
                         .Where(e => e != null).Select(e => (object)new AdsObject(store, e, e.Name.LocalName)));
                 case "add":
-                    if (Element.Elements("Member").Any(m => WinNT.Same(m.Value, LastName(args[0]))))
+                    if (Element.Elements("Member").Any(m => Store.Same(m.Value, LastName(args[0]))))
                         throw Store.Fail(unchecked((int)0x80070562), "The specified account name is already a member of the group.");
                     Element.Add(new XElement("Member", LastName(args[0])));
                     store.Save();
                     return null;
                 case "remove":
-                    var member = Element.Elements("Member").FirstOrDefault(m => WinNT.Same(m.Value, LastName(args[0])));
+                    var member = Element.Elements("Member").FirstOrDefault(m => Store.Same(m.Value, LastName(args[0])));
                     if (member == null)
                         throw Store.Fail(unchecked((int)0x80070561), "The specified account name is not a member of the group.");
                     member.Remove();
@@ -200,7 +198,7 @@ namespace WindowsHost
 
         public override object Invoke(string name, object[] args)
         {
-            if (!WinNT.Same(name, "Remove")) throw Missing(name);
+            if (!Store.Same(name, "Remove")) throw Missing(name);
             var job = queue.Elements("Job").FirstOrDefault(j => (string)j.Attribute("JobID") == Convert.ToString(args[0]));
             if (job == null) throw Store.Fail(unchecked((int)0x80070057), "The parameter is incorrect.");
             job.Remove();

@@ -38,13 +38,11 @@ namespace WindowsHost
             int colon = path.IndexOf(':');
             if (colon >= 0) { className = path.Substring(colon + 1); path = path.Substring(0, colon); }
             if (path == "") path = "root\\cimv2";
-            var ns = store.Root.Elements("Namespace").FirstOrDefault(n => Same((string)n.Attribute("Name"), path));
+            var ns = store.Root.Elements("Namespace").FirstOrDefault(n => Store.Same((string)n.Attribute("Name"), path));
             if (ns == null) throw Store.Fail(unchecked((int)0x8004100E), "Invalid namespace");
             var services = new WmiServices(store, ns);
             return className == null ? (object)services : services.Get(className);
         }
-
-        public static bool Same(string a, string b) { return string.Equals(a, b, StringComparison.OrdinalIgnoreCase); }
 
         // A CIM datetime, as WMI gives dates.
         public static string Now(double addDays = 0)
@@ -87,7 +85,7 @@ namespace WindowsHost
                 string value = m.Groups[3].Value;
                 if (value.StartsWith("'") && value.EndsWith("'"))
                     value = Regex.Replace(value.Substring(1, value.Length - 2), @"\\(.)", "$1");
-                found = found.Where(i => Wmi.Same(Convert.ToString(i.Read(m.Groups[2].Value)), value));
+                found = found.Where(i => Store.Same(Convert.ToString(i.Read(m.Groups[2].Value)), value));
             }
             return new LateList(found.ToList());
         }
@@ -95,7 +93,7 @@ namespace WindowsHost
         // Instances of a class; __NAMESPACE instances are the namespaces one level below this one.
         internal IEnumerable<WmiInstance> Instances(string className)
         {
-            if (Wmi.Same(className, "__NAMESPACE"))
+            if (Store.Same(className, "__NAMESPACE"))
             {
                 string prefix = (string)Namespace.Attribute("Name") + "\\";
                 return Store.Root.Elements("Namespace")
@@ -104,7 +102,7 @@ namespace WindowsHost
                     .Select(n => new WmiInstance(this, new XElement("__NAMESPACE", new XAttribute("Name", n.Substring(prefix.Length)))))
                     .ToList();
             }
-            return Namespace.Elements().Where(e => Wmi.Same(e.Name.LocalName, className))
+            return Namespace.Elements().Where(e => Store.Same(e.Name.LocalName, className))
                 .Select(e => new WmiInstance(this, e)).ToList();
         }
 
@@ -115,7 +113,7 @@ namespace WindowsHost
             if (dot < 0) return new WmiClass(this, path);
             var key = path.Substring(dot + 1).Split(new[] { '=' }, 2);
             string value = key[1].Trim('"', '\'');
-            var found = Instances(path.Substring(0, dot)).FirstOrDefault(i => Wmi.Same(Convert.ToString(i.Read(key[0])), value));
+            var found = Instances(path.Substring(0, dot)).FirstOrDefault(i => Store.Same(Convert.ToString(i.Read(key[0])), value));
             if (found == null) throw Store.Fail(unchecked((int)0x80041002), "Not found");
             return found;
         }
@@ -186,8 +184,8 @@ namespace WindowsHost
                 case "win32_share":
                     // Create(Path, Name, Type, MaximumAllowed, Description)
                     string path = Convert.ToString(Arg(args, 0)), share = Convert.ToString(Arg(args, 1));
-                    if (services.Instances(name).Any(i => Wmi.Same((string)i.Read("Name"), share))) return 22;
-                    if (!services.Instances("Win32_Directory").Any(i => Wmi.Same((string)i.Read("Name"), path.TrimEnd('\\'))))
+                    if (services.Instances(name).Any(i => Store.Same((string)i.Read("Name"), share))) return 22;
+                    if (!services.Instances("Win32_Directory").Any(i => Store.Same((string)i.Read("Name"), path.TrimEnd('\\'))))
                         return 24;
                     created = new XElement("Win32_Share", new XAttribute("Name", share), new XAttribute("Path", path),
                         new XAttribute("Type", Convert.ToString(Arg(args, 2) ?? 0)), new XAttribute("Caption", share),
@@ -222,9 +220,9 @@ namespace WindowsHost
         // A property: an attribute, or the child elements of an array property; null if unset.
         internal object Read(string name)
         {
-            var attribute = element.Attributes().FirstOrDefault(a => Wmi.Same(a.Name.LocalName, name));
+            var attribute = element.Attributes().FirstOrDefault(a => Store.Same(a.Name.LocalName, name));
             if (attribute != null) return attribute.Value;
-            var items = element.Elements().Where(e => Wmi.Same(e.Name.LocalName, name)).Select(e => e.Value).ToArray();
+            var items = element.Elements().Where(e => Store.Same(e.Name.LocalName, name)).Select(e => e.Value).ToArray();
             return items.Length > 0 ? items : null;
         }
 
@@ -233,7 +231,7 @@ namespace WindowsHost
             var array = value as Array;
             if (array != null && !(value is string))
             {
-                element.Elements().Where(e => Wmi.Same(e.Name.LocalName, name)).Remove();
+                element.Elements().Where(e => Store.Same(e.Name.LocalName, name)).Remove();
                 foreach (var item in array) element.Add(new XElement(name, Convert.ToString(item)));
             }
             else element.SetAttributeValue(name, Convert.ToString(value, CultureInfo.InvariantCulture));
@@ -241,12 +239,12 @@ namespace WindowsHost
 
         public override bool Set(string name, object value)
         {
-            var known = PropertyNames().FirstOrDefault(n => Wmi.Same(n, name));
+            var known = PropertyNames().FirstOrDefault(n => Store.Same(n, name));
             Write(known ?? name, value);
             return true;
         }
 
-        bool Flag(string name) { return Wmi.Same(Convert.ToString(Read(name)), "True"); }
+        bool Flag(string name) { return Store.Same(Convert.ToString(Read(name)), "True"); }
 
         int Change(params object[] pairs)
         {
@@ -312,7 +310,7 @@ namespace WindowsHost
                     return 0;
             }
             object value = Read(name);
-            if (value == null && !services.Instances(element.Name.LocalName).Any(i => i.PropertyNames().Any(n => Wmi.Same(n, name))))
+            if (value == null && !services.Instances(element.Name.LocalName).Any(i => i.PropertyNames().Any(n => Store.Same(n, name))))
                 throw Store.Fail(unchecked((int)0x80041002), "Not found: " + name);
             if (args.Length > 0 && value is Array) return ((Array)value).GetValue(Convert.ToInt32(args[0]));
             return value;
@@ -327,8 +325,8 @@ namespace WindowsHost
 
         public override object Invoke(string member, object[] args)
         {
-            if (Wmi.Same(member, "Name")) return name;
-            if (Wmi.Same(member, "Value")) return value;
+            if (Store.Same(member, "Name")) return name;
+            if (Store.Same(member, "Value")) return value;
             throw Missing(member);
         }
     }
@@ -340,7 +338,7 @@ namespace WindowsHost
 
         public override object Invoke(string member, object[] args)
         {
-            if (Wmi.Same(member, "Class")) return className;
+            if (Store.Same(member, "Class")) return className;
             throw Missing(member);
         }
     }
