@@ -153,6 +153,24 @@ Namespace iAdminWWW
             Return If(At < 0, "", RawUrl.Substring(At + 1))
         End Function
 
+        ' The whole page path: Mono's SimpleWorkerRequest cuts it at its first "/" and takes the rest
+        ' as path info, so a file in a folder of the application would not be found.
+        Public Overrides Function GetFilePath() As String
+            Return HttpRuntime.AppDomainAppVirtualPath.TrimEnd("/"c) & "/" & Page(Request(1))
+        End Function
+
+        Public Overrides Function GetUriPath() As String
+            Return GetFilePath()
+        End Function
+
+        Public Overrides Function GetPathInfo() As String
+            Return ""
+        End Function
+
+        Public Overrides Function GetFilePathTranslated() As String
+            Return Path.Combine(HttpRuntime.AppDomainAppPath, Page(Request(1)).Replace("/"c, Path.DirectorySeparatorChar))
+        End Function
+
         Public Overrides Function GetHttpVerbName() As String
             Return Request(0)
         End Function

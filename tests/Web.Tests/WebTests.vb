@@ -117,6 +117,11 @@ Public Class WebTests
             Assert.Equal("image/gif", Response.ContentType)
             Assert.Equal(New Drawing.Size(200, 37), Image.Size)
         End Using
+        Using Client As New WebClient With {.Proxy = Nothing}
+            Dim Picture As Byte() = Client.DownloadData("http://127.0.0.1:" & Port & "/NetWareServer/images/nw_stats_sm.gif")
+            Assert.Equal("image/gif", Client.ResponseHeaders("Content-Type"))
+            Assert.Equal(File.ReadAllBytes(Path.Combine(Application.StartupPath, "MMP", "NetWareServer", "images", "nw_stats_sm.gif")), Picture)
+        End Using
         Dim Missing As WebException = Assert.Throws(Of WebException)(Function() Fetch("missing.gif"))
         Assert.Equal(HttpStatusCode.NotFound, CType(Missing.Response, HttpWebResponse).StatusCode)
     End Sub
