@@ -58,6 +58,7 @@ Public Class MMP
                 Return Logic.L_Console_View(MMP_Args2(0), MMP_Args2(1))
             Case "NCF_Execute"
                 Logic.L_NCF_Execute(MMP_Args2(0), MMP_Args2(1))
+                Return Logic.L_Server_Main(MMP_Args2(0))
             Case "User_CurrentConnections"
                 Return Logic.L_User_CurrentConnections(MMP_Args2(0))
             Case "Broadcast_Send"

@@ -104,7 +104,7 @@ Public Class NetWareServerTests
 
     <Fact>
     Public Sub NCFFileRunsItsCommandsOnTheServer()
-        Assert.Null(Request("NCF_Execute", "FS1|SYS:SYSTEM\BACKUP.NCF"))
+        Assert.Contains("Server: FS1", Request("NCF_Execute", "FS1|SYS:SYSTEM\BACKUP.NCF"))
         Try
             Dim Page As String = Request("NLM_Enumerate", "FS1")
             Assert.Contains("Args=FS1|BACKUP.NLM'", Page)
