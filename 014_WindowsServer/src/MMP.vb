@@ -60,6 +60,7 @@ Public Class MMP
             For i As Integer = 1 To Parameters.Length - 1
                 If Parameters(i).ParameterType IsNot GetType(Object) Then Values(i) = CTypeDynamic(Values(i), Parameters(i).ParameterType)
             Next
+            Err.Clear() ' an error left on this thread by an earlier request
             Result = Operation.Invoke(Nothing, Values)
         Catch ex As Exception
             If TypeOf ex Is TargetInvocationException Then ex = ex.InnerException

@@ -81,8 +81,18 @@ namespace ADSSECURITYLib
             var acl = Acl(store, sd.Path);
             acl.RemoveNodes();
             foreach (var ace in ((AccessControlListClass)sd.DiscretionaryAcl).Entries)
-                acl.Add(new XElement("Ace", new XAttribute("Trustee", ace.Trustee ?? ""), new XAttribute("AccessMask", ace.AccessMask)));
+                acl.Add(new XElement("Ace", new XAttribute("Trustee", ace.Trustee ?? ""), new XAttribute("AccessMask", FileRights(ace.AccessMask))));
             store.Save();
+        }
+
+        // Windows stores a file's ACE with each generic right (all, read, write, execute) mapped
+        // to the file rights it stands for; the other bits are kept.
+        static int FileRights(int mask)
+        {
+            int[,] generic = { { 0x10000000, 0x1F01FF }, { unchecked((int)0x80000000), 0x120089 }, { 0x40000000, 0x120116 }, { 0x20000000, 0x1200A0 } };
+            for (int i = 0; i < 4; i++)
+                if ((mask & generic[i, 0]) != 0) mask = mask & ~generic[i, 0] | generic[i, 1];
+            return mask;
         }
     }
 }

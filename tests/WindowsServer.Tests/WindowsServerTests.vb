@@ -184,11 +184,19 @@ Public Class WindowsServerTests
         Assert.Equal("********001500.000000-420", Attribute(Created, "StartTime"))
         Assert.Contains("cleanup.cmd", Request("Task_Enumerate", Server))
         Request("Task_Delete", Server & "|" & Attribute(Created, "JobID"))
-        Assert.DoesNotContain("cleanup.cmd", Request("Task_Enumerate", Server))
+        ' The list answers again: the error its last view left on this thread does not reach it.
+        Dim Listed As String = Request("Task_Enumerate", Server)
+        Assert.Contains("ntbackup", Listed)
+        Assert.DoesNotContain("cleanup.cmd", Listed)
         Assert.Contains("Not found", Request("Task_Delete", Server & "|99"))
         Request("Task_DeleteAll", Server)
         Assert.Empty(Stored("Win32_ScheduledJob"))
     End Sub
+
+    ' One right of a trustee's entry on an NTFS_Enumerate page.
+    Private Function Granted(ByVal Aces As String, ByVal Trustee As String, ByVal Name As String) As String
+        Return Regex.Match(Aces.Substring(Aces.IndexOf(Trustee)), ">" & Name & "</font></td><td width='112'><font size='1'>(\w+)<").Groups(1).Value
+    End Function
 
     <Fact>
     Public Sub DirectoriesAreListedAndPermissionsAddedAndRemoved()
@@ -199,8 +207,10 @@ Public Class WindowsServerTests
         Assert.Contains("Reports", Listing)
         Assert.Contains("Archive", Listing)
         Request("NTFS_ACE_Add", Server, Posted("Path", "D:\Data\Reports", "UserName", "WINSRV1\backup", "Perms", "RDRE"))
+        Request("NTFS_ACE_Add", Server, Posted("Path", "D:\Data\Reports", "UserName", "WINSRV1\Guest", "Perms", "FC"))
         Dim Aces As String = Request("NTFS_Enumerate", Server & "|D:\Data\Reports")
-        Assert.Contains("WINSRV1\backup", Aces)
+        Assert.Equal({"True", "True", "False"}, {"Read", "ReadExecute", "FullControl"}.Select(Function(Name) Granted(Aces, "WINSRV1\backup", Name)))
+        Assert.Equal("True", Granted(Aces, "WINSRV1\Guest", "FullControl"))
         Request("NTFS_ACE_Remove", Server & "|D:\Data\Reports|winsrv1\BACKUP")
         Assert.DoesNotContain("WINSRV1\backup", Request("NTFS_Enumerate", Server & "|D:\Data\Reports"))
     End Sub
