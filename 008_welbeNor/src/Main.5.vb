@@ -4,12 +4,12 @@ Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Service Class takes precedence over Service Name; with both empty nothing opens. The log is
-    ''' expected as "&lt;text&gt;.log" in the tool's startup folder.
+    ''' As in Evaluate, Namespace and Class together take precedence over Service Name; with neither
+    ''' nothing opens. The log is expected as "&lt;text&gt;.log" in the tool's startup folder.
     ''' </summary>
     Private Sub servLog_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles servLog.Click
         Dim logOpen As New Process
-        If servClass.Text <> "" Then
+        If servNamespace.Text <> "" And servClass.Text <> "" Then
 
             logOpen.StartInfo.FileName = "notepad.exe"
             logOpen.StartInfo.Arguments = """" & Application.StartupPath & "\" & servClass.Text & ".log"""

@@ -25,10 +25,12 @@ Public Class TroubleshooterTests
         Assert.Equal(Box("configResults").Text, File.ReadAllText(Path.Combine(Application.StartupPath, "ServerConfig.log")))
     End Sub
 
-    ' Evaluate with the server name alone: the report from the Windows server stand-in's data.
+    ' Evaluate with the server name (a class without a namespace does not count): the report from
+    ' the Windows server stand-in's data, which View Log then shows.
     <Fact>
     Public Sub EvaluateReportsTheServerAndSavesTheReport()
         Box("servName").Text = "WINSRV1"
+        Box("servClass").Text = "Win32_Process"
         Click("servEval")
         Dim Report As String = Box("servResult").Text
         Assert.StartsWith("----- Enumerate WMI Settings -----" & vbCrLf & "Default namespace: ", Report)
@@ -42,6 +44,7 @@ Public Class TroubleshooterTests
         Assert.Contains("IPAddress: 192.168.1.10" & vbCrLf, Report)
         Assert.Contains("DHCPServer: 10.0.0.1" & vbCrLf, Report)
         Assert.Equal(Report, File.ReadAllText(Path.Combine(Application.StartupPath, "WINSRV1.log")))
+        Assert.Equal({Application.StartupPath & "\WINSRV1.log"}, Started("notepad.exe", Sub() Click("servLog")))
     End Sub
 
     ' Evaluate with a namespace and a class: every instance's properties, saved under the class name.
