@@ -33,7 +33,7 @@ Public Class WebTests
                 "<ShowGettingStarted>False</ShowGettingStarted><ServerPort>" & Port & "</ServerPort>" &
                 "<SSLEnable>" & SSLEnable & "</SSLEnable><DebugValue>False</DebugValue><LicensesPurchased>0</LicensesPurchased>" &
                 "<RegistrationName /><LicenseKey /><RegisteredModules><Module>" & Application.StartupPath & "\Disk.xml</Module></RegisteredModules>" &
-                "<Users><User><FirstName /><LastName /><E-Mail /><UserID>WORKGROUP\admin</UserID>" &
+                "<Users><User><FirstName /><LastName /><E-Mail /><UserID>WORKGROUP\backup</UserID>" &
                 "<ACL><ACE>First server</ACE><ACE>Second server</ACE><ACE>Fourth server</ACE></ACL></User></Users>" &
                 "<Devices>" & Devices & "</Devices></ServerConfig>")
         End Sub
@@ -128,19 +128,19 @@ Public Class WebTests
 
     <Fact>
     Public Sub WindowsLoginWithTheRightPasswordSetsTheCookieShowsTheServersAndIsAudited()
-        Dim Page As String = Login("workgroup\ADMIN", "secret")
+        Dim Page As String = Login("workgroup\BACKUP", "backup1")
         Assert.NotNull(AuthCookie())
         Assert.Contains("First server (FS1)", Page)
-        Assert.Contains("Logged On As: workgroup\ADMIN", Page)
+        Assert.Contains("Logged On As: workgroup\BACKUP", Page)
         Dim Log As Collection = New iAdminLog.iAdminLog().ReadLog()
         Dim Last As iAdminLog.iAdminLogEntry = Log(Log.Count)
         Assert.Equal("AUDIT", Last.EntryType)
-        Assert.Equal("User: workgroup\ADMIN, logged-on successfully.", Last.EntryMessage)
+        Assert.Equal("User: workgroup\BACKUP, logged-on successfully.", Last.EntryMessage)
     End Sub
 
     <Fact>
     Public Sub WindowsLoginWithAWrongPasswordShowsTheBadPasswordPage()
-        Dim Page As String = Login("WORKGROUP\admin", "wrong")
+        Dim Page As String = Login("WORKGROUP\backup", "wrong")
         Assert.Contains("Bad user name or", Page)
         Assert.Null(AuthCookie())
         Assert.Contains("<form", Fetch("IAM.aspx?MMP=IAM&Action=List"))
@@ -156,7 +156,7 @@ Public Class WebTests
 
     <Fact>
     Public Sub TheCookieBringsBackTheServerListWithEachDeviceAndItsModuleIcons()
-        Login("WORKGROUP\admin", "secret")
+        Login("WORKGROUP\backup", "backup1")
         Dim Page As String = Fetch("IAM.aspx?MMP=IAM&Action=List")
         Assert.Contains("First server (FS1)", Page)
         Assert.Contains("Second server (FS2)", Page)
@@ -167,10 +167,10 @@ Public Class WebTests
 
     <Theory>
     <InlineData("FS9", "The server: FS9 is not managed by iAdmin Mobile.")>
-    <InlineData("FS3", "The user: WORKGROUP\admin does not have access to FS3.")>
+    <InlineData("FS3", "The user: WORKGROUP\backup does not have access to FS3.")>
     <InlineData("FS4", "The MMP: Disk Module is not enabled for the server FS4.")>
     Public Sub ModuleRequestsAreRefused(ByVal Server As String, ByVal Refusal As String)
-        Login("WORKGROUP\admin", "secret")
+        Login("WORKGROUP\backup", "backup1")
         Assert.Contains(Refusal, Fetch("IAM.aspx?MMP=Disk%20Module&Action=Default&Args=" & Server & "|x"))
     End Sub
 
