@@ -208,7 +208,7 @@ Public Class IAM
                 "</tr>" & _
                 "<tr>" & _
                 "<td height='18' width='32'><font size='2'>&nbsp;</font></td>" & _
-                "<td height='18' width='187' valign='bottom'><p align='right'><font size='1'><i>Logged On As: " & LoggedOnAs & "</i></font><i><font size='1'>&nbsp; " & _
+                "<td height='18' width='187' valign='bottom'><p align='right'><font size='1'><i>Logged On As: " & HttpUtility.HtmlEncode(LoggedOnAs) & "</i></font><i><font size='1'>&nbsp; " & _
                 "</font></i></td>" & _
                 "</tr>" & _
                 "</table>" & _
@@ -233,7 +233,7 @@ Public Class IAM
             "</tr>" & _
             "<tr>" & _
             "<td width='15' height='20' align='right'>&nbsp;</td>" & _
-            "<td width='204' height='20'><font size='2'>The user " & UserName & " does</font></td>" & _
+            "<td width='204' height='20'><font size='2'>The user " & HttpUtility.HtmlEncode(UserName) & " does</font></td>" & _
             "</tr>" & _
             "<tr>" & _
             "<td width='15' height='20' align='right'>&nbsp;</td>" & _

@@ -16,7 +16,7 @@ Public Class WebTests
                 "<DisplayName>Disk Module</DisplayName><Assembly>iAdminLog.dll</Assembly>" &
                 "<Instance>iAdminLog.iAdminLog</Instance><Icon>disk.gif</Icon></MMP>")
             File.WriteAllText(Path.Combine(Application.StartupPath, "NetWare.test.xml"), "<NetWare><Tree Name='T'>" &
-                "<User Name='jdoe' Context='ops' Password='nw-pw' /></Tree><Server Name='NW1' /></NetWare>")
+                "<User Name='jdoe' Context='ops' Password='nw-pw' /><User Name='qa' Context='r&amp;d' Password='nw-pw' /></Tree><Server Name='NW1' /></NetWare>")
             Environment.SetEnvironmentVariable("NETWARE_DATA", Path.Combine(Application.StartupPath, "NetWare.test.xml"))
             WriteConfig(Port, False)
             Server.Start()
@@ -152,6 +152,8 @@ Public Class WebTests
         Assert.Null(AuthCookie())
         Assert.Contains("The user jdoe.ops.NW1 does", Login("jdoe.ops.NW1", "nw-pw"))
         Assert.NotNull(AuthCookie())
+        ' The signed-in name is shown as text, markup characters encoded.
+        Assert.Contains("The user qa.r&amp;d.NW1 does", Login("qa.r&d.NW1", "nw-pw"))
     End Sub
 
     <Fact>
