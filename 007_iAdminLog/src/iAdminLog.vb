@@ -95,6 +95,7 @@ Public Class iAdminLog
 		' unchanged.
 		DebugSetting.InnerText = DebugValue
 		xmlSettings.Save(Application.StartupPath & "\ServerConfig.xml")
+		Return True
 	End Function
 	Public Function GetDebugValue() As String
 		Dim DebugSetting As System.Xml.XmlNode
@@ -109,9 +110,9 @@ Public Class iAdminLog
 	Private Function CreateNewLog()
 		Dim LogFile As System.IO.FileStream
 		Dim LogStream As System.IO.StreamWriter
-		LogFile = New FileStream(Application.StartupPath & "\Logs\" & Format(Now, "yyyy-MM-dd") & ".xml", System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.ReadWrite)
+		LogFile = New FileStream(Application.StartupPath & "\Logs\" & Format(Now, "yyyy-MM-dd") & ".xml", System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
 		LogStream = New StreamWriter(LogFile)
-		' The file is opened with OpenOrCreate, so writing starts at its end.
+		' The file is created anew, so a day file that no longer loads is replaced.
 		LogStream.BaseStream.Seek(0, SeekOrigin.End)
 		LogStream.WriteLine("<?xml version=""1.0"" encoding=""utf-8"" ?>")
 		LogStream.WriteLine("<Log></Log>")

@@ -17,6 +17,7 @@ Public Class ServerConfig
                 While Len(MMP) > 0 AndAlso Mid(MMP, Len(MMP)) <> "\"
                     MMP = Mid(MMP, 1, Len(MMP) - 1)
                 End While
+                Exit For
             End If
         Next
         Path = MMP

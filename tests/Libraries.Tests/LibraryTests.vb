@@ -19,11 +19,22 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub ADayFileThatNoLongerLoadsIsStartedAnew()
+        Dim DayFile As String = Path.Combine(Application.StartupPath, "Logs", Format(Now, "yyyy-MM-dd") & ".xml")
+        File.WriteAllText(DayFile, "<?xml version=""1.0"" encoding=""utf-8"" ?>" & vbCrLf & "<Log><Entry><Date>")
+        Dim Log As New iAdminLog.iAdminLog
+        Log.WriteLogEntry("INFO", "LibraryTests", "after a cut-off save")
+        Dim Entries As Collection = Log.ReadLog()
+        Assert.Equal("after a cut-off save", CType(Entries(Entries.Count), iAdminLog.iAdminLogEntry).EntryMessage)
+    End Sub
+
+    <Fact>
     Public Sub PathGivesTheFolderOfTheRegisteredDescriptor()
         Dim Original As String = If(File.Exists(ConfigFile), File.ReadAllText(ConfigFile), Nothing)
         Try
             File.WriteAllText(ConfigFile, "<ServerConfig><RegisteredModules>" &
                 "<Module>C:\inst\MMP\NetWareServer\NetWareServer.xml</Module>" &
+                "<Module>C:\inst\MMP\NetWareServer\Tools\Tools.xml</Module>" &
                 "</RegisteredModules></ServerConfig>")
             Dim Config As New iAdminLib.ServerConfig
             Assert.Equal("C:\inst\MMP\NetWareServer\", Config.Path("netwareserver.xml"))
