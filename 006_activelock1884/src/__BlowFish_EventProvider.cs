@@ -66,7 +66,7 @@ namespace activelock1884
             Monitor.Enter((object) this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 int index = 0;
                 // With no sinks, nothing is done.
                 if (0 >= count)
