@@ -75,6 +75,7 @@ public static extern int LogonUserA([MarshalAs(UnmanagedType.VBByRefStr)] ref st
         {
         WindowsIdentity tempWindowsIdentity = new WindowsIdentity(duplicateTokenHandle);
         impersonationContext = tempWindowsIdentity.Impersonate();
+        tempWindowsIdentity.Dispose();
         if (impersonationContext !=null)
           {
           bResult=true;  
@@ -98,6 +99,7 @@ public static extern int LogonUserA([MarshalAs(UnmanagedType.VBByRefStr)] ref st
        // The impersonation is undone at once, so success only proves the credentials. Later calls
        // do not run as this user.
        impersonationContext.Undo();
+       impersonationContext.Dispose();
        }
       catch (Exception) { }
       iAdminLog.WriteLogEntry("AUDIT","IAM Authentication","User: " + UserName + ", logged-on successfully.");

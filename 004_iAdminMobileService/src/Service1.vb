@@ -116,6 +116,7 @@ Public Class Service1
 
         Catch ex As Exception
             iAdminLog.WriteLogEntry("ERROR", "IAM Service", "Error while loading the iAdminWWW services: " & ex.Message)
+            Throw
         End Try
 
     End Sub

@@ -80,7 +80,7 @@ Partial Public Class Main
             configResults.Text = results
 
         Catch ex As Exception
-            MsgBox("Error: File Not Found. Please check your file path.", MsgBoxStyle.Exclamation, "Error")
+            MsgBox("Error: " & ex.Message & " Please check your file path.", MsgBoxStyle.Exclamation, "Error")
         End Try
 
     End Sub
