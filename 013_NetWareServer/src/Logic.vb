@@ -532,6 +532,7 @@ Module Logic
             End Try
 
             ServerName = HtmlText(ServerName)
+            Parameter = HtmlText(Parameter)
             retStr += "<html><body topmargin='0' leftmargin='0' rightmargin='0' bottommargin='0' style='font-family: Arial'>" & _
                 "<table border='0' width='218' id='table1' height='140'>" & _
                 "<tr><td height='19' width='212' colspan='2'><p align='left'><font size='1'><a href='/IAM.aspx?MMP=IAM&Action=List'><img border='0' src='iAdminLogoSm.gif' width='116' height='17' align='right'></a></font></td></tr>" & _
@@ -549,11 +550,11 @@ Module Logic
                                         "|", _
                                         retNWP.ParameterName, _
                                         "|", _
-                                        retNWP.ParameterData, _
+                                        HtmlText(retNWP.ParameterData), _
                                         "|", _
                                         Parameter, _
                                         "'>", _
-                                        retNWP.ParameterData, _
+                                        HtmlText(retNWP.ParameterData), _
                                         "</a></font></td></tr>")
             Next
 

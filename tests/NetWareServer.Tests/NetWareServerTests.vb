@@ -89,6 +89,9 @@ Public Class NetWareServerTests
         Try
             Assert.Contains("Action=Parameter_Detail&Args=FS1|Time'>Time</a>", Request("Parameter_Set", "FS1|Time Zone", Form("ParameterValue", "EST5EDT")))
             Assert.Contains("Args=FS1|Time Zone|EST5EDT|Time'>EST5EDT</a>", Request("Parameter_Detail", "FS1|Time"))
+            ' A value with markup characters is shown as text, in the link as in the page.
+            Request("Parameter_Set", "FS1|Time Zone", Form("ParameterValue", "GMT & 'local'"))
+            Assert.Contains("Args=FS1|Time Zone|GMT &amp; &#39;local&#39;|Time'>GMT &amp; &#39;local&#39;</a>", Request("Parameter_Detail", "FS1|Time"))
         Finally
             Request("Parameter_Set", "FS1|Time Zone", Form("ParameterValue", "MST7MDT"))
         End Try
