@@ -1,20 +1,20 @@
 Option Explicit On 
 Module Logic
 
-    Private i As Integer
-    Private retInt As Integer
-    Private retStr As String
-    Private retObj As Object
-    Private retAry As Array
-    Private retCol As Collection
-    Private retVal As Object
+    <ThreadStatic> Private i As Integer
+    <ThreadStatic> Private retInt As Integer
+    <ThreadStatic> Private retStr As String
+    <ThreadStatic> Private retObj As Object
+    <ThreadStatic> Private retAry As Array
+    <ThreadStatic> Private retCol As Collection
+    <ThreadStatic> Private retVal As Object
 
     '<local types>
-    Private retSS As ServerStats
-    Private retNLMD As NLMDetails
-    Private retNWP As NWParameter
-    Private retUC As NWUserConn
-    Private retVS As VolumeStats
+    <ThreadStatic> Private retSS As ServerStats
+    <ThreadStatic> Private retNLMD As NLMDetails
+    <ThreadStatic> Private retNWP As NWParameter
+    <ThreadStatic> Private retUC As NWUserConn
+    <ThreadStatic> Private retVS As VolumeStats
     '</local types>
 
 #Region "Utility routines"

@@ -4,10 +4,10 @@ Imports System.Net
 
 Module Operations
     ''' <summary>
-    ''' Shared by every operation and overwritten on each call, so it holds only the most recent
-    ''' sign-on result.
+    ''' Shared by every operation of a thread and overwritten on each call, so it holds only that
+    ''' thread's most recent sign-on result.
     ''' </summary>
-    Private retObj As Object
+    <ThreadStatic> Private retObj As Object
     Public Const DEBUG As Integer = 0
     Public Const INFO As Integer = 1
     Public Const WARN As Integer = 2

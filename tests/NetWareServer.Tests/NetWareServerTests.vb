@@ -130,6 +130,29 @@ Public Class NetWareServerTests
     End Sub
 
     <Fact>
+    Public Sub PagesRequestedAtOnceAreEachTheirOwn()
+        Dim Actions() As String = {"Statistics_Enumerate", "NLM_Enumerate", "Parameter_Enumerate", "User_CurrentConnections"}
+        Dim Expected(Actions.Length - 1) As String
+        Dim Wrong As Integer = 0
+        Dim Workers(Actions.Length - 1) As Threading.Thread
+        For Each Index As Integer In Enumerable.Range(0, Actions.Length)
+            Expected(Index) = Request(Actions(Index), "FS1")
+            Workers(Index) = New Threading.Thread(Sub()
+                                                      For Count As Integer = 1 To 50
+                                                          If Request(Actions(Index), "FS1") <> Expected(Index) Then Threading.Interlocked.Increment(Wrong)
+                                                      Next
+                                                  End Sub)
+        Next
+        For Each Worker As Threading.Thread In Workers
+            Worker.Start()
+        Next
+        For Each Worker As Threading.Thread In Workers
+            Worker.Join()
+        Next
+        Assert.Equal(0, Wrong)
+    End Sub
+
+    <Fact>
     Public Sub BroadcastIsSentToTheServer()
         Assert.Contains("<textarea rows='6' name='Message'", Request("Broadcast_Display", "FS1"))
         Assert.Contains("Server: FS1", Request("Broadcast_Send", "FS1", Form("Message", "Going down at 18:00")))
