@@ -37,11 +37,9 @@ Public Class MMP
             Case "NLM_Detail"
                 Return Logic.L_NLM_Detail(MMP_Args2(0), MMP_Args2(1))
             Case "NLM_Load"
-                Logic.L_NLM_Load(MMP_Args2(0), MMP_Form("NLM"), MMP_Form("PARAM"))
-                Return Logic.L_NLM_Enumerate(MMP_Args2(0))
+                Return If(Logic.L_NLM_Load(MMP_Args2(0), MMP_Form("NLM"), MMP_Form("PARAM")), Logic.L_NLM_Enumerate(MMP_Args2(0)))
             Case "NLM_Unload"
-                Logic.L_NLM_Unload(MMP_Args2(0), MMP_Args2(1))
-                Return Logic.L_NLM_Enumerate(MMP_Args2(0))
+                Return If(Logic.L_NLM_Unload(MMP_Args2(0), MMP_Args2(1)), Logic.L_NLM_Enumerate(MMP_Args2(0)))
                 'Parameter
             Case "Parameter_Enumerate"
                 Return Logic.L_Parameter_Enumerate(MMP_Args2(0))

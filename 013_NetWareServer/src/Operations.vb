@@ -440,6 +440,7 @@ Module Operations
             src.FullName = "\\" & ServerName
             Dim moLoadedModule As Boolean
             moLoadedModule = src.LoadNLM(NLMName, NLMParams)
+            If Not moLoadedModule Then Err.Raise(5, , "The server could not load the module " & NLMName & ".")
 
         Catch
             Dim delErrNumber As Integer = Err.Number
@@ -476,6 +477,7 @@ Module Operations
             src.FullName = "\\" & ServerName
             Dim moLoadedModule As Boolean
             moLoadedModule = src.UnloadNLM(NLMName)
+            If Not moLoadedModule Then Err.Raise(5, , "The server could not unload the module " & NLMName & ".")
 
         Catch
             Dim delErrNumber As Integer = Err.Number

@@ -76,6 +76,9 @@ Public Class NetWareServerTests
         Assert.Contains("Action=NLM_Detail&Args=FS1|BACKUP.NLM'", Request("NLM_Load", "FS1", Load))
         Assert.Equal("/FULL", CType(ServerData.SelectSingleNode("//Module[@Name='BACKUP.NLM']"), XmlElement).GetAttribute("Parameters"))
         Assert.DoesNotContain("BACKUP.NLM", Request("NLM_Unload", "FS1|BACKUP.NLM"))
+        ' What the server refuses to load or unload shows the error page.
+        Assert.Contains("The server could not unload the module BACKUP.NLM.", Request("NLM_Unload", "FS1|BACKUP.NLM"))
+        Assert.Contains("The server could not load the module BAKUP.", Request("NLM_Load", "FS1", Form("NLM", "BAKUP")))
         Assert.Contains("The module NOSUCH.NLM is not loaded.", Request("NLM_Detail", "FS1|NOSUCH.NLM"))
     End Sub
 
