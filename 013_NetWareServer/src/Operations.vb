@@ -740,8 +740,8 @@ Module Operations
             i = 0
             Dim Name As Object
             Name = src.Call("SCREEN:First")
-            ' If no screen name matches, the loop ends with Name at 0, and that is the handle
-            ' SCREEN:Text receives.
+            ' If no screen name matches, the loop ends with Name at 0 and the screen is reported
+            ' as not found.
             Do While Name <> 0
                 NameSequence(i) = CLng(Name)
                 ScreenNames(i) = src.Call("SCREEN:Name", Name)
@@ -751,6 +751,7 @@ Module Operations
                 Name = src.Call("SCREEN:Next", Name)
                 i = i + 1
             Loop
+            If Name = 0 Then Err.Raise(5, , "The screen " & Screen & " was not found on " & ServerName & ".")
 
             ScreenText = src.Call("SCREEN:Text", Name)
 
