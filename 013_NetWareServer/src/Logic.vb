@@ -1,20 +1,20 @@
 Option Explicit On 
 Module Logic
 
-    Private i As Integer
-    Private retInt As Integer
-    Private retStr As String
-    Private retObj As Object
-    Private retAry As Array
-    Private retCol As Collection
-    Private retVal As Object
+    <ThreadStatic> Private i As Integer
+    <ThreadStatic> Private retInt As Integer
+    <ThreadStatic> Private retStr As String
+    <ThreadStatic> Private retObj As Object
+    <ThreadStatic> Private retAry As Array
+    <ThreadStatic> Private retCol As Collection
+    <ThreadStatic> Private retVal As Object
 
     '<local types>
-    Private retSS As ServerStats
-    Private retNLMD As NLMDetails
-    Private retNWP As NWParameter
-    Private retUC As NWUserConn
-    Private retVS As VolumeStats
+    <ThreadStatic> Private retSS As ServerStats
+    <ThreadStatic> Private retNLMD As NLMDetails
+    <ThreadStatic> Private retNWP As NWParameter
+    <ThreadStatic> Private retUC As NWUserConn
+    <ThreadStatic> Private retVS As VolumeStats
     '</local types>
 
 #Region "Utility routines"
@@ -532,6 +532,7 @@ Module Logic
             End Try
 
             ServerName = HtmlText(ServerName)
+            Parameter = HtmlText(Parameter)
             retStr += "<html><body topmargin='0' leftmargin='0' rightmargin='0' bottommargin='0' style='font-family: Arial'>" & _
                 "<table border='0' width='218' id='table1' height='140'>" & _
                 "<tr><td height='19' width='212' colspan='2'><p align='left'><font size='1'><a href='/IAM.aspx?MMP=IAM&Action=List'><img border='0' src='iAdminLogoSm.gif' width='116' height='17' align='right'></a></font></td></tr>" & _
@@ -549,11 +550,11 @@ Module Logic
                                         "|", _
                                         retNWP.ParameterName, _
                                         "|", _
-                                        retNWP.ParameterData, _
+                                        HtmlText(retNWP.ParameterData), _
                                         "|", _
                                         Parameter, _
                                         "'>", _
-                                        retNWP.ParameterData, _
+                                        HtmlText(retNWP.ParameterData), _
                                         "</a></font></td></tr>")
             Next
 

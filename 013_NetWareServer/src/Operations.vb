@@ -4,10 +4,10 @@ Imports System.Net
 
 Module Operations
     ''' <summary>
-    ''' Shared by every operation and overwritten on each call, so it holds only the most recent
-    ''' sign-on result.
+    ''' Shared by every operation of a thread and overwritten on each call, so it holds only that
+    ''' thread's most recent sign-on result.
     ''' </summary>
-    Private retObj As Object
+    <ThreadStatic> Private retObj As Object
     Public Const DEBUG As Integer = 0
     Public Const INFO As Integer = 1
     Public Const WARN As Integer = 2
@@ -440,6 +440,7 @@ Module Operations
             src.FullName = "\\" & ServerName
             Dim moLoadedModule As Boolean
             moLoadedModule = src.LoadNLM(NLMName, NLMParams)
+            If Not moLoadedModule Then Err.Raise(5, , "The server could not load the module " & NLMName & ".")
 
         Catch
             Dim delErrNumber As Integer = Err.Number
@@ -476,6 +477,7 @@ Module Operations
             src.FullName = "\\" & ServerName
             Dim moLoadedModule As Boolean
             moLoadedModule = src.UnloadNLM(NLMName)
+            If Not moLoadedModule Then Err.Raise(5, , "The server could not unload the module " & NLMName & ".")
 
         Catch
             Dim delErrNumber As Integer = Err.Number
@@ -738,8 +740,8 @@ Module Operations
             i = 0
             Dim Name As Object
             Name = src.Call("SCREEN:First")
-            ' If no screen name matches, the loop ends with Name at 0, and that is the handle
-            ' SCREEN:Text receives.
+            ' If no screen name matches, the loop ends with Name at 0 and the screen is reported
+            ' as not found.
             Do While Name <> 0
                 NameSequence(i) = CLng(Name)
                 ScreenNames(i) = src.Call("SCREEN:Name", Name)
@@ -749,6 +751,7 @@ Module Operations
                 Name = src.Call("SCREEN:Next", Name)
                 i = i + 1
             Loop
+            If Name = 0 Then Err.Raise(5, , "The screen " & Screen & " was not found on " & ServerName & ".")
 
             ScreenText = src.Call("SCREEN:Text", Name)
 

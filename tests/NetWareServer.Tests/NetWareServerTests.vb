@@ -76,6 +76,9 @@ Public Class NetWareServerTests
         Assert.Contains("Action=NLM_Detail&Args=FS1|BACKUP.NLM'", Request("NLM_Load", "FS1", Load))
         Assert.Equal("/FULL", CType(ServerData.SelectSingleNode("//Module[@Name='BACKUP.NLM']"), XmlElement).GetAttribute("Parameters"))
         Assert.DoesNotContain("BACKUP.NLM", Request("NLM_Unload", "FS1|BACKUP.NLM"))
+        ' What the server refuses to load or unload shows the error page.
+        Assert.Contains("The server could not unload the module BACKUP.NLM.", Request("NLM_Unload", "FS1|BACKUP.NLM"))
+        Assert.Contains("The server could not load the module BAKUP.", Request("NLM_Load", "FS1", Form("NLM", "BAKUP")))
         Assert.Contains("The module NOSUCH.NLM is not loaded.", Request("NLM_Detail", "FS1|NOSUCH.NLM"))
     End Sub
 
@@ -89,6 +92,9 @@ Public Class NetWareServerTests
         Try
             Assert.Contains("Action=Parameter_Detail&Args=FS1|Time'>Time</a>", Request("Parameter_Set", "FS1|Time Zone", Form("ParameterValue", "EST5EDT")))
             Assert.Contains("Args=FS1|Time Zone|EST5EDT|Time'>EST5EDT</a>", Request("Parameter_Detail", "FS1|Time"))
+            ' A value with markup characters is shown as text, in the link as in the page.
+            Request("Parameter_Set", "FS1|Time Zone", Form("ParameterValue", "GMT & 'local'"))
+            Assert.Contains("Args=FS1|Time Zone|GMT &amp; &#39;local&#39;|Time'>GMT &amp; &#39;local&#39;</a>", Request("Parameter_Detail", "FS1|Time"))
         Finally
             Request("Parameter_Set", "FS1|Time Zone", Form("ParameterValue", "MST7MDT"))
         End Try
@@ -124,6 +130,29 @@ Public Class NetWareServerTests
         Assert.Contains(">0A000002<", Page)
         Assert.Contains(">00A0C9445566<", Page)
         Assert.Contains(">09:05:17<", Page)
+    End Sub
+
+    <Fact>
+    Public Sub PagesRequestedAtOnceAreEachTheirOwn()
+        Dim Actions() As String = {"Statistics_Enumerate", "NLM_Enumerate", "Parameter_Enumerate", "User_CurrentConnections"}
+        Dim Expected(Actions.Length - 1) As String
+        Dim Wrong As Integer = 0
+        Dim Workers(Actions.Length - 1) As Threading.Thread
+        For Each Index As Integer In Enumerable.Range(0, Actions.Length)
+            Expected(Index) = Request(Actions(Index), "FS1")
+            Workers(Index) = New Threading.Thread(Sub()
+                                                      For Count As Integer = 1 To 50
+                                                          If Request(Actions(Index), "FS1") <> Expected(Index) Then Threading.Interlocked.Increment(Wrong)
+                                                      Next
+                                                  End Sub)
+        Next
+        For Each Worker As Threading.Thread In Workers
+            Worker.Start()
+        Next
+        For Each Worker As Threading.Thread In Workers
+            Worker.Join()
+        Next
+        Assert.Equal(0, Wrong)
     End Sub
 
     <Fact>
