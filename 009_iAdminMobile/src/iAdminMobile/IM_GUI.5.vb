@@ -247,7 +247,7 @@ Partial Public Class IM_GUI
 
     Dim MyNode As XmlNode
     Dim ParentNode As XmlNode
-    For Each MyNode In UserNode
+    For Each MyNode In UserNode.Cast(Of XmlNode)().ToList()
       If MyNode.ChildNodes.Item(3).InnerText = SelectedUserDevice Then
         ' RemoveAll empties the node. RemoveChild then detaches it from Users.
         MyNode.RemoveAll()
@@ -268,7 +268,7 @@ Partial Public Class IM_GUI
     Me.UD_TabControl.TabPages.Insert(0, Me.UD_Tab_Summary)
 
 
-    For Each TN In Me.UD_Tree.Nodes(0).Nodes
+    For Each TN In Me.UD_Tree.Nodes(0).Nodes.Cast(Of TreeNode)().ToList()
       If TN.Tag = SelectedUserDevice Then
         TN.Remove()
       End If
@@ -312,7 +312,7 @@ Partial Public Class IM_GUI
         Dim MyACE As XmlNode
         Dim ParentNode As XmlNode
 
-        For Each MyACE In ACE_Collection
+        For Each MyACE In ACE_Collection.Cast(Of XmlNode)().ToList()
           MyACE.RemoveAll()
           ParentNode = MyACE.ParentNode
           ParentNode.RemoveChild(MyACE)
@@ -442,7 +442,7 @@ Partial Public Class IM_GUI
     Dim UserNode As XmlNodeList
     UserNode = xmlNewDoc.SelectNodes("//Device")
 
-    For Each MyNode In UserNode
+    For Each MyNode In UserNode.Cast(Of XmlNode)().ToList()
       ' Item(1) is DeviceIP, per the DisplayName(0), DeviceIP(1), MMPs(2) order that Device_Add
       ' writes.
       If MyNode.ChildNodes.Item(1).InnerText = SelectedUserDevice Then
@@ -460,7 +460,7 @@ Partial Public Class IM_GUI
     ' display name.
     ACENode = xmlNewDoc.SelectNodes("//ACE")
 
-    For Each MyNode In ACENode
+    For Each MyNode In ACENode.Cast(Of XmlNode)().ToList()
 
       If MyNode.InnerText = Me.UD_DisplayName.Text Then
         MyNode.RemoveAll()
@@ -481,7 +481,7 @@ Partial Public Class IM_GUI
     Me.UD_TabControl.TabPages.Clear()
     Me.UD_TabControl.TabPages.Insert(0, Me.UD_Tab_Summary)
 
-    For Each TN In Me.UD_Tree.Nodes(1).Nodes
+    For Each TN In Me.UD_Tree.Nodes(1).Nodes.Cast(Of TreeNode)().ToList()
       If TN.Tag = SelectedUserDevice Then
         TN.Remove()
       End If
@@ -513,6 +513,10 @@ Partial Public Class IM_GUI
     For Each MyNode In UserNode
       If MyNode.ChildNodes.Item(1).InnerText = SelectedUserDevice Then
 
+        ' Users' ACEs hold the display name, so they take the new one.
+        For Each ACE As XmlNode In xmlNewDoc.SelectNodes("//ACE")
+          If ACE.InnerText = MyNode.ChildNodes.Item(0).InnerText Then ACE.InnerText = Me.UD_DisplayName.Text
+        Next
         MyNode.ChildNodes.Item(0).InnerText = Me.UD_DisplayName.Text
         MyNode.ChildNodes.Item(1).InnerText = Me.UD_IPAddress.Text
 
