@@ -126,5 +126,17 @@ namespace System.ServiceProcess
             while (Status != desiredStatus)
                 Thread.Sleep(250);
         }
+
+        public void WaitForStatus(ServiceControllerStatus desiredStatus, TimeSpan timeout)
+        {
+            for (DateTime end = DateTime.UtcNow + timeout; Status != desiredStatus; Thread.Sleep(250))
+                if (DateTime.UtcNow >= end)
+                    throw new System.ServiceProcess.TimeoutException("Time out has expired and the operation has not been completed.");
+        }
+    }
+
+    public class TimeoutException : SystemException
+    {
+        public TimeoutException(string message) : base(message) { }
     }
 }

@@ -366,10 +366,11 @@ Partial Public Class IM_GUI
 
             ' Update the account in which the service is running as
             Dim key As Microsoft.Win32.RegistryKey
-            ' The key is opened writable, which needs that access right. If the key is missing,
-            ' OpenSubKey returns Nothing and GetValue throws, so the Catch shows "Unknown".
-            key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("System\CurrentControlSet\Services\iAdminMobile", True)
+            ' If the key is missing, OpenSubKey returns Nothing and GetValue throws, so the Catch
+            ' shows "Unknown".
+            key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("System\CurrentControlSet\Services\iAdminMobile")
             SC_LoggedOnAs.Text = CType(key.GetValue("ObjectName"), String)
+            key.Close()
         Catch ex As Exception
             ' Set the default state to unknown
             StatusBar1.Text = "iAdmin Mobile: Unknown"
@@ -387,12 +388,12 @@ Partial Public Class IM_GUI
 
         ' Stop the service
         SC.Stop()
-        ' Both waits have no timeout and run on the UI thread. The form stays unresponsive until
-        ' the service reaches each state.
-        SC.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped)
+        ' Both waits run on the UI thread and give up after 30 seconds: a service that has not
+        ' stopped by then cannot be started, and one that has not started is reported.
+        SC.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
         On Error GoTo Failed
         SC.Start()
-        SC.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running)
+        SC.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
 
         MsgBox("The iAdmin Mobile service has been restarted successfully.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Success")
         Exit Sub
@@ -564,7 +565,7 @@ Failed:
         Dim node2 As System.Xml.XmlNode
         Dim nodes As System.Xml.XmlNodeList = xmlDoc.SelectNodes("//Module")
 
-        For Each node In nodes
+        For Each node In nodes.Cast(Of System.Xml.XmlNode)().ToList()
             ' Exact, case-sensitive match on the descriptor path stored in the item's Tag.
             If node.InnerText = sPath Then
                 node2 = node
@@ -579,7 +580,7 @@ Failed:
 
         ' Device assignments store the module's display name. Removing a module therefore also
         ' removes it from every device that had it assigned.
-        For Each node In nodes
+        For Each node In nodes.Cast(Of System.Xml.XmlNode)().ToList()
             If node.InnerText = sText Then
                 node2 = node
                 node = node.ParentNode
