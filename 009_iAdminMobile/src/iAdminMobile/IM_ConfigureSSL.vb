@@ -42,6 +42,7 @@ Public Class IM_ConfigureSSL
         p.Start()
         ' Wait for gencert to exit so the files under myca exist before they are copied.
         p.WaitForExit()
+        p.Dispose()
 
         System.IO.Directory.CreateDirectory(Application.StartupPath & "\SSL\ssl.crt")
         System.IO.Directory.CreateDirectory(Application.StartupPath & "\SSL\ssl.key")
@@ -63,16 +64,17 @@ Public Class IM_ConfigureSSL
         p.StartInfo.WindowStyle = ProcessWindowStyle.Normal
         p.Start()
         p.WaitForExit()
+        p.Dispose()
     End Sub
 
     Private Sub SSL_Step3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SSL_Step3.Click
         'Step THREE!
         Dim Svcc As ServiceProcess.ServiceController
-        ' If the service already exists it is only started and tested. The install path below does
-        ' not open the test browser.
+        ' If the service already exists it is started, unless it runs already, and tested. The
+        ' install path below does not open the test browser.
         For Each Svcc In ServiceProcess.ServiceController.GetServices
             If Svcc.ServiceName = "iAdminMobileSSL" Then
-                Svcc.Start()
+                If Svcc.Status = ServiceProcess.ServiceControllerStatus.Stopped Then Svcc.Start()
                 SSL_Test()
                 Exit Sub
             End If
@@ -84,6 +86,7 @@ Public Class IM_ConfigureSSL
         p.StartInfo.WindowStyle = ProcessWindowStyle.Normal
         p.Start()
         p.WaitForExit()
+        p.Dispose()
         Try
             ' SC is bound to the service name "iAdminMobileSSL" in the designer. Start errors are
             ' shown to the user.
@@ -98,6 +101,7 @@ Public Class IM_ConfigureSSL
         p.StartInfo.Arguments = "https://" & Environment.MachineName.ToString
         p.StartInfo.WindowStyle = ProcessWindowStyle.Maximized
         p.Start()
+        p.Dispose()
     End Sub
 
     Private Sub SSL_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SSL_Close.Click
