@@ -48,10 +48,9 @@ Public Class IM_GettingStartedWizard
                 iDoc.Load(lsMMPFiles(x))
                 loNode = iDoc.SelectSingleNode("//Type")
 
-                ' The Type match ignores case, and only "server" packs are listed. Every .xml file
-                ' in a pack folder must have a Type node, and listed ones also need a DisplayName
-                ' node.
-                Select Case LCase(loNode.InnerText)
+                ' The Type match ignores case, and only "server" packs are listed. A .xml file
+                ' without a Type node is skipped, and listed ones need a DisplayName node.
+                Select Case LCase(loNode?.InnerText)
                     'Purpose: Load the MMP into a ListView if it is the correct type.
                     Case Is = "server"
                         loNode = iDoc.SelectSingleNode("//DisplayName")
@@ -380,7 +379,7 @@ Public Class IM_GettingStartedWizard
             If item.ChildNodes(3).InnerText = UD_UserID.Text Then
                 'Purpose: Clear the current ServerConfig.xml user of any permission data before re-adding the ListBox
                 Dim NodeList As Xml.XmlNodeList = item.ChildNodes.Item(4).SelectNodes("ACE")
-                For Each Item_Temp As Xml.XmlNode In NodeList
+                For Each Item_Temp As Xml.XmlNode In NodeList.Cast(Of Xml.XmlNode)().ToList()
                     Item_Temp.RemoveAll()
                     Node_Temp_02 = Item_Temp.ParentNode()
                     Node_Temp_02.RemoveChild(Item_Temp)
@@ -493,7 +492,7 @@ Public Class IM_GettingStartedWizard
                             iDoc.Load(lsMMPFiles(x))
                             _iNode = iDoc.SelectSingleNode("//Type")
 
-                            Select Case LCase(_iNode.InnerText)
+                            Select Case LCase(_iNode?.InnerText)
                                 'Purpose: Load the MMP into a ListView if it is the correct type.
                                 Case Is = "server"
                                     _iNode = iDoc.SelectSingleNode("//DisplayName")

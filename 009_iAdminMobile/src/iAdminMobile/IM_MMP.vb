@@ -36,9 +36,9 @@ Public Class IM_MMP
                 doc.Load(ModuleList(i))
                 'Check Module
                 node = doc.SelectSingleNode("//Type")
-                ' Only manifests typed "server", in any case, are listed. A manifest without a
-                ' Type element throws here.
-                If LCase(node.InnerText) = "server" Then
+                ' Only manifests typed "server", in any case, are listed. An xml file without a
+                ' Type element, such as a pack's own settings, is skipped.
+                If LCase(node?.InnerText) = "server" Then
                     node = doc.SelectSingleNode("//DisplayName")
                     lvItem = MMPList.Items.Add(node.InnerText)
                     ' The manifest's full path is what gets written as the Module entry and
