@@ -98,6 +98,7 @@ Partial Public Class IM_NTUserPicker
 
     Private Sub DomUserList_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DomUserList.DoubleClick
         theCaller.Text = DomList.Text & "\" & DomUserList.SelectedItems(0).SubItems(1).Text
+        theCaller.Tag = "NTAD"
         Close()
 
     End Sub
