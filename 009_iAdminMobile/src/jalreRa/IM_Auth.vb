@@ -37,10 +37,10 @@ Public Class IM_Auth
         ElseIf NDS.Checked Then
             ' See if they have it installed 
             On Error Resume Next
-            Dim retCode As Long = NWCallsInit(0, 0)
-            ' Any error from the call, such as calwin32 failing to load, is reported as the client
-            ' not being installed.
-            If Err.Number Then
+            Dim retCode As Integer = NWCallsInit(0, 0)
+            ' Any error from the call, such as calwin32 failing to load, or a nonzero return code
+            ' is reported as the client not being installed.
+            If Err.Number Or retCode Then
                 MsgBox("Novell Client Not Installed.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly)
                 ' Leaving here skips Close below, so this dialog stays open for another choice.
                 Exit Sub
@@ -58,7 +58,7 @@ Public Class IM_Auth
     End Sub
 
 #Region "Novell"
-    Private Declare Function NWCallsInit Lib "calwin32" (ByVal reserved1 As Byte, ByVal reserved2 As Byte) As Long
+    Private Declare Function NWCallsInit Lib "calwin32" (ByVal reserved1 As Byte, ByVal reserved2 As Byte) As Integer
 #End Region
 End Class
 End Namespace
