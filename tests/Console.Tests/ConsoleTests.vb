@@ -10,6 +10,8 @@ Public Class ConsoleTests
         Dim Pack As String = Path.Combine(Folder, "MMP", "TestPack")
         Directory.CreateDirectory(Pack)
         File.WriteAllText(Path.Combine(Pack, "TestPack.xml"), "<MMP><Type>Server</Type><DisplayName>Test Pack</DisplayName><Name>Test</Name><Version>1.0</Version><Assembly>TestPack.dll</Assembly><Instance>TestPack.MMP</Instance></MMP>")
+        ' A pack's own settings file beside its descriptor, with no Type.
+        File.WriteAllText(Path.Combine(Pack, "Settings.xml"), "<Settings><Timeout>30</Timeout></Settings>")
         Return Folder & "\MMP\TestPack\TestPack.xml"
     End Function
 
@@ -88,13 +90,16 @@ Public Class ConsoleTests
                 Assert.Contains("Sorry, you do not have any available licenses left.", D.Messages.Last())
                 Assert.Equal(1, Config().SelectNodes("//Device").Count)
 
+                ' Renamed, the device keeps the user's permission: ACEs hold the display name.
                 D.SelectNode("FS1 server")
                 Fill(D.Gui, "UD_IPAddress", "10.0.0.5")
+                Fill(D.Gui, "UD_DisplayName", "FS1 main")
                 Click(D.Gui, "UD_DeviceSave")
-                Assert.Equal("FS1 server", Config().SelectSingleNode("//Device[DeviceIP='10.0.0.5']/DisplayName").InnerText)
+                Assert.Equal("FS1 main", Config().SelectSingleNode("//Device[DeviceIP='10.0.0.5']/DisplayName").InnerText)
+                Assert.Equal("FS1 main", Config().SelectSingleNode("//ACE").InnerText)
 
-                ' The user's permission goes with the device: ACEs hold the display name.
-                D.SelectNode("FS1 server")
+                ' The user's permission goes with the device.
+                D.SelectNode("FS1 main")
                 Click(D.Gui, "UD_DeviceDelete")
                 Assert.Null(Config().SelectSingleNode("//Device"))
                 Assert.Null(Config().SelectSingleNode("//ACE"))
@@ -142,6 +147,7 @@ Public Class ConsoleTests
                 D.Open()
                 Click(D.Gui, "MENU_MMP")
                 Click(D.Gui, "MMP_RegisterMMP")
+                Assert.DoesNotContain(D.Messages, Function(M) M.Contains("untrapped error"))
                 ' The descriptor's folder is cut at its last backslash, by the console and the web dispatch.
                 Assert.Equal(Registered.Replace("/", "\"), Config().SelectSingleNode("//Module").InnerText)
                 Dim List As ListView = Ctl(Of ListView)(D.Gui, "MMPList")
@@ -201,22 +207,48 @@ Public Class ConsoleTests
                                                          Assert.StartsWith("The iAdmin Mobile service could not be restarted", D.Messages.Last())
                                                      End Sub))
     End Sub
+
+    ' A service that does not stop: the restart gives up waiting for it and says so.
+    <Fact>
+    Public Sub RestartReportsAServiceThatDoesNotStop()
+        WriteConfig()
+        WithServices("iAdminMobile|trap '' TERM; echo $$ > iAdminMobile.lock; exec sleep 90",
+            Sub()
+                Call New System.ServiceProcess.ServiceController("iAdminMobile").Start()
+                Try
+                    Run(Sub(D)
+                            D.Open()
+                            Click(D.Gui, "MENU_ServerConfig")
+                            Click(D.Gui, "SC_RestartiAdmin")
+                            Assert.StartsWith("The iAdmin Mobile service could not be restarted", D.Messages.Last())
+                        End Sub)
+                Finally
+                    Process.Start("kill", "-9 " & File.ReadAllText(Path.Combine(Folder, "iAdminMobile.lock"))).WaitForExit()
+                End Try
+            End Sub)
+    End Sub
+
+    ' Step three again while the proxy service runs: the test page opens.
+    <Fact>
+    Public Sub SslStepThreeOpensTheTestPageWhenTheProxyRuns()
+        WriteConfig()
+        WithServices("iAdminMobileSSL|echo $$ > iAdminMobileSSL.lock; exec sleep 60",
+            Sub()
+                Dim Proxy As New System.ServiceProcess.ServiceController("iAdminMobileSSL")
+                Proxy.Start()
+                Try
+                    Assert.Equal({"https://" & Environment.MachineName}, SslSteps("iexplore.exe", "SSL_Step3"))
+                Finally
+                    Proxy.Stop()
+                End Try
+            End Sub)
+    End Sub
     <Fact>
     Public Sub SslStepOneMakesTheServerCertificateAndStepTwoShowsTheProxySettings()
         WriteConfig()
         Dim SSL As String = Path.Combine(Folder, "SSL")
         If Directory.Exists(Path.Combine(SSL, "ssl.crt")) Then Directory.Delete(Path.Combine(SSL, "ssl.crt"), True)
-        Dim Shown As List(Of String) = Started("notepad.exe", Sub() Run(Sub(D)
-                                                                          D.Answers("IM_ConfigureSSL") = Sub(F)
-                                                                                                             Click(F, "SSL_Step1")
-                                                                                                             Click(F, "SSL_Step2")
-                                                                                                             Click(F, "SSL_Close")
-                                                                                                         End Sub
-                                                                          D.Open()
-                                                                          Click(D.Gui, "MENU_ServerConfig")
-                                                                          Click(D.Gui, "SC_ConfigureSSL")
-                                                                      End Sub))
-        Assert.Equal({Folder & "\SSL\sproxy.conf"}, Shown)
+        Assert.Equal({Folder & "\SSL\sproxy.conf"}, SslSteps("notepad.exe", "SSL_Step1", "SSL_Step2"))
         Dim Server As New Security.Cryptography.X509Certificates.X509Certificate2(Path.Combine(SSL, "ssl.crt", "server.crt"))
         Dim Authority As New Security.Cryptography.X509Certificates.X509Certificate2(Path.Combine(SSL, "ssl.crt", "ca.crt"))
         Assert.Equal(Authority.Subject, Server.Issuer)
@@ -254,8 +286,10 @@ Public Class ConsoleTests
             Service.WaitForStatus(System.ServiceProcess.ServiceControllerStatus.Stopped)
         End Try
     End Sub
-    <Fact>
-    Public Sub NtUserPickerListsTheDomainsAndWritesTheChosenUser()
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub NtUserPickerListsTheDomainsAndWritesTheChosenUser(ByDoubleClick As Boolean)
         WriteConfig()
         Dim Domains As List(Of String) = Nothing
         Run(Sub(D)
@@ -269,12 +303,17 @@ Public Class ConsoleTests
                                                    List.SelectedItem = "WORKGROUP"
                                                    Dim Users As ListView = Ctl(Of ListView)(F, "DomUserList")
                                                    Users.Items.Cast(Of ListViewItem)().First(Function(U) U.SubItems(1).Text = "backup").Selected = True
-                                                   Click(F, "OK")
+                                                   If ByDoubleClick Then
+                                                       GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Users, {EventArgs.Empty})
+                                                   Else
+                                                       Click(F, "OK")
+                                                   End If
                                                End Sub
                 D.Open()
                 Click(D.Gui, "UD_CreateNewUser")
                 Click(D.Gui, "UD_UserPicker")
                 Assert.Equal("WORKGROUP\backup", Ctl(Of TextBox)(D.Gui, "UD_UserID").Text)
+                Assert.Equal("NTAD", Ctl(Of TextBox)(D.Gui, "UD_UserID").Tag)
             End Sub)
         Assert.Contains("WORKGROUP", Domains)
         Assert.Contains("EXAMPLE", Domains)
@@ -355,6 +394,22 @@ Public Class ConsoleTests
         Next
         Assert.Equal("FS1 server", Config.SelectSingleNode("//User[UserID='DOM\ann']/ACL/ACE").InnerText)
     End Sub
+
+    ' Opens the SSL set-up from the server configuration, clicks these steps and closes it; returns
+    ' the arguments Program was started with.
+    Private Shared Function SslSteps(Program As String, ParamArray Steps() As String) As List(Of String)
+        Return Started(Program, Sub() Run(Sub(D)
+                                              D.Answers("IM_ConfigureSSL") = Sub(F)
+                                                                                 For Each S As String In Steps
+                                                                                     Click(F, S)
+                                                                                 Next
+                                                                                 Click(F, "SSL_Close")
+                                                                             End Sub
+                                              D.Open()
+                                              Click(D.Gui, "MENU_ServerConfig")
+                                              Click(D.Gui, "SC_ConfigureSSL")
+                                          End Sub))
+    End Function
 
     ' The service's log entries of a completed start.
     Private Shared Function Starts() As Integer
