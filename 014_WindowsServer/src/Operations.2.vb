@@ -71,12 +71,14 @@ ErrorHandler:
         Dim oWMICollection As Object
         Dim oWMIItem As Object
 
+        On Error GoTo ErrorHandler
         ' connect
         oWMIService = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
         ' query data
         oWMICollection = oWMIService.ExecQuery("Select * from Win32_Service")
 
 
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 Case 13 ' type mismatch

@@ -21,10 +21,12 @@ Partial Module Operations
         Dim objItem As Object
         Dim objRoutes As Object
         Dim objWMIService As Object
+        On Error GoTo ErrorHandler
         objWMIService = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
         objRoutes = objWMIService.ExecQuery("Select * from Win32_IP4RouteTable")
         ' A nonzero Err becomes a WinError return. Error 13, a type mismatch, is cleared, and the
         ' route walk runs anyway.
+ErrorHandler:
         If Not Err.Number = 0 Then
             Select Case Err.Number
                 Case 13

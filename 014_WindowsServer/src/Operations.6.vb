@@ -486,8 +486,10 @@ Partial Module Operations
         Dim Result As WinError
 
         'Retrieve a list of jobs
+        On Error GoTo ErrorHandler
         objWMI = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
         objColl = objWMI.ExecQuery("Select * from Win32_ScheduledJob")
+ErrorHandler:
         If Err.Number <> 0 Then
             Select Case Err.Number
                 Case 13

@@ -17,6 +17,7 @@ Partial Module Operations
 
         'connect through winmgmts to the specified computer name
         'requires WMI extension for the selected computer
+        On Error GoTo ErrorHandler
         ws = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         'uses a SQL type query to return all objects that fall into this
@@ -26,6 +27,7 @@ Partial Module Operations
 
         ' Err.Number is only read after the query. Type mismatch (13) is cleared and treated as no
         ' error, so an empty collection is returned.
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 Case 13

@@ -10,9 +10,11 @@ Partial Module Operations
     Friend Function ServerConfig_ServerStartupDelay(ByVal ServerName As String, Optional ByVal NewValue As Integer = -1) As Object ' -1 = Read Option
         Dim TryConfig, WMI As Object
 
+        On Error GoTo ErrorHandler
         TryConfig = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         WMI = TryConfig.ExecQuery("SELECT * FROM Win32_ComputerSystem")
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 ' Error 13 is a type mismatch; it is cleared and treated as no error, so the loop
@@ -52,9 +54,11 @@ Partial Module Operations
         Dim ServerStartupCommands As New Collection
         Dim objCount As Integer = 0
         Dim ssc As ServerStartupCommand
+        On Error GoTo ErrorHandler
         col = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         WMI = col.ExecQuery("Select * from Win32_StartupCommand")
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 Case 13 'It seems that the object type isn't applicable
@@ -87,9 +91,23 @@ Partial Module Operations
         Dim TryConfig, WMI As Object
         Dim ServerStartupOptions As ServerStartupOption
 
+        On Error GoTo ErrorHandler
         TryConfig = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         WMI = TryConfig.ExecQuery("Select * from Win32_ComputerSystem")
+ErrorHandler:
+        If Err.Number Then
+            Select Case Err.Number
+                Case 13 'It seems that the object type isn't applicable
+                    Err.Clear()
+                Case Else
+                    Dim sError As New WinError
+                    sError.Description = Err.Description
+                    sError.Number = Err.Number
+                    sError.Source = Err.Source
+                    Return sError
+            End Select
+        End If
         On Error Resume Next
         For Each obj In WMI
             ServerStartupOptions = New ServerStartupOption
@@ -108,9 +126,11 @@ Partial Module Operations
         Dim Boot As BootConfiguration
         Dim objCount As Integer = 0
         ' This moniker sets no impersonationLevel, unlike the other queries in this module.
+        On Error GoTo ErrorHandler
         col = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
 
         WMI = col.ExecQuery("Select * from Win32_BootConfiguration")
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 Case 13 'It seems that the object type isn't applicable
@@ -143,9 +163,11 @@ Partial Module Operations
         Dim TryConfig, WMI As Object
         Dim RecOptions As RecoveryOptions
 
+        On Error GoTo ErrorHandler
         TryConfig = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         WMI = TryConfig.ExecQuery("Select * from Win32_OSRecoveryConfiguration")
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 Case 13 'It seems that the object type isn't applicable
@@ -179,9 +201,11 @@ Partial Module Operations
         Dim Hotfixes As New Collection
         Dim Hotfix As InstalledHotfix
         Dim objCount As Integer = 0
+        On Error GoTo ErrorHandler
         col = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         WMI = col.ExecQuery("Select * from Win32_QuickFixEngineering")
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 Case 13 'It seems that the object type isn't applicable
@@ -212,10 +236,12 @@ Partial Module Operations
         Dim InsSoftware As New Collection
         Dim Software As InstalledSoftware
         Dim objCount As Integer = 0
+        On Error GoTo ErrorHandler
         col = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         ' Win32_Product lists only packages installed through Windows Installer.
         WMI = col.ExecQuery("Select * from Win32_Product")
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 Case 13 'It seems that the object type isn't applicable
