@@ -227,9 +227,9 @@ Partial Module Operations
                     ' Any name starting with a dot is skipped, which covers "." and "..".
                     If ((Left(TemporaryFolder, 1) <> ".")) And _
                     ((Left(TemporaryFolder, 2) <> "..")) Then
-                        ' The attributes must equal vbDirectory exactly. A folder that is also
-                        ' hidden, read-only, system or archived is left out.
-                        If (GetAttr(DirPath & TemporaryFolder) = vbDirectory) Then
+                        ' A folder is listed whatever other attributes (hidden, read-only, system,
+                        ' archive) it has.
+                        If (GetAttr(DirPath & TemporaryFolder) And vbDirectory) = vbDirectory Then
                             ' Keys come from counter, which counts every entry, files included, so
                             ' keys have gaps. Example: keys "2" and "5".
                             DirectoryColl.Add(TemporaryFolder, CStr(counter))
@@ -536,14 +536,14 @@ Partial Module Operations
 
 
             ' Perms holds two-letter codes found anywhere in the string, for example "FCRD". Each
-            ' code adds its bit at most once, so the sum equals a bitwise Or. MD grants only
-            ' delete (0x10000), and LF grants only bit 4.
+            ' code adds its rights at most once; MD (modify, 0x1301BF) and LF (list folder
+            ' contents, 0x1200A9) are Or-ed in, as they share rights with each other.
             If InStr(Perms, "FC") Then
                 oAce.AccessMask = oAce.AccessMask + 268435456
             End If
 
             If InStr(Perms, "MD") Then
-                oAce.AccessMask = oAce.AccessMask + 65536
+                oAce.AccessMask = oAce.AccessMask Or 1245631
             End If
 
             If InStr(Perms, "RD") Then
@@ -555,7 +555,7 @@ Partial Module Operations
             End If
 
             If InStr(Perms, "LF") Then
-                oAce.AccessMask = oAce.AccessMask + 4
+                oAce.AccessMask = oAce.AccessMask Or 1179817
             End If
 
             If InStr(Perms, "RE") Then

@@ -21,17 +21,18 @@ Partial Module Operations
     ''' </summary>
     Public Function WMIDateStringToDate(ByVal utcDate) As Object
         ' Mid and Left return an empty piece when the input is too short. A string shorter
-        ' than 14 characters therefore leaves blank parts, and CDate raises an exception
-        ' instead of returning a partial date. The result is boxed as Object, so callers must
-        ' cast it back to Date.
-        Return CDate( _
+        ' than 14 characters therefore leaves blank parts, and ParseExact raises an exception
+        ' instead of returning a partial date. The pieces are read in the invariant culture,
+        ' whatever the date order of the current culture. The result is boxed as Object, so
+        ' callers must cast it back to Date.
+        Return Date.ParseExact( _
         Mid(utcDate, 5, 2) & "/" & _
         Mid(utcDate, 7, 2) & "/" & _
         Left(utcDate, 4) & _
         " " & _
         Mid(utcDate, 9, 2) & ":" & _
         Mid(utcDate, 11, 2) & ":" & _
-        Mid(utcDate, 13, 2))
+        Mid(utcDate, 13, 2), "MM/dd/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
     End Function
 End Module
 ''' <summary>

@@ -110,6 +110,20 @@ Public Class WindowsServerTests
     End Sub
 
     <Fact>
+    Public Sub ALeaseDateReadsTheSameUnderADayFirstCulture()
+        Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            ' The second adapter's lease runs from 2 to 10 January 2024, shown day first.
+            Dim Config As String = Request("Network_IPConfiguration", Server)
+            Assert.Contains("02/01/2024 08:00:00", Config)
+            Assert.Contains("10/01/2024 08:00:00", Config)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub HardwareIsListedAndAVolumeRenamed()
         Dim Volumes As String = Request("Hardware_Volume_Enumerate", Server)
         Assert.Contains("SYSTEM", Volumes)
@@ -208,9 +222,14 @@ Public Class WindowsServerTests
         Assert.Contains("Archive", Listing)
         Request("NTFS_ACE_Add", Server, Posted("Path", "D:\Data\Reports", "UserName", "WINSRV1\backup", "Perms", "RDRE"))
         Request("NTFS_ACE_Add", Server, Posted("Path", "D:\Data\Reports", "UserName", "WINSRV1\Guest", "Perms", "FC"))
+        Request("NTFS_ACE_Add", Server, Posted("Path", "D:\Data\Reports", "UserName", "WINSRV1\Administrator", "Perms", "MD"))
+        Request("NTFS_ACE_Add", Server, Posted("Path", "D:\Data\Reports", "UserName", "BUILTIN\Users", "Perms", "LF"))
         Dim Aces As String = Request("NTFS_Enumerate", Server & "|D:\Data\Reports")
         Assert.Equal({"True", "True", "False"}, {"Read", "ReadExecute", "FullControl"}.Select(Function(Name) Granted(Aces, "WINSRV1\backup", Name)))
         Assert.Equal("True", Granted(Aces, "WINSRV1\Guest", "FullControl"))
+        ' Modify and List Folder Contents grant what Windows' standard permissions of those names grant.
+        Assert.Equal({"True", "True", "False"}, {"Modify", "Write", "FullControl"}.Select(Function(Name) Granted(Aces, "WINSRV1\Administrator", Name)))
+        Assert.Equal("True", Granted(Aces, "BUILTIN\Users", "ListFolder"))
         Request("NTFS_ACE_Remove", Server & "|D:\Data\Reports|winsrv1\BACKUP")
         Assert.DoesNotContain("WINSRV1\backup", Request("NTFS_Enumerate", Server & "|D:\Data\Reports"))
     End Sub
