@@ -298,6 +298,7 @@ ErrorHandler:
         Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
+        Dim Result As Object
 
         ' connect
         oWMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
@@ -311,8 +312,11 @@ ErrorHandler:
             ' LocalSystem has no password to set, so those services are left alone.
             If oWMIItem.StartName <> "LocalSystem" Then
                 ' The eighth argument of Win32_Service.Change is StartPassword; the omitted
-                ' arguments leave the other settings as they are.
-                oWMIItem.Change(, , , , , , , Password)
+                ' arguments leave the other settings as they are. An error it raises goes to the
+                ' handler, and a nonzero return code is a failure; both come back as a WinError.
+                On Error GoTo ErrorHandler
+                Result = oWMIItem.Change(, , , , , , , Password)
+                If Result <> 0 Then Return WMIMethodError("Win32_Service.Change", Result)
             End If
         Next
 

@@ -18,6 +18,7 @@ Partial Module Operations
             If ReturnCode = 0 Then
                 Exit Function
             End If
+            Return WMIMethodError("Win32_Process.Create", ReturnCode)
         Catch ex As Exception
             '==Pick up any errors.
             Select Case Err.Number
@@ -31,8 +32,6 @@ Partial Module Operations
                     [Error].Description = Err.Description
                     [Error].Number = Err.Number
                     [Error].Source = Err.Source
-                    ' Callers get a WinError only when an exception is raised; every other path
-                    ' returns Nothing.
                     Process_Create = [Error]
                     Exit Function
             End Select
@@ -278,13 +277,13 @@ Network_IPConfigurationError:
             ' Every matching adapter is switched; Index is unique per adapter, so at most one is.
             If Index = DeviceID Then
                 Results = Result.EnableDHCP
-                If Results = 0 Then
+                ' 0 is success and 1 success with a reboot required; any other code is a failure.
+                If Results <= 1 Then
                 Else
+                    Return WMIMethodError("Win32_NetworkAdapterConfiguration.EnableDHCP", Results)
                 End If
             End If
         Next
-        ' The EnableDHCP return code is not passed back; Nothing is returned whether it succeeded
-        ' or not.
         Exit Function
 Network_EnableDHCPError:
 
@@ -315,18 +314,19 @@ Network_EnableDHCPError:
             ' Only DHCP-enabled adapters are searched, so an adapter with a static address is
             ' never renewed and no error is raised.
             Query = [object].ExecQuery("Select * from Win32_NetworkAdapterConfiguration where DHCPEnabled = True")
-            ' Exceptions during renewal are swallowed, so the caller sees Nothing even if the
-            ' lease call fails.
+            ' A failed renewal, raised or returned, comes back as a WinError.
             Try
                 For Each Result In Query
                     If Result.Index = DeviceID Then
                         Results = Result.RenewDHCPLease
-                        If Results = 0 Then
+                        If Results <= 1 Then
                         Else
+                            Return WMIMethodError("Win32_NetworkAdapterConfiguration.RenewDHCPLease", Results)
                         End If
                     End If
                 Next
             Catch exLoop As Exception
+                Throw
             End Try
         Catch ex As Exception
             '==Pick up any errors.
@@ -359,18 +359,20 @@ Network_EnableDHCPError:
             Try
                 For Each Result In Query
                     If Result.Index = DeviceID Then
-                        ' The WMI return codes of both calls are not passed back; the caller
-                        ' learns of a failure only through an exception.
+                        ' A failure of either call, raised or returned, comes back as a WinError.
                         Results = Result.EnableStatic(New String() {IPAddress}, New String() {SubnetMask})
                         ' SetGateways runs whatever EnableStatic returned; GatewayMetric defaults
                         ' to 1 when omitted.
                         Results1 = Result.SetGateways(New String() {Gateway}, New Integer() {GatewayMetric})
-                        If Results = 0 Then
+                        If Results <= 1 Then
                         Else
+                            Return WMIMethodError("Win32_NetworkAdapterConfiguration.EnableStatic", Results)
                         End If
+                        If Results1 > 1 Then Return WMIMethodError("Win32_NetworkAdapterConfiguration.SetGateways", Results1)
                     End If
                 Next
             Catch exLoop As Exception
+                Throw
             End Try
         Catch ex As Exception
             '==Pick up any errors.

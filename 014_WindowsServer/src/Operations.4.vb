@@ -207,8 +207,7 @@ ErrorHandler:
         End Try
     End Function
     ''' <summary>
-    ''' Returns Nothing after a write, after no match and after an absorbed write error, so only a
-    ''' WinError signals failure.
+    ''' Returns Nothing after a write and after no match; a failed write comes back as a WinError.
     ''' </summary>
     Friend Function Hardware_Volume_ChangeName(ByVal ServerName As String, ByVal DeviceID As String, ByVal VolumeName As String)
         Try
@@ -228,6 +227,7 @@ ErrorHandler:
                     objItem.Put_()
                 Next
             Catch
+                Throw
             End Try
         Catch
             Select Case Err.Number

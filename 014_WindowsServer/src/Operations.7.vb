@@ -16,7 +16,7 @@ Partial Module Operations
     ''' <param name="DaysOfWeek">The days of the week to run</param>
     ''' <param name="HH">Time in hh form to execute on</param>
     ''' <param name="MM">Time in mm form to execute on</param>
-    ''' <returns>WinError</returns>
+    ''' <returns>The new job's ID, or a WinError</returns>
     ''' <remarks></remarks>
     Friend Function Task_Create(ByVal ServerName As String, ByVal Command As String, ByVal DaysOfWeek As Integer, ByVal HH As String, ByVal MM As String)
 
@@ -92,11 +92,12 @@ Partial Module Operations
             ' minutes. Example: HH "15", MM "30" is mapped to "13" and gives
             ' "********133000.000000-420".
             objScheduledJob = objNewJob.Create(Command, "********" & HH & MM & "00.000000-420", True, DaysOfWeek, Missing.Value, True, JobID)
+            If objScheduledJob <> 0 Then Return WMIMethodError("Win32_ScheduledJob.Create", objScheduledJob)
+            Return JobID
 
         Catch ex As Exception
-            ' Error 13 (type mismatch) is cleared, and the function then returns Nothing, exactly
-            ' as on success. Any other error comes back as a WinError, so callers test the result
-            ' for Nothing.
+            ' Error 13 (type mismatch) is cleared, and the function then returns Nothing. Any
+            ' other error comes back as a WinError in place of the job's ID.
             Select Case Err.Number
                 Case 13
                     Err.Clear()

@@ -92,6 +92,7 @@ ErrorHandler:
             Else
                 Result = WMIShare.Create(SharePath, ShareName, 0, MaxConnections, ShareDescription)
             End If
+            If Result <> 0 Then Return WMIMethodError("Win32_Share.Create", Result)
 
         Catch
             ' Type mismatch (13) is cleared and not reported, so the caller gets Nothing. Any
@@ -213,6 +214,7 @@ ErrorHandler:
             'enumerate through wmicompress (should only match 1)
             For Each Compress In WMICompress
                 Result = Compress.Compress
+                If Result <> 0 Then Return WMIMethodError("Win32_Directory.Compress", Result)
             Next
 
         Catch
@@ -244,6 +246,7 @@ ErrorHandler:
             ' Same matching rule as Compress_Compress, but calls Uncompress.
             For Each Compress In WMICompress
                 Result = Compress.Uncompress
+                If Result <> 0 Then Return WMIMethodError("Win32_Directory.Uncompress", Result)
             Next
 
         Catch
@@ -428,6 +431,15 @@ ErrorHandler:
 
         Return error_Dim
 
+    End Function
+
+    ' The failure of a WMI method that reports it by a nonzero return code.
+    Friend Function WMIMethodError(ByVal Method As String, ByVal ReturnCode As Integer) As WinError
+        Dim ReturnError As New WinError
+        ReturnError.Description = Method & " failed."
+        ReturnError.Number = ReturnCode
+        ReturnError.Source = Method
+        Return ReturnError
     End Function
 
 End Module

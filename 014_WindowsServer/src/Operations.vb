@@ -31,14 +31,15 @@ ErrorHandler:
                     Return sError
             End Select
         End If
-        ' From here on, a failing property read or Put_ does not stop the loop, and the function's
-        ' result keeps whatever was assigned before the failure.
+        ' From here on, a failing property read does not stop the loop; a failing write or Put_
+        ' goes back to the handler above and comes back as a WinError.
         On Error Resume Next
         For Each obj In WMI
             If NewValue <= -1 Then 'Read
                 ServerConfig_ServerStartupDelay = obj.SystemStartupDelay
                 Exit Function
             ElseIf NewValue >= 0 Then 'Set
+                On Error GoTo ErrorHandler
                 obj.SystemStartupDelay = NewValue
                 ' Put_ writes the changed instance back to the remote server; setting the property
                 ' alone changes only the local copy.

@@ -157,7 +157,11 @@ namespace WindowsHost
                     // Create(CommandLine, CurrentDirectory, ProcessStartupInformation, ProcessId)
                     string command = Convert.ToString(Arg(args, 0)).Trim();
                     string exe = command.StartsWith("\"") ? command.Substring(1).Split('"')[0] : command.Split(' ')[0];
-                    exe = exe.Substring(exe.LastIndexOf('\\') + 1);
+                    // A program named by its path must be in one of the server's folders (9: path not found).
+                    int cut = exe.LastIndexOf('\\');
+                    if (cut > 0 && !services.Instances("Win32_Directory").Any(i => Store.Same((string)i.Read("Name"), exe.Substring(0, cut))))
+                        return 9;
+                    exe = exe.Substring(cut + 1);
                     int id = services.NextNumber(name, "ProcessId") + 3;
                     created = new XElement("Win32_Process", new XAttribute("Name", exe), new XAttribute("Caption", exe),
                         new XAttribute("Description", exe), new XAttribute("CommandLine", command), new XAttribute("Handle", id),

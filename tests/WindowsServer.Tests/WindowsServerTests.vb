@@ -124,6 +124,16 @@ Public Class WindowsServerTests
     End Sub
 
     <Fact>
+    Public Sub CreatesThatTheServerRefusesGiveTheErrorPage()
+        ' A program in no folder of the server, a share name in use, an hour of one digit.
+        Assert.Contains("Win32_Process.Create failed.", Request("Process_Create", Server & "|C:\Tools\report.exe"))
+        Assert.Contains("Win32_Share.Create failed.", Request("Share_Create", Server,
+            Posted("SharePath", "D:\Data\Reports", "ShareName", "Data", "MaxConnections", "", "ShareDescription", "Reports")))
+        Assert.Contains("Win32_ScheduledJob.Create failed.", Request("Task_Create", Server,
+            Posted("Command", "cleanup.cmd", "DaysOfWeek", "1", "HH", "7", "MM", "15")))
+    End Sub
+
+    <Fact>
     Public Sub HardwareIsListedAndAVolumeRenamed()
         Dim Volumes As String = Request("Hardware_Volume_Enumerate", Server)
         Assert.Contains("SYSTEM", Volumes)
@@ -192,8 +202,10 @@ Public Class WindowsServerTests
 
     <Fact>
     Public Sub TasksAreCreatedListedAndDeleted()
-        Request("Task_Create", Server, Posted("Command", "cleanup.cmd", "DaysOfWeek", "1", "HH", "02", "MM", "15"))
+        Dim Page As String = Request("Task_Create", Server, Posted("Command", "cleanup.cmd", "DaysOfWeek", "1", "HH", "02", "MM", "15"))
         Dim Created As XElement = Stored("Win32_ScheduledJob").Last()
+        ' The page gives the new job's ID, which the delete takes.
+        Assert.Contains(">" & Attribute(Created, "JobID") & "<", Page)
         Assert.Equal("cleanup.cmd", Attribute(Created, "Command"))
         Assert.Equal("********001500.000000-420", Attribute(Created, "StartTime"))
         Assert.Contains("cleanup.cmd", Request("Task_Enumerate", Server))
