@@ -95,6 +95,8 @@ Partial Module Operations
         ' ReadToEnd blocks until the helper closes its output, so a command that never ends hangs
         ' this call.
         results = Shell.StandardOutput.ReadToEnd
+        Shell.WaitForExit()
+        Shell.Close()
         Command_Operate = Trim(results)
     End Function
 #End Region

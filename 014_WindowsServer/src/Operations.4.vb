@@ -101,6 +101,7 @@ ErrorHandler:
                     Count = Count + 1
                 Next
             Catch
+                Throw
             End Try
             Return RouteTable
         Catch
@@ -191,6 +192,7 @@ ErrorHandler:
                     End If
                 Next
             Catch
+                Throw
             End Try
             Return Volumes
         Catch

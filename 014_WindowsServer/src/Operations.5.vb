@@ -10,8 +10,7 @@ Partial Module Operations
             Dim PageFiles As New Collection
             Dim ManagementObject = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
             Dim PageFileUsages = ManagementObject.ExecQuery("Select * from Win32_PageFileUsage")
-            ' Any failure while walking the results ends the loop silently, so the caller may get
-            ' a partial or empty collection rather than an error.
+            ' A failure while walking the results comes back as a WinError.
             Try
                 For Each PageFileUsage In PageFileUsages
                     Dim PageFileInfo As New PageFileInfo
@@ -30,6 +29,7 @@ Partial Module Operations
                     Counter = Counter + 1
                 Next
             Catch
+                Throw
             End Try
             Return PageFiles
         Catch

@@ -79,6 +79,7 @@ ErrorHandler:
             ssc.SSC_Description = obj.Description
             ssc.SSC_Location = obj.Location
             ssc.SSC_Name = obj.Name
+            ssc.SSC_SettingID = obj.SettingID
             ssc.SSC_User = obj.User
             ' Collection keys are strings, so the counter becomes "0", "1", and so on, which keeps
             ' every key unique. Collection indexes start at 1, so the third command has key "2"
@@ -339,6 +340,7 @@ ErrorHandler:
                     OSver.OS_ServicePackMinorVersion = objOSVer.ServicePackMinorVersion
                 Next
             Catch
+                Throw
             End Try
             ' Returns Nothing when the query yields no instance.
             ServerConfig_OSVersion = OSver
