@@ -21,10 +21,12 @@ Partial Module Operations
         Dim objItem As Object
         Dim objRoutes As Object
         Dim objWMIService As Object
+        On Error GoTo ErrorHandler
         objWMIService = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
         objRoutes = objWMIService.ExecQuery("Select * from Win32_IP4RouteTable")
         ' A nonzero Err becomes a WinError return. Error 13, a type mismatch, is cleared, and the
         ' route walk runs anyway.
+ErrorHandler:
         If Not Err.Number = 0 Then
             Select Case Err.Number
                 Case 13
@@ -99,6 +101,7 @@ Partial Module Operations
                     Count = Count + 1
                 Next
             Catch
+                Throw
             End Try
             Return RouteTable
         Catch
@@ -189,6 +192,7 @@ Partial Module Operations
                     End If
                 Next
             Catch
+                Throw
             End Try
             Return Volumes
         Catch
@@ -205,8 +209,7 @@ Partial Module Operations
         End Try
     End Function
     ''' <summary>
-    ''' Returns Nothing after a write, after no match and after an absorbed write error, so only a
-    ''' WinError signals failure.
+    ''' Returns Nothing after a write and after no match; a failed write comes back as a WinError.
     ''' </summary>
     Friend Function Hardware_Volume_ChangeName(ByVal ServerName As String, ByVal DeviceID As String, ByVal VolumeName As String)
         Try
@@ -226,6 +229,7 @@ Partial Module Operations
                     objItem.Put_()
                 Next
             Catch
+                Throw
             End Try
         Catch
             Select Case Err.Number

@@ -16,7 +16,7 @@ Partial Module Operations
     ''' <param name="DaysOfWeek">The days of the week to run</param>
     ''' <param name="HH">Time in hh form to execute on</param>
     ''' <param name="MM">Time in mm form to execute on</param>
-    ''' <returns>WinError</returns>
+    ''' <returns>The new job's ID, or a WinError</returns>
     ''' <remarks></remarks>
     Friend Function Task_Create(ByVal ServerName As String, ByVal Command As String, ByVal DaysOfWeek As Integer, ByVal HH As String, ByVal MM As String)
 
@@ -92,11 +92,12 @@ Partial Module Operations
             ' minutes. Example: HH "15", MM "30" is mapped to "13" and gives
             ' "********133000.000000-420".
             objScheduledJob = objNewJob.Create(Command, "********" & HH & MM & "00.000000-420", True, DaysOfWeek, Missing.Value, True, JobID)
+            If objScheduledJob <> 0 Then Return WMIMethodError("Win32_ScheduledJob.Create", objScheduledJob)
+            Return JobID
 
         Catch ex As Exception
-            ' Error 13 (type mismatch) is cleared, and the function then returns Nothing, exactly
-            ' as on success. Any other error comes back as a WinError, so callers test the result
-            ' for Nothing.
+            ' Error 13 (type mismatch) is cleared, and the function then returns Nothing. Any
+            ' other error comes back as a WinError in place of the job's ID.
             Select Case Err.Number
                 Case 13
                     Err.Clear()
@@ -227,9 +228,9 @@ Partial Module Operations
                     ' Any name starting with a dot is skipped, which covers "." and "..".
                     If ((Left(TemporaryFolder, 1) <> ".")) And _
                     ((Left(TemporaryFolder, 2) <> "..")) Then
-                        ' The attributes must equal vbDirectory exactly. A folder that is also
-                        ' hidden, read-only, system or archived is left out.
-                        If (GetAttr(DirPath & TemporaryFolder) = vbDirectory) Then
+                        ' A folder is listed whatever other attributes (hidden, read-only, system,
+                        ' archive) it has.
+                        If (GetAttr(DirPath & TemporaryFolder) And vbDirectory) = vbDirectory Then
                             ' Keys come from counter, which counts every entry, files included, so
                             ' keys have gaps. Example: keys "2" and "5".
                             DirectoryColl.Add(TemporaryFolder, CStr(counter))
@@ -536,14 +537,14 @@ Partial Module Operations
 
 
             ' Perms holds two-letter codes found anywhere in the string, for example "FCRD". Each
-            ' code adds its bit at most once, so the sum equals a bitwise Or. MD grants only
-            ' delete (0x10000), and LF grants only bit 4.
+            ' code adds its rights at most once; MD (modify, 0x1301BF) and LF (list folder
+            ' contents, 0x1200A9) are Or-ed in, as they share rights with each other.
             If InStr(Perms, "FC") Then
                 oAce.AccessMask = oAce.AccessMask + 268435456
             End If
 
             If InStr(Perms, "MD") Then
-                oAce.AccessMask = oAce.AccessMask + 65536
+                oAce.AccessMask = oAce.AccessMask Or 1245631
             End If
 
             If InStr(Perms, "RD") Then
@@ -555,7 +556,7 @@ Partial Module Operations
             End If
 
             If InStr(Perms, "LF") Then
-                oAce.AccessMask = oAce.AccessMask + 4
+                oAce.AccessMask = oAce.AccessMask Or 1179817
             End If
 
             If InStr(Perms, "RE") Then

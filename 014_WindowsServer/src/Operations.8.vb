@@ -17,6 +17,7 @@ Partial Module Operations
 
         'connect through winmgmts to the specified computer name
         'requires WMI extension for the selected computer
+        On Error GoTo ErrorHandler
         ws = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         'uses a SQL type query to return all objects that fall into this
@@ -26,6 +27,7 @@ Partial Module Operations
 
         ' Err.Number is only read after the query. Type mismatch (13) is cleared and treated as no
         ' error, so an empty collection is returned.
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 Case 13
@@ -90,6 +92,7 @@ Partial Module Operations
             Else
                 Result = WMIShare.Create(SharePath, ShareName, 0, MaxConnections, ShareDescription)
             End If
+            If Result <> 0 Then Return WMIMethodError("Win32_Share.Create", Result)
 
         Catch
             ' Type mismatch (13) is cleared and not reported, so the caller gets Nothing. Any
@@ -211,6 +214,7 @@ Partial Module Operations
             'enumerate through wmicompress (should only match 1)
             For Each Compress In WMICompress
                 Result = Compress.Compress
+                If Result <> 0 Then Return WMIMethodError("Win32_Directory.Compress", Result)
             Next
 
         Catch
@@ -242,6 +246,7 @@ Partial Module Operations
             ' Same matching rule as Compress_Compress, but calls Uncompress.
             For Each Compress In WMICompress
                 Result = Compress.Uncompress
+                If Result <> 0 Then Return WMIMethodError("Win32_Directory.Uncompress", Result)
             Next
 
         Catch
@@ -426,6 +431,15 @@ Partial Module Operations
 
         Return error_Dim
 
+    End Function
+
+    ' The failure of a WMI method that reports it by a nonzero return code.
+    Friend Function WMIMethodError(ByVal Method As String, ByVal ReturnCode As Integer) As WinError
+        Dim ReturnError As New WinError
+        ReturnError.Description = Method & " failed."
+        ReturnError.Number = ReturnCode
+        ReturnError.Source = Method
+        Return ReturnError
     End Function
 
 End Module

@@ -10,9 +10,11 @@ Partial Module Operations
     Friend Function ServerConfig_ServerStartupDelay(ByVal ServerName As String, Optional ByVal NewValue As Integer = -1) As Object ' -1 = Read Option
         Dim TryConfig, WMI As Object
 
+        On Error GoTo ErrorHandler
         TryConfig = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         WMI = TryConfig.ExecQuery("SELECT * FROM Win32_ComputerSystem")
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 ' Error 13 is a type mismatch; it is cleared and treated as no error, so the loop
@@ -29,14 +31,15 @@ Partial Module Operations
                     Return sError
             End Select
         End If
-        ' From here on, a failing property read or Put_ does not stop the loop, and the function's
-        ' result keeps whatever was assigned before the failure.
+        ' From here on, a failing property read does not stop the loop; a failing write or Put_
+        ' goes back to the handler above and comes back as a WinError.
         On Error Resume Next
         For Each obj In WMI
             If NewValue <= -1 Then 'Read
                 ServerConfig_ServerStartupDelay = obj.SystemStartupDelay
                 Exit Function
             ElseIf NewValue >= 0 Then 'Set
+                On Error GoTo ErrorHandler
                 obj.SystemStartupDelay = NewValue
                 ' Put_ writes the changed instance back to the remote server; setting the property
                 ' alone changes only the local copy.
@@ -52,9 +55,11 @@ Partial Module Operations
         Dim ServerStartupCommands As New Collection
         Dim objCount As Integer = 0
         Dim ssc As ServerStartupCommand
+        On Error GoTo ErrorHandler
         col = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         WMI = col.ExecQuery("Select * from Win32_StartupCommand")
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 Case 13 'It seems that the object type isn't applicable
@@ -74,6 +79,7 @@ Partial Module Operations
             ssc.SSC_Description = obj.Description
             ssc.SSC_Location = obj.Location
             ssc.SSC_Name = obj.Name
+            ssc.SSC_SettingID = obj.SettingID
             ssc.SSC_User = obj.User
             ' Collection keys are strings, so the counter becomes "0", "1", and so on, which keeps
             ' every key unique. Collection indexes start at 1, so the third command has key "2"
@@ -87,9 +93,23 @@ Partial Module Operations
         Dim TryConfig, WMI As Object
         Dim ServerStartupOptions As ServerStartupOption
 
+        On Error GoTo ErrorHandler
         TryConfig = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         WMI = TryConfig.ExecQuery("Select * from Win32_ComputerSystem")
+ErrorHandler:
+        If Err.Number Then
+            Select Case Err.Number
+                Case 13 'It seems that the object type isn't applicable
+                    Err.Clear()
+                Case Else
+                    Dim sError As New WinError
+                    sError.Description = Err.Description
+                    sError.Number = Err.Number
+                    sError.Source = Err.Source
+                    Return sError
+            End Select
+        End If
         On Error Resume Next
         For Each obj In WMI
             ServerStartupOptions = New ServerStartupOption
@@ -108,9 +128,11 @@ Partial Module Operations
         Dim Boot As BootConfiguration
         Dim objCount As Integer = 0
         ' This moniker sets no impersonationLevel, unlike the other queries in this module.
+        On Error GoTo ErrorHandler
         col = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
 
         WMI = col.ExecQuery("Select * from Win32_BootConfiguration")
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 Case 13 'It seems that the object type isn't applicable
@@ -143,9 +165,11 @@ Partial Module Operations
         Dim TryConfig, WMI As Object
         Dim RecOptions As RecoveryOptions
 
+        On Error GoTo ErrorHandler
         TryConfig = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         WMI = TryConfig.ExecQuery("Select * from Win32_OSRecoveryConfiguration")
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 Case 13 'It seems that the object type isn't applicable
@@ -179,9 +203,11 @@ Partial Module Operations
         Dim Hotfixes As New Collection
         Dim Hotfix As InstalledHotfix
         Dim objCount As Integer = 0
+        On Error GoTo ErrorHandler
         col = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         WMI = col.ExecQuery("Select * from Win32_QuickFixEngineering")
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 Case 13 'It seems that the object type isn't applicable
@@ -212,10 +238,12 @@ Partial Module Operations
         Dim InsSoftware As New Collection
         Dim Software As InstalledSoftware
         Dim objCount As Integer = 0
+        On Error GoTo ErrorHandler
         col = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         ' Win32_Product lists only packages installed through Windows Installer.
         WMI = col.ExecQuery("Select * from Win32_Product")
+ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
                 Case 13 'It seems that the object type isn't applicable
@@ -312,6 +340,7 @@ Partial Module Operations
                     OSver.OS_ServicePackMinorVersion = objOSVer.ServicePackMinorVersion
                 Next
             Catch
+                Throw
             End Try
             ' Returns Nothing when the query yields no instance.
             ServerConfig_OSVersion = OSver
