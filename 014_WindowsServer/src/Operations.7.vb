@@ -612,7 +612,7 @@ Partial Module Operations
             objSD = objADsSecurityUtility.GetSecurityDescriptor("FILE://" & Path)
 
             ACL = objSD.DiscretionaryAcl
-            For Each AcessControlEntry In ACL
+            For Each AcessControlEntry In ACL.Cast(Of ActiveDs.AccessControlEntry)().ToList()
 
                 'UserName = Truestee
                 If UCase(AcessControlEntry.Trustee) = UCase(UserName) Then

@@ -35,8 +35,7 @@ namespace ActiveDs
         public void AddAce(object ace) { Entries.Add((AccessControlEntry)ace); }
         public void RemoveAce(object ace) { Entries.Remove((AccessControlEntry)ace); }
 
-        // Enumerates a copy, so that an entry may be removed while the list is walked.
-        public IEnumerator GetEnumerator() { return Entries.ToList().GetEnumerator(); }
+        public IEnumerator GetEnumerator() { return Entries.GetEnumerator(); }
     }
 
     public interface SecurityDescriptor

@@ -242,7 +242,7 @@ Public Class WindowsServerTests
         ' Modify and List Folder Contents grant what Windows' standard permissions of those names grant.
         Assert.Equal({"True", "True", "False"}, {"Modify", "Write", "FullControl"}.Select(Function(Name) Granted(Aces, "WINSRV1\Administrator", Name)))
         Assert.Equal("True", Granted(Aces, "BUILTIN\Users", "ListFolder"))
-        Request("NTFS_ACE_Remove", Server & "|D:\Data\Reports|winsrv1\BACKUP")
+        Assert.Contains("Done.", Request("NTFS_ACE_Remove", Server & "|D:\Data\Reports|winsrv1\BACKUP"))
         Assert.DoesNotContain("WINSRV1\backup", Request("NTFS_Enumerate", Server & "|D:\Data\Reports"))
     End Sub
 
