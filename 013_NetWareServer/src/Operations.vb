@@ -16,20 +16,20 @@ Module Operations
     ''' If calwin32 cannot be found or loaded, calling this raises an error. That is what
     ''' Server_CheckClientInstall detects.
     ''' </summary>
-    Private Declare Function NWCallsInit Lib "calwin32" (ByVal reserved1 As Byte, ByVal reserved2 As Byte) As Long
+    Private Declare Function NWCallsInit Lib "calwin32" (ByVal reserved1 As Byte, ByVal reserved2 As Byte) As Integer
 
     ''' <summary>
-    ''' Returns True only when the init call raised no error. The value it returns is not examined.
+    ''' Returns True only when the init call raised no error and returned 0, its success code.
     ''' </summary>
     Friend Function Server_CheckClientInstall() As Boolean
 
         'Quick check to be sure they have the client installed
         On Error Resume Next
-        Dim Calls As Long
+        Dim Calls As Integer
         Calls = NWCallsInit(0, 0)
 
         'If the client is not installed the follwoing line will fail.
-        If Err.Number <> 0 Then
+        If Err.Number <> 0 Or Calls <> 0 Then
             Server_CheckClientInstall = False
             Exit Function
         End If
