@@ -66,6 +66,7 @@ Public Class ConsoleTests
 
                 D.SelectNode("Bob Roy")
                 Click(D.Gui, "UD_UserDelete")
+                Assert.Contains("The user Bob Roy was deleted successfully.", D.Messages)
                 Assert.Null(Config().SelectSingleNode("//User"))
                 Assert.Empty(D.Nodes(0))
             End Sub)

@@ -259,7 +259,7 @@ Partial Public Class IM_GUI
     xmlNewDoc.Save(Application.StartupPath & "\ServerConfig.xml")
 
     'Inform End User
-    MsgBox("The device " & Me.UD_FirstName.Text & " " & Me.UD_LastName.Text & _
+    MsgBox("The user " & Me.UD_FirstName.Text & " " & Me.UD_LastName.Text & _
     " was deleted successfully.", MsgBoxStyle.ApplicationModal Or MsgBoxStyle.Information, "Success")
 
 
