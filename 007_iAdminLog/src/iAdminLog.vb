@@ -113,7 +113,6 @@ Public Class iAdminLog
 		LogFile = New FileStream(Application.StartupPath & "\Logs\" & Format(Now, "yyyy-MM-dd") & ".xml", System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
 		LogStream = New StreamWriter(LogFile)
 		' The file is created anew, so a day file that no longer loads is replaced.
-		LogStream.BaseStream.Seek(0, SeekOrigin.End)
 		LogStream.WriteLine("<?xml version=""1.0"" encoding=""utf-8"" ?>")
 		LogStream.WriteLine("<Log></Log>")
 		LogStream.Flush()

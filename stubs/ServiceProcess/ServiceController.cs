@@ -123,14 +123,13 @@ namespace System.ServiceProcess
 
         public void WaitForStatus(ServiceControllerStatus desiredStatus)
         {
-            while (Status != desiredStatus)
-                Thread.Sleep(250);
+            WaitForStatus(desiredStatus, TimeSpan.MaxValue);
         }
 
         public void WaitForStatus(ServiceControllerStatus desiredStatus, TimeSpan timeout)
         {
-            for (DateTime end = DateTime.UtcNow + timeout; Status != desiredStatus; Thread.Sleep(250))
-                if (DateTime.UtcNow >= end)
+            for (Stopwatch waited = Stopwatch.StartNew(); Status != desiredStatus; Thread.Sleep(250))
+                if (waited.Elapsed >= timeout)
                     throw new System.ServiceProcess.TimeoutException("Time out has expired and the operation has not been completed.");
         }
     }
