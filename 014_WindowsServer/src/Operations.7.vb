@@ -481,16 +481,17 @@ Partial Module Operations
 
 
             If IsACEinDACL = False Then
-                ' The key is the DACL position of the trustee's first ACE.
+                ' The key is the DACL position of the trustee's latest ACE.
                 objNTFSACECollection.Add(objResultNTFSACE, CStr(index))
             Else
                 For Each Entry As NTFSACE In objNTFSACECollection
 
                     If Trim(Entry.NA_Trustee) = Trim(objEntry.Trustee) Then
-                        ' The merged entry is removed and added again under its old key. Add puts
-                        ' it at the end, so the collection order changes.
+                        ' The merged entry is removed by its position and added again under this
+                        ' ACE's DACL position, a key no other entry holds. Add puts it at the end,
+                        ' so the collection order changes.
                         objNTFSACECollection.Remove((ExistingIndex))
-                        objNTFSACECollection.Add(objResultNTFSACE, CStr(ExistingIndex))
+                        objNTFSACECollection.Add(objResultNTFSACE, CStr(index))
                         Exit For
                     End If
                     ExistingIndex = ExistingIndex + 1

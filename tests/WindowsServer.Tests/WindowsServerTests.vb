@@ -248,7 +248,9 @@ Public Class WindowsServerTests
 
     <Fact>
     Public Sub EveryTrusteeOfADaclIsListedOnceWhenItsEntriesAreMerged()
-        ' The DACL holds Administrators, backup, backup, Administrators, Users.
+        ' The DACL holds Administrators, backup, backup, Administrators, Users, and then backup, Users.
+        Request("NTFS_ACE_Add", Server, Posted("Path", "D:\Data", "UserName", "WINSRV1\backup", "Perms", "RD"))
+        Request("NTFS_ACE_Add", Server, Posted("Path", "D:\Data", "UserName", "BUILTIN\Users", "Perms", "RD"))
         Dim Aces As String = Request("NTFS_Enumerate", Server & "|D:\Data")
         For Each Trustee As String In {"BUILTIN\Administrators", "WINSRV1\backup", "BUILTIN\Users"}
             Assert.Equal(1, (Aces.Length - Aces.Replace(Trustee, "").Length) \ Trustee.Length)
