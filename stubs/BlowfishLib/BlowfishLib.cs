@@ -1,4 +1,4 @@
-// Stand-in for BlowfishLib, the Blowfish library that 002 CryptoLib's StringCrypto uses (not to be had
+// Stand-in for BlowfishLib, the Blowfish library that CryptoLib's StringCrypto uses (not to be had
 // here). It holds only what StringCrypto calls; the cipher is BouncyCastle's Blowfish engine with
 // PKCS#7 padding, in ECB mode over 8-byte blocks.
 using System;

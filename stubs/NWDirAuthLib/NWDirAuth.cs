@@ -1,7 +1,7 @@
 // Stand-in for Novell's NWDirAuth client control (library NWDirAuthLib), which is not to be had
 // here. Login checks an NDS name "NDS:\\SERVER\ctx\...\user" and its password against the tree's
 // users in the NetWare stand-in's data file (see stubs/NetWare/NetWareData.cs) and throws when the
-// server, the user or the password is wrong, as its callers (003 MMP.cs, 013 Operations.vb) expect.
+// server, the user or the password is wrong, as its callers (iAdminMMP's MMP.cs, NetWareServer's Operations.vb) expect.
 namespace NWDirAuthLib
 {
     using System;

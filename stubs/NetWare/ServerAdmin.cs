@@ -1,7 +1,7 @@
-// Stand-in for a NetWare server behind Novell's NWSrvAdm control (interop 010), which cannot be
+// Stand-in for a NetWare server behind Novell's NWSrvAdm control (interop NWSrvAdmLib), which cannot be
 // had here (no COM, no NetWare server). On non-Windows builds it is compiled into NWSrvAdmLib and
 // named by the CoClass of NWSrvAdmLib.NWSrvAdm, so VB's "New NWSrvAdmLib.NWSrvAdm" creates it.
-// It serves the calls of 013's Operations from the data file (NetWareData.cs) and saves changes.
+// It serves the calls of NetWareServer's Operations from the data file (NetWareData.cs) and saves changes.
 namespace NetWare
 {
     using System;

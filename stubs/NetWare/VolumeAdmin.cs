@@ -1,4 +1,4 @@
-// Stand-in for a NetWare server's volumes behind Novell's NWVolAdm control (interop 005), which
+// Stand-in for a NetWare server's volumes behind Novell's NWVolAdm control (interop NWVolAdmLib), which
 // cannot be had here. On non-Windows builds it is compiled into NWVolAdmLib and named by the
 // CoClass of NWVolAdmLib.NWVolAdm, so VB's "New NWVolAdmLib.NWVolAdm" creates it. Volumes come from
 // the data file (NetWareData.cs); mounting and dismounting are saved there.

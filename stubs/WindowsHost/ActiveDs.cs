@@ -1,4 +1,4 @@
-// Stand-in (stubs/WindowsHost): the ActiveDs and ADSSECURITYLib COM types that 014's NTFS
+// Stand-in (stubs/WindowsHost): the ActiveDs and ADSSECURITYLib COM types that WindowsServer's NTFS
 // operations use. ADsSecurity reads and writes the DACL of a path ("FILE://C:\Data") from the
 // <Acl Path=".."> elements of the WindowsHost data file, one <Ace Trustee=".." AccessMask=".."/> each.
 using System;

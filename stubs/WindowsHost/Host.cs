@@ -1,5 +1,5 @@
 // Stand-in (stubs/WindowsHost): a Windows server as VB's GetObject reaches it, WMI ("winmgmts:")
-// and ADSI ("WinNT:"), for the callers in 014, 008 and 009. All state is in one XML data file,
+// and ADSI ("WinNT:"), for the callers in WindowsServer, welbeNor and the console. All state is in one XML data file,
 // read at each GetObject and saved by each call that changes it; the environment variable
 // WINDOWSHOST_DATA names the file, else the WindowsHost.xml nearest above this library is used
 // (the install folder's, for every program and module there).

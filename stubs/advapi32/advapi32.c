@@ -1,5 +1,5 @@
 /* Stand-in for Windows sign-in: advapi32 LogonUserA, DuplicateToken, RevertToSelf and kernel32
- * CloseHandle, as 003 iAdminMMP calls them for a DOMAIN\user login. Mono maps both DLLs to this
+ * CloseHandle, as iAdminMMP calls them for a DOMAIN\user login. Mono maps both DLLs to this
  * library (iAdminMMP.dll.config). The accounts are the lines "DOMAIN\user password" of
  * advapi32.accounts beside this library; domain and user match ignoring case, the password exactly.
  * A token is a user id, as Mono's WindowsIdentity takes it: the process's own. */

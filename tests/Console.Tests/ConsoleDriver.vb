@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports System.Threading
 
-' Drives the console (009) as a person would, on one UI thread under Xvfb: it opens IM_GUI, answers
+' Drives the console as a person would, on one UI thread under Xvfb: it opens IM_GUI, answers
 ' each modal window (message boxes are recorded and closed, dialogs handed to the test's answer),
 ' and reaches the forms' own controls and handlers, which the console keeps Friend or Private.
 Friend Class ConsoleDriver

@@ -1,4 +1,4 @@
-' StringCrypto (002) over the Blowfish library, as the licence check and the NetWare module use it.
+' StringCrypto over the Blowfish library, as the licence check and the NetWare module use it.
 Imports CryptoLib
 
 Public Class StringCryptoTests

@@ -1,4 +1,4 @@
-' The daily log (007) and the module folder lookup (012), run in the test's copy of the install folder.
+' The daily log and the module folder lookup, run in the test's copy of the install folder.
 Public Class LibraryTests
     Private ReadOnly ConfigFile As String = Path.Combine(Application.StartupPath, "ServerConfig.xml")
 

@@ -1,4 +1,4 @@
-// Novell's controls as 013 and 003 use them (interop 010, NWDirAuthLib), served here by
+// Novell's controls as NetWareServer and iAdminMMP use them (interop NWSrvAdmLib, NWDirAuthLib), served here by
 // the NetWare stand-in from the test's copy of its data file.
 using System;
 using System.Collections.Generic;

@@ -1,4 +1,4 @@
-' The troubleshooter's form (008) under the display, driven through its own button handlers.
+' The troubleshooter's form under the display, driven through its own button handlers.
 Imports System.Reflection
 
 Public Class TroubleshooterTests
