@@ -63,7 +63,7 @@ namespace NWSrvAdmLib {
                 // FindConnectionPoint raises a COMException if the control exposes no connection
                 // point for this IID.
                 m_ConnectionPointContainer.FindConnectionPoint(ref g, out pCP);
-                m_ConnectionPoint = ((System.Runtime.InteropServices.UCOMIConnectionPoint)(pCP));
+                m_ConnectionPoint = pCP;
                 // Holds one helper per attached sink, so the cookies stay reachable until each
                 // sink is disconnected.
                 m_aEventSinkHelpers = new System.Collections.ArrayList();

@@ -40,7 +40,7 @@ namespace NWVolAdmLib
 			// ID.
 			m_ConnectionPointContainer.FindConnectionPoint(
 				ref tmp_uuid, out tmp_connectionPoint);
-			m_ConnectionPoint = (UCOMIConnectionPoint)tmp_connectionPoint;
+			m_ConnectionPoint = tmp_connectionPoint;
 			// The list of sink helpers starts empty each time Init runs.
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
