@@ -43,7 +43,7 @@ namespace NWSrvAdmLib {
                 System.Runtime.InteropServices.UCOMIConnectionPoint pCP;
                 // The bytes must equal the IID of the event interface this provider serves.
                 // Changing any byte makes FindConnectionPoint look up a different interface.
-                System.Guid g = new System.Guid(new byte[] {
+                System.Guid iid = new System.Guid(new byte[] {
                             243,
                             122,
                             116,
@@ -62,7 +62,7 @@ namespace NWSrvAdmLib {
                             226});
                 // FindConnectionPoint raises a COMException if the control exposes no connection
                 // point for this IID.
-                m_ConnectionPointContainer.FindConnectionPoint(ref g, out pCP);
+                m_ConnectionPointContainer.FindConnectionPoint(ref iid, out pCP);
                 m_ConnectionPoint = pCP;
                 // Holds one helper per attached sink, so the cookies stay reachable until each
                 // sink is disconnected.

@@ -48,9 +48,9 @@ namespace NWVolAdmLib
 		/// The object must implement UCOMIConnectionPointContainer, otherwise the cast throws
 		/// InvalidCastException.
 		/// </summary>
-		public _DNWVolAdmEvents_EventProvider(object obj)
+		public _DNWVolAdmEvents_EventProvider(object pUnk)
 		{
-			m_ConnectionPointContainer = (UCOMIConnectionPointContainer)obj;
+			m_ConnectionPointContainer = (UCOMIConnectionPointContainer)pUnk;
 		}
 		public void Dispose()
 		{
