@@ -40,7 +40,7 @@ namespace NWVolAdmLib
 			// ID.
 			m_ConnectionPointContainer.FindConnectionPoint(
 				ref tmp_uuid, out tmp_connectionPoint);
-			m_ConnectionPoint = (UCOMIConnectionPoint)tmp_connectionPoint;
+			m_ConnectionPoint = tmp_connectionPoint;
 			// The list of sink helpers starts empty each time Init runs.
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
@@ -48,9 +48,9 @@ namespace NWVolAdmLib
 		/// The object must implement UCOMIConnectionPointContainer, otherwise the cast throws
 		/// InvalidCastException.
 		/// </summary>
-		public _DNWVolAdmEvents_EventProvider(object obj)
+		public _DNWVolAdmEvents_EventProvider(object pUnk)
 		{
-			m_ConnectionPointContainer = (UCOMIConnectionPointContainer)obj;
+			m_ConnectionPointContainer = (UCOMIConnectionPointContainer)pUnk;
 		}
 		public void Dispose()
 		{
