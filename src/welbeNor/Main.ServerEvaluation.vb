@@ -108,11 +108,11 @@ Partial Public Class Main
 
 		' The root connection is used only to list namespaces. The root\cimv2 connection below
 		' serves the settings, provider, computer and adapter queries.
-		Dim objNamespace2 As Object = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & servName.Text & "\root")
+		Dim objRootNamespace As Object = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & servName.Text & "\root")
 
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-		Dim objNamespace3 As Object = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & servName.Text & "\root\cimv2")
+		Dim objCimv2Namespace As Object = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & servName.Text & "\root\cimv2")
 
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -120,7 +120,7 @@ Partial Public Class Main
 		servResult.Text = servResult.Text & "----- Enumerate WMI Settings -----" & vbCrLf
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-		Dim objWMIInstances As Object = objNamespace3.ExecQuery("Select * from Win32_WMISetting")
+		Dim objWMIInstances As Object = objCimv2Namespace.ExecQuery("Select * from Win32_WMISetting")
 
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -219,7 +219,7 @@ Partial Public Class Main
 		servResult.Text = servResult.Text & "----- Enumerate WMI Providers -----" & vbCrLf
 		' Only providers registered in root\cimv2 are listed, because this uses the cimv2
 		' connection.
-		Dim objProviders As Object = objNamespace3.InstancesOf("__Win32Provider")
+		Dim objProviders As Object = objCimv2Namespace.InstancesOf("__Win32Provider")
 
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -237,7 +237,7 @@ Partial Public Class Main
 
 		' The __NAMESPACE instances in root are root's direct children, given by short name.
 		' Deeper namespaces are neither listed nor visited.
-		Dim objNamespaces As Object = objNamespace2.ExecQuery("Select * from __NAMESPACE")
+		Dim objNamespaces As Object = objRootNamespace.ExecQuery("Select * from __NAMESPACE")
 
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -285,7 +285,7 @@ Partial Public Class Main
 
 		' The same layout as the settings section follows: one label line per property, each with
 		' its own check.
-		Dim objComputerInstances As Object = objNamespace3.ExecQuery("Select * from Win32_ComputerSystem")
+		Dim objComputerInstances As Object = objCimv2Namespace.ExecQuery("Select * from Win32_ComputerSystem")
 
 		'Loop through computers
 		For Each objComputer In objComputerInstances
@@ -403,7 +403,7 @@ Partial Public Class Main
 		servResult.Text = servResult.Text & "----- Enumerate Network Properties -----" & vbCrLf
 
 		'Network adapters
-		Dim objNetworkAdapterConfigs As Object = objNamespace3.ExecQuery("Select * from Win32_NetworkAdapterConfiguration")
+		Dim objNetworkAdapterConfigs As Object = objCimv2Namespace.ExecQuery("Select * from Win32_NetworkAdapterConfiguration")
 
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
@@ -575,18 +575,18 @@ Partial Public Class Main
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
 		'Write results to the log
-		Dim file2 As StreamWriter = New StreamWriter(Application.StartupPath() & "\" & servName.Text & ".log")
+		Dim reportFile As StreamWriter = New StreamWriter(Application.StartupPath() & "\" & servName.Text & ".log")
 
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
 		' The writer above names the file after servName, so the report and class-mode logs never
 		' share a file. A later report for the same computer replaces this one. As in class mode,
 		' error lines appended after this write show only in the box.
-		file2.Write(servResult.Text)
+		reportFile.Write(servResult.Text)
 
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf : Err.Clear
 
-		file2.Close()
+		reportFile.Close()
 
 		If Err.Number <> 0 Then servResult.Text = servResult.Text & "ERROR - Number: " & Err.Number & " Source: " & Err.Source & " Line: " & Err.Erl & " Description:" & Err.Description & vbCrLf & vbCrLf : Err.Clear
 
