@@ -52,7 +52,6 @@ Module Logic
             ResetVariables()
             Server_Logon()
         Catch
-            Dim ErrNum As Integer = Err.Number
             Dim NWE As New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -100,7 +99,6 @@ Module Logic
     Friend Function L_Statistics_Enumerate(ByVal ServerName As String)
 
         Dim NWE As NWError
-        Dim ErrNum As Integer
 
         Try
             ResetVariables()
@@ -144,8 +142,6 @@ Module Logic
                     "</table></html>"
 
         Catch
-            ErrNum = Err.Number
-
             NWE = New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -163,7 +159,6 @@ Module Logic
     Friend Function L_Disk_VolumeEnum(ByVal ServerName As String)
 
         Dim NWE As NWError
-        Dim ErrNum As Integer
 
         Try
             ResetVariables()
@@ -183,8 +178,6 @@ Module Logic
 
 
         Catch
-            ErrNum = Err.Number
-
             NWE = New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -199,7 +192,6 @@ Module Logic
     Friend Function L_Disk_VolumeStats(ByVal ServerName As String, ByVal VolumeName As String)
 
         Dim NWE As NWError
-        Dim ErrNum As Integer
 
         Try
 
@@ -244,8 +236,6 @@ Module Logic
             Return retStr
 
         Catch
-            ErrNum = Err.Number
-
             NWE = New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -269,7 +259,6 @@ Module Logic
             End Try
 
         Catch
-            Dim ErrNum As Integer = Err.Number
             Dim NWE As New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -293,7 +282,6 @@ Module Logic
             End Try
 
         Catch
-            Dim ErrNum As Integer = Err.Number
             Dim NWE As New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -310,7 +298,6 @@ Module Logic
     Friend Function L_NLM_Enumerate(ByVal ServerName As String)
 
         Dim NWE As NWError
-        Dim ErrNum As Integer
 
         Try
             ResetVariables()
@@ -348,8 +335,6 @@ Module Logic
                 "</table></form></html>"
 
         Catch
-            ErrNum = Err.Number
-
             NWE = New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -364,7 +349,6 @@ Module Logic
     Friend Function L_NLM_Detail(ByVal ServerName As String, ByVal NLMName As String)
 
         Dim NWE As NWError
-        Dim ErrNum As Integer
 
         Try
             ResetVariables()
@@ -396,8 +380,6 @@ Module Logic
                "</table></html>"
 
         Catch
-            ErrNum = Err.Number
-
             NWE = New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -421,7 +403,6 @@ Module Logic
             Catch
             End Try
         Catch
-            Dim ErrNum As Integer = Err.Number
             Dim NWE As New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -445,7 +426,6 @@ Module Logic
             End Try
 
         Catch
-            Dim ErrNum As Integer = Err.Number
             Dim NWE As New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -463,7 +443,6 @@ Module Logic
     Friend Function L_Parameter_Enumerate(ByVal ServerName As String)
 
         Dim NWE As NWError
-        Dim ErrNum As Integer
 
         Try
 
@@ -499,8 +478,6 @@ Module Logic
                 "</table></form></html>"
 
         Catch
-            ErrNum = Err.Number
-
             NWE = New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -515,7 +492,6 @@ Module Logic
     Friend Function L_Parameter_Detail(ByVal ServerName As String, ByVal Parameter As String)
 
         Dim NWE As NWError
-        Dim ErrNum As Integer
 
         Try
 
@@ -570,8 +546,6 @@ Module Logic
                                         "</a></i></font><i><font size='1'>&nbsp; </font></i></td></tr>", _
                                     "</table></html>")
         Catch
-            ErrNum = Err.Number
-
             NWE = New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -625,7 +599,6 @@ Module Logic
     Friend Function L_Parameter_Set(ByVal ServerName As String, ByVal Parameter As String, ByVal NewValue As String)
 
         Dim NWE As NWError
-        Dim ErrNum As Integer
 
         Try
             ResetVariables()
@@ -639,8 +612,6 @@ Module Logic
             End Try
 
         Catch
-            ErrNum = Err.Number
-
             NWE = New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -658,7 +629,6 @@ Module Logic
     Friend Function L_Console_Enumerate(ByVal ServerName As String)
 
         Dim NWE As NWError
-        Dim ErrNum As Integer
 
         Try
             ResetVariables()
@@ -677,8 +647,6 @@ Module Logic
             Next
             retStr = Mid(retStr, 1, Len(retStr) - 1)
         Catch
-            ErrNum = Err.Number
-
             NWE = New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -693,7 +661,6 @@ Module Logic
     Friend Function L_Console_View(ByVal ServerName As String, ByVal Screen As String)
 
         Dim NWE As NWError
-        Dim ErrNum As Integer
 
         Try
             ResetVariables()
@@ -709,8 +676,6 @@ Module Logic
             End Try
 
         Catch
-            ErrNum = Err.Number
-
             NWE = New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -739,7 +704,6 @@ Module Logic
             End Try
 
         Catch
-            Dim ErrNum As Integer = Err.Number
             Dim NWE As New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -756,7 +720,6 @@ Module Logic
     Friend Function L_User_CurrentConnections(ByVal ServerName As String)
 
         Dim NWE As NWError
-        Dim ErrNum As Integer
 
         Try
             ResetVariables()
@@ -802,8 +765,6 @@ Module Logic
                    "</table></html>")
 
         Catch
-            ErrNum = Err.Number
-
             NWE = New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -817,7 +778,6 @@ Module Logic
     Friend Function L_User_CurrentConnections_Detail(ByVal ServerName As String, ByVal ConnNumber As Integer)
 
         Dim NWE As NWError
-        Dim ErrNum As Integer
 
         Try
             ResetVariables()
@@ -858,8 +818,6 @@ Module Logic
                     "</table></html>")
 
         Catch
-            ErrNum = Err.Number
-
             NWE = New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -878,7 +836,6 @@ Module Logic
     Friend Function L_Broadcast_Display(ByVal ServerName As String)
 
         Dim NWE As NWError
-        Dim ErrNum As Integer
 
         Try
             ResetVariables()
@@ -895,8 +852,6 @@ Module Logic
                    "</table></form></html>"
 
         Catch
-            ErrNum = Err.Number
-
             NWE = New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number
@@ -918,7 +873,6 @@ Module Logic
             Catch
             End Try
         Catch
-            Dim ErrNum As Integer = Err.Number
             Dim NWE As New NWError
             NWE.Description = Err.Description
             NWE.Number = Err.Number

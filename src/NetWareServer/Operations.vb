@@ -177,7 +177,6 @@ Module Operations
             returns.Transactions = src.Call("Net:Stat:Transactions")
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
             Dim progError As New NWError
             progError.Description = Err.Description
             progError.Number = Err.Number
@@ -235,7 +234,6 @@ Module Operations
             returns.UsedSpace = src.UsedSpace
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
             progError = New NWError
             progError.Description = Err.Description
             progError.Number = Err.Number
@@ -272,7 +270,6 @@ Module Operations
             End If
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
             progError = New NWError
             progError.Description = Err.Description
             progError.Number = Err.Number
@@ -307,7 +304,6 @@ Module Operations
             End If
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
             progError = New NWError
             progError.Description = Err.Description
             progError.Number = Err.Number
@@ -352,7 +348,6 @@ Module Operations
             Loop
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
             Dim progError As New NWError
             progError.Description = Err.Description
             progError.Number = Err.Number
@@ -640,7 +635,6 @@ Module Operations
             src.Parameters(Parameter) = NewValue
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
             Dim progError As New NWError
             progError.Description = Err.Description
             progError.Number = Err.Number
