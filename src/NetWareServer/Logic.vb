@@ -489,14 +489,14 @@ Module Logic
 
     End Function
 
-    Friend Function L_Parameter_Detail(ByVal ServerName As String, ByVal Parameter As String)
+    Friend Function L_Parameter_Detail(ByVal ServerName As String, ByVal Category As String)
 
         Dim NWE As NWError
 
         Try
 
             ResetVariables()
-            retObj = Parameter_Detail(ServerName, Parameter)
+            retObj = Parameter_Detail(ServerName, Category)
             Try
                 If retObj.GetType().Name = "NWError" Then
                     retStr = NW_MMP_Error(CType(retObj, NWError))
@@ -508,7 +508,7 @@ Module Logic
             End Try
 
             ServerName = HtmlText(ServerName)
-            Parameter = HtmlText(Parameter)
+            Category = HtmlText(Category)
             retStr += "<html><body topmargin='0' leftmargin='0' rightmargin='0' bottommargin='0' style='font-family: Arial'>" & _
                 "<table border='0' width='218' id='table1' height='140'>" & _
                 "<tr><td height='19' width='212' colspan='2'><p align='left'><font size='1'><a href='/IAM.aspx?MMP=IAM&Action=List'><img border='0' src='iAdminLogoSm.gif' width='116' height='17' align='right'></a></font></td></tr>" & _
@@ -528,7 +528,7 @@ Module Logic
                                         "|", _
                                         HtmlText(retNWP.ParameterData), _
                                         "|", _
-                                        Parameter, _
+                                        Category, _
                                         "'>", _
                                         HtmlText(retNWP.ParameterData), _
                                         "</a></font></td></tr>")

@@ -392,12 +392,12 @@ Module Operations
             returns.Version = NLMDetail.Version
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
+            Dim ErrNumber As Integer = Err.Number
             Dim progError As New NWError
             ' Error 91 is the runtime's "object variable not set". Here it is reported as an
             ' unreachable server or a missing NMXSERV.NLM, while other numbers keep the runtime's
             ' own text.
-            If delErrNumber = 91 Then
+            If ErrNumber = 91 Then
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
@@ -433,14 +433,14 @@ Module Operations
             End Try
 
             src.FullName = "\\" & ServerName
-            Dim moLoadedModule As Boolean
-            moLoadedModule = src.LoadNLM(NLMName, NLMParams)
-            If Not moLoadedModule Then Err.Raise(5, , "The server could not load the module " & NLMName & ".")
+            Dim Loaded As Boolean
+            Loaded = src.LoadNLM(NLMName, NLMParams)
+            If Not Loaded Then Err.Raise(5, , "The server could not load the module " & NLMName & ".")
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
+            Dim ErrNumber As Integer = Err.Number
             Dim progError As New NWError
-            If delErrNumber = 91 Then
+            If ErrNumber = 91 Then
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
@@ -470,14 +470,14 @@ Module Operations
             End Try
 
             src.FullName = "\\" & ServerName
-            Dim moLoadedModule As Boolean
-            moLoadedModule = src.UnloadNLM(NLMName)
-            If Not moLoadedModule Then Err.Raise(5, , "The server could not unload the module " & NLMName & ".")
+            Dim Unloaded As Boolean
+            Unloaded = src.UnloadNLM(NLMName)
+            If Not Unloaded Then Err.Raise(5, , "The server could not unload the module " & NLMName & ".")
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
+            Dim ErrNumber As Integer = Err.Number
             Dim progError As New NWError
-            If delErrNumber = 91 Then
+            If ErrNumber = 91 Then
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
@@ -521,9 +521,9 @@ Module Operations
             Loop Until i > 13
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
+            Dim ErrNumber As Integer = Err.Number
             Dim progError As New NWError
-            If delErrNumber = 91 Then
+            If ErrNumber = 91 Then
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
@@ -542,11 +542,11 @@ Module Operations
     ''' <summary>
     ''' Returns a Collection of NWParameter for the named category, or an NWError.
     ''' </summary>
-    Friend Function Parameter_Detail(ByVal ServerName As String, ByVal Parameter As String)
+    Friend Function Parameter_Detail(ByVal ServerName As String, ByVal Category As String)
 
         Dim src As NWSrvAdmLib.NWSrvAdm
         Dim returns As Collection
-        Dim returnType As NWParameter
+        Dim Setting As NWParameter
         Dim CategoryDetail As Object
         Dim NameSequence As Integer
         Dim i As Integer
@@ -569,7 +569,7 @@ Module Operations
             ' Finds the index of the category whose name matches. If none matches, i ends at 14,
             ' one past the last category read in Parameter_Enumerate.
             Do
-                If src.Call("NET:Settable:Category", i) = Parameter Then
+                If src.Call("NET:Settable:Category", i) = Category Then
                     Exit Do
                 End If
                 i = i + 1
@@ -580,23 +580,23 @@ Module Operations
             ' A non-zero Error on a reply ends the list. The first reply's Sequence sets the
             ' starting number, and each later Get asks for the next one.
             Do While CategoryDetail.Error = 0
-                returnType = New NWParameter()
-                returnType.ParameterName = CategoryDetail.ParameterName
-                returnType.ParameterData = CategoryDetail.ParameterValue
+                Setting = New NWParameter()
+                Setting.ParameterName = CategoryDetail.ParameterName
+                Setting.ParameterData = CategoryDetail.ParameterValue
 
                 ' Collection.Add takes its second argument as a string key, so the keys are the
                 ' sequence numbers as text. Looking items up by an Integer gives the 1-based
                 ' position instead. A repeated sequence number would raise an error here.
-                returns.Add(returnType, NameSequence)
+                returns.Add(Setting, NameSequence)
 
                 NameSequence = NameSequence + 1
                 CategoryDetail = src.Call("NET:Settable:Get", i, NameSequence)
             Loop
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
+            Dim ErrNumber As Integer = Err.Number
             Dim progError As New NWError
-            If delErrNumber = 91 Then
+            If ErrNumber = 91 Then
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
@@ -652,11 +652,11 @@ Module Operations
         src = New NWSrvAdmLib.NWSrvAdm
         Dim i As Integer
         Dim Screens As Collection
-        Dim NameSequence() As Long
+        Dim ScreenHandles() As Long
         Dim ScreenNames() As String
         ' Sixteen slots, 0 to 15. A seventeenth screen raises an index error, which the Catch
         ' turns into an NWError.
-        ReDim NameSequence(15)
+        ReDim ScreenHandles(15)
         ReDim ScreenNames(15)
 
         Screens = New Collection
@@ -676,20 +676,20 @@ Module Operations
             ' The SCREEN library must be loaded on the server before any SCREEN: call here.
             ret = src.Call("NMX:Lib:Load", "SCREEN")
             i = 0
-            Dim Name As Object
-            Name = src.Call("SCREEN:First")
+            Dim ScreenHandle As Object
+            ScreenHandle = src.Call("SCREEN:First")
             ' Screen handles are opaque values, and a handle of 0 ends the list.
-            Do While Name <> 0
-                NameSequence(i) = CLng(Name)
-                ScreenNames(i) = src.Call("SCREEN:Name", Name)
+            Do While ScreenHandle <> 0
+                ScreenHandles(i) = CLng(ScreenHandle)
+                ScreenNames(i) = src.Call("SCREEN:Name", ScreenHandle)
                 Screens.Add(ScreenNames(i))
-                Name = src.Call("SCREEN:Next", Name)
+                ScreenHandle = src.Call("SCREEN:Next", ScreenHandle)
                 i = i + 1
             Loop
         Catch
-            Dim delErrNumber As Integer = Err.Number
+            Dim ErrNumber As Integer = Err.Number
             Dim progError As New NWError
-            If delErrNumber = 91 Then
+            If ErrNumber = 91 Then
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
@@ -714,9 +714,9 @@ Module Operations
         Dim ScreenText As String
         src = New NWSrvAdmLib.NWSrvAdm
         Dim i As Integer
-        Dim NameSequence() As Long
+        Dim ScreenHandles() As Long
         Dim ScreenNames() As String
-        ReDim NameSequence(15)
+        ReDim ScreenHandles(15)
         ReDim ScreenNames(15)
 
         Try
@@ -732,27 +732,27 @@ Module Operations
             Dim ret As Boolean
             ret = src.Call("NMX:Lib:Load", "SCREEN")
             i = 0
-            Dim Name As Object
-            Name = src.Call("SCREEN:First")
-            ' If no screen name matches, the loop ends with Name at 0 and the screen is reported
+            Dim ScreenHandle As Object
+            ScreenHandle = src.Call("SCREEN:First")
+            ' If no screen name matches, the loop ends with ScreenHandle at 0 and the screen is reported
             ' as not found.
-            Do While Name <> 0
-                NameSequence(i) = CLng(Name)
-                ScreenNames(i) = src.Call("SCREEN:Name", Name)
+            Do While ScreenHandle <> 0
+                ScreenHandles(i) = CLng(ScreenHandle)
+                ScreenNames(i) = src.Call("SCREEN:Name", ScreenHandle)
                 If ScreenNames(i) = Screen Then
                     Exit Do
                 End If
-                Name = src.Call("SCREEN:Next", Name)
+                ScreenHandle = src.Call("SCREEN:Next", ScreenHandle)
                 i = i + 1
             Loop
-            If Name = 0 Then Err.Raise(5, , "The screen " & Screen & " was not found on " & ServerName & ".")
+            If ScreenHandle = 0 Then Err.Raise(5, , "The screen " & Screen & " was not found on " & ServerName & ".")
 
-            ScreenText = src.Call("SCREEN:Text", Name)
+            ScreenText = src.Call("SCREEN:Text", ScreenHandle)
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
+            Dim ErrNumber As Integer = Err.Number
             Dim progError As New NWError
-            If delErrNumber = 91 Then
+            If ErrNumber = 91 Then
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
@@ -790,9 +790,9 @@ Module Operations
             src.ExecuteProfile(NCFile)
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
+            Dim ErrNumber As Integer = Err.Number
             Dim progError As New NWError
-            If delErrNumber = 91 Then
+            If ErrNumber = 91 Then
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
                 progError.Source = Err.Source
@@ -861,8 +861,8 @@ Module Operations
             Next i
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
-            If delErrNumber = 91 Then
+            Dim ErrNumber As Integer = Err.Number
+            If ErrNumber = 91 Then
                 Dim progError As New NWError
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
@@ -903,8 +903,8 @@ Module Operations
             src.Call("NET:BROADCAST:SEND", Message)
 
         Catch
-            Dim delErrNumber As Integer = Err.Number
-            If delErrNumber = 91 Then
+            Dim ErrNumber As Integer = Err.Number
+            If ErrNumber = 91 Then
                 Dim progError As New NWError
                 progError.Description = "The remote server: " & ServerName & " is inaccessible. Please ensure that NMXSERV.NLM is loaded."
                 progError.Number = Err.Number
