@@ -4,8 +4,7 @@ Public Class MMP
     Public Function Configure(Optional ByVal ServerName As String = "") As System.Windows.Forms.Form
         Dim LibAssembly As System.Reflection.Assembly = System.Reflection.Assembly.LoadFrom(System.Windows.Forms.Application.StartupPath & "\iAdminLib.dll")
         Dim Sc As Object = LibAssembly.CreateInstance("iAdminLib.ServerConfig")
-        Dim Config As New Configure(Sc.Path("NetWareServer.xml"))
-        Return Config
+        Return New Configure(Sc.Path("NetWareServer.xml"))
     End Function
 
     Public Function Request(ByVal MMP_Action As String, ByVal MMP_Args As String, ByVal MMP_Form As System.Collections.Specialized.NameValueCollection, ByVal LoggedOnUser As String) As String
