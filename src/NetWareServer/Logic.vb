@@ -653,7 +653,6 @@ Module Logic
             NWE.Source = Err.Source
 
             Return NW_MMP_Error(NWE)
-            Exit Function
         End Try
         Return retStr
     End Function
@@ -682,7 +681,6 @@ Module Logic
             NWE.Source = Err.Source
 
             Return NW_MMP_Error(NWE)
-            Exit Function
         End Try
         Return retStr
     End Function
