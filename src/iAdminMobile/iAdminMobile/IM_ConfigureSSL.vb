@@ -98,7 +98,7 @@ Public Class IM_ConfigureSSL
     Private Sub SSL_Test()
         Dim p As New System.Diagnostics.Process
         p.StartInfo.FileName = "iexplore.exe"
-        p.StartInfo.Arguments = "https://" & Environment.MachineName.ToString
+        p.StartInfo.Arguments = "https://" & Environment.MachineName
         p.StartInfo.WindowStyle = ProcessWindowStyle.Maximized
         p.Start()
         p.Dispose()

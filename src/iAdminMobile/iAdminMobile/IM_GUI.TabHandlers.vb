@@ -171,9 +171,9 @@ Partial Public Class IM_GUI
             ' This is a late-bound call, so the created class must expose a Configure method that
             ' takes a string and returns a Form. A missing member raises error 438, handled below.
             ' The device's display name is passed so the module can configure that device.
-            Form1 = CType(ComponentObject.Configure(CType(UD_DisplayName, TextBox).Text), Form)
+            Form1 = CType(ComponentObject.Configure(UD_DisplayName.Text), Form)
             Form1.StartPosition = FormStartPosition.CenterParent
-            Form1.ShowDialog(CType(Me, Form))
+            Form1.ShowDialog(Me)
             ' Destroy our objects
             node = Nothing
             w = Nothing
@@ -477,7 +477,7 @@ Failed:
             ' An empty string is passed because no device is selected in this context.
             Form1 = CType(ComponentObject.Configure(""), Form)
             Form1.StartPosition = FormStartPosition.CenterParent
-            Form1.ShowDialog(CType(Me, Form))
+            Form1.ShowDialog(Me)
 
             ' Destroy our objects
             node = Nothing
@@ -500,7 +500,7 @@ Failed:
     End Sub
 
     Private Sub MMP_RegisterMMP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MMP_RegisterMMP.Click
-        Dim a As New IM_MMP(CType(Me, IM_GUI))
+        Dim a As New IM_MMP(Me)
         a.ShowDialog(Me)
     End Sub
 
@@ -526,10 +526,10 @@ Failed:
             ' The display name is the key used by MMP_Path and by the device MMP assignments.
             lvItem = MMPList.Items.Add(xmlNode2.InnerText)
             ' The Tag keeps the descriptor path for MMP_Configure and MMP_RemoveMMP_Click.
-            lvItem.Tag = CType(xmlNode.InnerText, String)
+            lvItem.Tag = xmlNode.InnerText
 
             ' Add to the device configuration list
-            UD_MMP.Items.Add(CType(xmlNode2.InnerText, System.String), False)
+            UD_MMP.Items.Add(xmlNode2.InnerText, False)
 
             ' Get the version info
             xmlNode2 = xmlDoc2.SelectSingleNode("//Version")
@@ -553,7 +553,7 @@ Failed:
         ' Path and name are captured before the list item is removed, because the selection is
         ' gone after Remove.
         sPath = CType(MMPList.SelectedItems(0).Tag, String)
-        sText = CType(MMPList.SelectedItems(0).Text, String)
+        sText = MMPList.SelectedItems(0).Text
 
         ' Remove the item from our list
         MMPList.SelectedItems(0).Remove()
