@@ -37,8 +37,8 @@ Partial Public Class IM_GUI
 
     ' VB converts the stored text "True" or "False" to Boolean here. Any other text throws.
     If ConfigNode.InnerText = True Then
-      Dim i As New IAdminMobile.IM_GettingStartedWizard()
-      i.ShowDialog(Me)
+      Dim Wizard As New IAdminMobile.IM_GettingStartedWizard()
+      Wizard.ShowDialog(Me)
 
       'Load the xml file
       NewDocument.Load(Application.StartupPath & "\ServerConfig.xml")
@@ -86,12 +86,12 @@ Partial Public Class IM_GUI
   End Sub
 #Region " Main Menu Click Event Handlers "
   Private Sub Menu_Diagnostics_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_Diagnostics.Click
-    Dim i As New System.Diagnostics.Process
+    Dim Proc As New System.Diagnostics.Process
     ' Relative file name, so it is resolved from the current working directory and the search
     ' path, not StartupPath.
-    i.StartInfo.FileName = "welbeNor.exe"
-    i.StartInfo.WindowStyle = ProcessWindowStyle.Normal
-    i.Start()
+    Proc.StartInfo.FileName = "welbeNor.exe"
+    Proc.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+    Proc.Start()
   End Sub
   Private Sub Menu_Licensing_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_Licensing.Click
     Dim i As New IM_Licensing()
@@ -99,8 +99,8 @@ Partial Public Class IM_GUI
 
   End Sub
   Private Sub MENU_GettingStarted_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MENU_GettingStarted.Click
-    Dim i As New IAdminMobile.IM_GettingStartedWizard()
-    i.ShowDialog(Me)
+    Dim Wizard As New IAdminMobile.IM_GettingStartedWizard()
+    Wizard.ShowDialog(Me)
 
   End Sub
   Private Sub MENU_iAdminMobile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MENU_iAdminMobile.Click
@@ -121,8 +121,8 @@ Partial Public Class IM_GUI
     Me.Dispose(True)
   End Sub
   Private Sub MENU_About_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MENU_About.Click
-    Dim i As New IM_About()
-    i.ShowDialog(Me)
+    Dim About As New IM_About()
+    About.ShowDialog(Me)
   End Sub
   Private Sub MENU_SSLLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MENU_SSLLog.Click
     Dim Proc As New System.Diagnostics.Process
