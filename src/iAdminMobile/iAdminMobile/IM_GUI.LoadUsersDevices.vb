@@ -439,10 +439,10 @@ Partial Public Class IM_GUI
 
 
     'Get all user/device nodes and put it into a collection
-    Dim UserNode As XmlNodeList
-    UserNode = xmlNewDoc.SelectNodes("//Device")
+    Dim DeviceNodes As XmlNodeList
+    DeviceNodes = xmlNewDoc.SelectNodes("//Device")
 
-    For Each MyNode In UserNode.Cast(Of XmlNode)().ToList()
+    For Each MyNode In DeviceNodes.Cast(Of XmlNode)().ToList()
       ' Item(1) is DeviceIP, per the DisplayName(0), DeviceIP(1), MMPs(2) order that Device_Add
       ' writes.
       If MyNode.ChildNodes.Item(1).InnerText = SelectedUserDevice Then
@@ -502,15 +502,15 @@ Partial Public Class IM_GUI
 
 
     'Get all user/device nodes and put it into a collection
-    Dim UserNode As XmlNodeList
-    UserNode = xmlNewDoc.SelectNodes("//Device")
+    Dim DeviceNodes As XmlNodeList
+    DeviceNodes = xmlNewDoc.SelectNodes("//Device")
 
     Dim MyNode As XmlNode
-    Dim MyNode2 As XmlNode
+    Dim MMPsNode As XmlNode
     Dim NewNode1 As XmlNode
     Dim ParentNode As XmlNode
 
-    For Each MyNode In UserNode
+    For Each MyNode In DeviceNodes
       If MyNode.ChildNodes.Item(1).InnerText = SelectedUserDevice Then
 
         ' Users' ACEs hold the display name, so they take the new one.
@@ -520,17 +520,17 @@ Partial Public Class IM_GUI
         MyNode.ChildNodes.Item(0).InnerText = Me.UD_DisplayName.Text
         MyNode.ChildNodes.Item(1).InnerText = Me.UD_IPAddress.Text
 
-        MyNode2 = MyNode.ChildNodes.Item(2)
+        MMPsNode = MyNode.ChildNodes.Item(2)
 
-        Dim MyACE As XmlNode
+        Dim MyMMP As XmlNode
 
 
         ' ChildNodes is live. Copying it to a list first stops removals from shifting the
         ' collection while it is walked.
-        For Each MyACE In MyNode2.ChildNodes.Cast(Of XmlNode)().ToList()
-          MyACE.RemoveAll()
-          ParentNode = MyACE.ParentNode
-          ParentNode.RemoveChild(MyACE)
+        For Each MyMMP In MMPsNode.ChildNodes.Cast(Of XmlNode)().ToList()
+          MyMMP.RemoveAll()
+          ParentNode = MyMMP.ParentNode
+          ParentNode.RemoveChild(MyMMP)
 
         Next
 
@@ -569,8 +569,8 @@ Partial Public Class IM_GUI
     Dim xmlNewDoc As New XmlDocument
     Dim iResult As Integer
 
-    Dim Tmp As String
-    Dim Tmp2 As String
+    Dim NodeText As String
+    Dim NodeTag As String
 
     Dim TN As TreeNode
     Dim N As TreeNode
@@ -600,8 +600,8 @@ Partial Public Class IM_GUI
     xmlNewDoc.Load(Application.StartupPath & "\ServerConfig.xml")
 
     'Get all user/device nodes and put it into a collection
-    Dim UserNode As XmlNodeList
-    UserNode = xmlNewDoc.SelectNodes("//User")
+    Dim RecordNodes As XmlNodeList
+    RecordNodes = xmlNewDoc.SelectNodes("//User")
 
     Dim MyNode As XmlNode
 
@@ -609,23 +609,23 @@ Partial Public Class IM_GUI
 
     iResult = 0
 
-    For Each MyNode In UserNode
-      Tmp = ""
-      Tmp2 = ""
+    For Each MyNode In RecordNodes
+      NodeText = ""
+      NodeTag = ""
 
       ChildNode = MyNode.SelectSingleNode("FirstName")
       ' Display text is "First Last" and the Tag is the UserID, e.g. "Ann Lee" with Tag "alee".
       ' Throws if a User lacks any of these children.
-      Tmp = ChildNode.InnerText & " "
+      NodeText = ChildNode.InnerText & " "
       ChildNode = MyNode.SelectSingleNode("LastName")
-      Tmp = Tmp & ChildNode.InnerText
+      NodeText = NodeText & ChildNode.InnerText
       ChildNode = MyNode.SelectSingleNode("UserID")
-      Tmp2 = ChildNode.InnerText
+      NodeTag = ChildNode.InnerText
 
       'Write them and refresh the list
       N = Me.UD_Tree.Nodes(0)
-      TN = N.Nodes.Add(Tmp)
-      TN.Tag = Tmp2
+      TN = N.Nodes.Add(NodeText)
+      TN.Tag = NodeTag
       TN = Nothing
       N = Nothing
 
@@ -636,33 +636,33 @@ Partial Public Class IM_GUI
 
     'Get all Device nodes and put it into a collection
     xmlNewDoc.Load(Application.StartupPath & "\ServerConfig.xml")
-    UserNode = xmlNewDoc.SelectNodes("//Device")
+    RecordNodes = xmlNewDoc.SelectNodes("//Device")
 
     iResult = 0
 
 
-    For Each MyNode In UserNode
-      Tmp = ""
-      Tmp2 = ""
+    For Each MyNode In RecordNodes
+      NodeText = ""
+      NodeTag = ""
 
       ChildNode = MyNode.SelectSingleNode("DisplayName")
-      Tmp = ChildNode.InnerText
+      NodeText = ChildNode.InnerText
 
       ChildNode = MyNode.SelectSingleNode("DeviceIP")
-      Tmp2 = ChildNode.InnerText
+      NodeTag = ChildNode.InnerText
 
       'Write them and refresh the list
       Dim M As TreeNode
       M = Me.UD_Tree.Nodes(1)
-      TN = M.Nodes.Add(Tmp)
+      TN = M.Nodes.Add(NodeText)
       TN.ImageIndex = 1
       TN.SelectedImageIndex = 1
-      TN.Tag = Tmp2
+      TN.Tag = NodeTag
       TN = Nothing
       M = Nothing
       ' Every device display name becomes an unchecked permission entry. This is the source of ACE
       ' values.
-      Me.UD_PermissionsList.Items.Add(Tmp, False)
+      Me.UD_PermissionsList.Items.Add(NodeText, False)
 
       iResult = iResult + 1
 
@@ -685,11 +685,11 @@ Partial Public Class IM_GUI
 
     '-----Clean up
     xmlNewDoc = Nothing
-    UserNode = Nothing
+    RecordNodes = Nothing
     MyNode = Nothing
     ChildNode = Nothing
-    Tmp = Nothing
-    Tmp2 = Nothing
+    NodeText = Nothing
+    NodeTag = Nothing
 
 
   End Function
