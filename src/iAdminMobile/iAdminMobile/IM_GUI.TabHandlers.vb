@@ -16,7 +16,7 @@ Partial Public Class IM_GUI
         Dim UD_NodeList As System.Xml.XmlNodeList
 
         'Create an instance of the xmldocument object model
-        Dim xmlDoc3 As New System.Xml.XmlDocument
+        Dim xmlDoc As New System.Xml.XmlDocument
 
         ' Un-check all items on the permission list 
         For i = 0 To UD_PermissionsList.Items.Count - 1
@@ -26,10 +26,10 @@ Partial Public Class IM_GUI
         Next
 
         'Load our application config or data store
-        xmlDoc3.Load(Application.StartupPath & "\" & "ServerConfig.xml")
+        xmlDoc.Load(Application.StartupPath & "\" & "ServerConfig.xml")
 
         'Load the List of Modules
-        UD_NodeList = xmlDoc3.SelectNodes("//User")
+        UD_NodeList = xmlDoc.SelectNodes("//User")
 
         'Iterate our list using a foreach loop
         For Each UD_Node In UD_NodeList
@@ -48,18 +48,18 @@ Partial Public Class IM_GUI
 
             If LCase(UD_Node.ChildNodes.Item(3).InnerText) = LCase(ID) Then
                 'Load all of the permissions
-                Dim UD_NodeList2 As System.Xml.XmlNode
-                Dim UD_Node2 As System.Xml.XmlNode
+                Dim UD_ACLNode As System.Xml.XmlNode
+                Dim UD_ACENode As System.Xml.XmlNode
 
                 ' Child 4 holds the permission elements. Each is compared case-insensitively with
                 ' the list items, and the matching items are checked. With duplicate IDs, the
                 ' permissions of all matches are combined.
-                UD_NodeList2 = UD_Node.ChildNodes.Item(4)
+                UD_ACLNode = UD_Node.ChildNodes.Item(4)
 
                 'Iterate through each permission 
-                For Each UD_Node2 In UD_NodeList2
+                For Each UD_ACENode In UD_ACLNode
                     For i = 0 To UD_PermissionsList.Items.Count - 1
-                        If LCase(UD_PermissionsList.Items(i)) = LCase(UD_Node2.InnerText) Then
+                        If LCase(UD_PermissionsList.Items(i)) = LCase(UD_ACENode.InnerText) Then
                             UD_PermissionsList.SetItemChecked(i, True)
                         End If
                     Next
@@ -80,7 +80,7 @@ Partial Public Class IM_GUI
         Dim UD_NodeList As System.Xml.XmlNodeList
 
         'Create an instance of the xmldocument object model
-        Dim xmlDoc3 As New System.Xml.XmlDocument
+        Dim xmlDoc As New System.Xml.XmlDocument
 
         ' Un-check all items on the permission list 
         For i = 0 To UD_MMP.Items.Count - 1
@@ -88,10 +88,10 @@ Partial Public Class IM_GUI
         Next
 
         'Load our application config or data store
-        xmlDoc3.Load(Application.StartupPath & "\" & "ServerConfig.xml")
+        xmlDoc.Load(Application.StartupPath & "\" & "ServerConfig.xml")
 
         'Load the List of Modules
-        UD_NodeList = xmlDoc3.SelectNodes("//Device")
+        UD_NodeList = xmlDoc.SelectNodes("//Device")
 
         'Iterate our list using a foreach loop
         For Each UD_Node In UD_NodeList
@@ -106,17 +106,17 @@ Partial Public Class IM_GUI
 
             If LCase(UD_Node.ChildNodes.Item(1).InnerText) = LCase(ID) Then
                 'Load all of the MMPs
-                Dim UD_NodeList2 As System.Xml.XmlNode
-                Dim UD_Node2 As System.Xml.XmlNode
+                Dim UD_MMPsNode As System.Xml.XmlNode
+                Dim UD_MMPNode As System.Xml.XmlNode
 
                 ' The MMP names are matched against UD_MMP items, which hold module display names
                 ' filled in by MMP_ListMMP.
-                UD_NodeList2 = UD_Node.ChildNodes.Item(2)
+                UD_MMPsNode = UD_Node.ChildNodes.Item(2)
 
                 'Iterate through each MMP 
-                For Each UD_Node2 In UD_NodeList2
+                For Each UD_MMPNode In UD_MMPsNode
                     For i = 0 To UD_MMP.Items.Count - 1
-                        If LCase(UD_MMP.Items(i)) = LCase(UD_Node2.InnerText) Then
+                        If LCase(UD_MMP.Items(i)) = LCase(UD_MMPNode.InnerText) Then
                             UD_MMP.SetItemChecked(i, True)
                         End If
                     Next
@@ -139,44 +139,44 @@ Partial Public Class IM_GUI
                 AssemblyFile = Mid(AssemblyFile, 1, Len(AssemblyFile) - 1)
             End While
 
-            Dim w As New System.Xml.XmlDocument
-            With w
+            Dim Descriptor As New System.Xml.XmlDocument
+            With Descriptor
                 .Load(MMP_Path(CType(UD_MMP.SelectedItem, String)))
             End With
 
             'Declare our assembly
-            Dim Components As System.Reflection.Assembly
+            Dim MMPAssembly As System.Reflection.Assembly
 
             'Create a node object to store our node name
             Dim node As System.Xml.XmlNode
 
             'Now we need to search our collection for the internal name (our node value)
-            node = w.SelectSingleNode("//Assembly")
+            node = Descriptor.SelectSingleNode("//Assembly")
 
-            'Now load our components object with the assembly
-            Components = System.Reflection.Assembly.LoadFrom(AssemblyFile & node.InnerText)
+            'Now load our MMP assembly object with the assembly
+            MMPAssembly = System.Reflection.Assembly.LoadFrom(AssemblyFile & node.InnerText)
 
             'Retrieve the class we want to load
-            node = w.SelectSingleNode("//Instance")
+            node = Descriptor.SelectSingleNode("//Instance")
 
             'Create our instance
             Dim ComponentObject As Object
             ' CreateInstance needs the full type name and returns Nothing when the type is not
             ' found. The Configure call below then raises error 91, which the Catch reports as "no
             ' configuration".
-            ComponentObject = Components.CreateInstance(node.InnerText)
+            ComponentObject = MMPAssembly.CreateInstance(node.InnerText)
 
             'Configure the MMP
-            Dim Form1 As Form
+            Dim ConfigForm As Form
             ' This is a late-bound call, so the created class must expose a Configure method that
             ' takes a string and returns a Form. A missing member raises error 438, handled below.
             ' The device's display name is passed so the module can configure that device.
-            Form1 = CType(ComponentObject.Configure(UD_DisplayName.Text), Form)
-            Form1.StartPosition = FormStartPosition.CenterParent
-            Form1.ShowDialog(Me)
+            ConfigForm = CType(ComponentObject.Configure(UD_DisplayName.Text), Form)
+            ConfigForm.StartPosition = FormStartPosition.CenterParent
+            ConfigForm.ShowDialog(Me)
             ' Destroy our objects
             node = Nothing
-            w = Nothing
+            Descriptor = Nothing
         Catch ex As Exception
             ' If a particular MMP does not have any configuration information, we will 
             ' let the user know
@@ -423,8 +423,8 @@ Failed:
     End Sub
 
     Private Sub SC_ConfigureSSL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SC_ConfigureSSL.Click
-        Dim a As New IM_ConfigureSSL
-        a.ShowDialog(Me)
+        Dim SSLDialog As New IM_ConfigureSSL
+        SSLDialog.ShowDialog(Me)
     End Sub
 
 #End Region
@@ -448,40 +448,40 @@ Failed:
             End While
 
             ' Load the document
-            Dim w As New System.Xml.XmlDocument
-            With w
+            Dim Descriptor As New System.Xml.XmlDocument
+            With Descriptor
                 .Load(MMPList.SelectedItems(0).Tag)
             End With
 
             'Declare our assembly
-            Dim Components As System.Reflection.Assembly
+            Dim MMPAssembly As System.Reflection.Assembly
 
             'Create a node object to store our node name
             Dim node As System.Xml.XmlNode
 
             'Now we need to search our collection for the internal name (our node value)
-            node = w.SelectSingleNode("//Assembly")
+            node = Descriptor.SelectSingleNode("//Assembly")
 
-            'Now load our components object with the assembly
-            Components = System.Reflection.Assembly.LoadFrom(AssemblyFile & node.InnerText)
+            'Now load our MMP assembly object with the assembly
+            MMPAssembly = System.Reflection.Assembly.LoadFrom(AssemblyFile & node.InnerText)
 
             'Retrieve the class we want to load
-            node = w.SelectSingleNode("//Instance")
+            node = Descriptor.SelectSingleNode("//Instance")
 
             'Create our instance
             Dim ComponentObject As Object
-            ComponentObject = Components.CreateInstance(node.InnerText)
+            ComponentObject = MMPAssembly.CreateInstance(node.InnerText)
 
             'Configure the MMP
-            Dim Form1 As Form
+            Dim ConfigForm As Form
             ' An empty string is passed because no device is selected in this context.
-            Form1 = CType(ComponentObject.Configure(""), Form)
-            Form1.StartPosition = FormStartPosition.CenterParent
-            Form1.ShowDialog(Me)
+            ConfigForm = CType(ComponentObject.Configure(""), Form)
+            ConfigForm.StartPosition = FormStartPosition.CenterParent
+            ConfigForm.ShowDialog(Me)
 
             ' Destroy our objects
             node = Nothing
-            w = Nothing
+            Descriptor = Nothing
         Catch ex As Exception
             ' If a particular MMP does not have any configuration information, we will 
             ' let the user known
@@ -500,8 +500,8 @@ Failed:
     End Sub
 
     Private Sub MMP_RegisterMMP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MMP_RegisterMMP.Click
-        Dim a As New IM_MMP(Me)
-        a.ShowDialog(Me)
+        Dim MMPDialog As New IM_MMP(Me)
+        MMPDialog.ShowDialog(Me)
     End Sub
 
     Public Sub MMP_ListMMP()
