@@ -136,7 +136,7 @@ Public Class IM_GettingStartedWizard
 
     Private Sub Three_Next_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Three_Next.Click
         Dim TempNode As Xml.XmlNode
-        Dim TempNode_02 As Xml.XmlNode
+        Dim DeviceNode As Xml.XmlNode
 
         'Purpose: Create the specific device and write it to ServerConfig.xml
         Dim _IConfigFile As New Xml.XmlDocument
@@ -148,20 +148,20 @@ Public Class IM_GettingStartedWizard
         Dim MainNode As Xml.XmlNode = _IConfigFile.SelectSingleNode("//Devices")
         ' Child order DisplayName, DeviceIP, MMPs must stay as it is. Four_Next reads
         ' ChildNodes(1) and ChildNodes(2) by position.
-        TempNode_02 = _IConfigFile.CreateElement("Device")
+        DeviceNode = _IConfigFile.CreateElement("Device")
 
         TempNode = _IConfigFile.CreateElement("DisplayName")
         TempNode.AppendChild(_IConfigFile.CreateTextNode(UD_DisplayName.Text))
-        TempNode_02.AppendChild(TempNode)
+        DeviceNode.AppendChild(TempNode)
 
         TempNode = _IConfigFile.CreateElement("DeviceIP")
         TempNode.AppendChild(_IConfigFile.CreateTextNode(UD_IPAddress.Text))
-        TempNode_02.AppendChild(TempNode)
+        DeviceNode.AppendChild(TempNode)
 
         TempNode = _IConfigFile.CreateElement("MMPs")
-        TempNode_02.AppendChild(TempNode)
+        DeviceNode.AppendChild(TempNode)
 
-        MainNode.AppendChild(TempNode_02)
+        MainNode.AppendChild(DeviceNode)
 
         ' The file is saved before it is reloaded below, so the next step starts from what is on
         ' disk.
@@ -203,9 +203,9 @@ Public Class IM_GettingStartedWizard
 
     Private Sub Four_Next_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Four_Next.Click
         Dim x As Integer = 0
-        Dim Node_Temp As Xml.XmlNode
-        Dim Node_Temp_02 As Xml.XmlNode
-        Dim Node_Temp_03 As Xml.XmlNode
+        Dim MMPsNode As Xml.XmlNode
+        Dim ParentNode As Xml.XmlNode
+        Dim NewNode As Xml.XmlNode
         Dim _IConfigFile As New Xml.XmlDocument
         _IConfigFile.XmlResolver = Nothing
         _IConfigFile.Load(Application.StartupPath & "\ServerConfig.xml")
@@ -215,19 +215,19 @@ Public Class IM_GettingStartedWizard
             ' name. Every Device with that address gets the same MMP list.
             If item.ChildNodes(1).InnerText = UD_IPAddress.Text Then
                 'Purpose: Clear the current ServerConfig.xml device of any MMP's before re-adding the ListBox
-                Node_Temp = item.ChildNodes.Item(2)
-                For Each Item_Temp As Xml.XmlNode In Node_Temp.ChildNodes.Cast(Of Xml.XmlNode)().ToList()
+                MMPsNode = item.ChildNodes.Item(2)
+                For Each Item_Temp As Xml.XmlNode In MMPsNode.ChildNodes.Cast(Of Xml.XmlNode)().ToList()
                     Item_Temp.RemoveAll()
-                    Node_Temp_02 = Item_Temp.ParentNode()
-                    Node_Temp_02.RemoveChild(Item_Temp)
+                    ParentNode = Item_Temp.ParentNode()
+                    ParentNode.RemoveChild(Item_Temp)
                 Next
                 'Purpose: Write the MMP's chosen to the device contained in ServerConfig.xml
 
                 For x = 0 To UD_MMP.CheckedItems.Count - 1
-                    Node_Temp_03 = _IConfigFile.CreateElement("MMP")
+                    NewNode = _IConfigFile.CreateElement("MMP")
                     ' Stores the pack display name, not its file path, as the MMP entry.
-                    Node_Temp_03.AppendChild(_IConfigFile.CreateTextNode(UD_MMP.CheckedItems(x)))
-                    item.ChildNodes.Item(2).AppendChild(Node_Temp_03)
+                    NewNode.AppendChild(_IConfigFile.CreateTextNode(UD_MMP.CheckedItems(x)))
+                    item.ChildNodes.Item(2).AppendChild(NewNode)
                 Next
             End If
         Next
@@ -267,7 +267,7 @@ Public Class IM_GettingStartedWizard
 
     Private Sub Five_Next_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Five_Next.Click
         Dim TempNode As Xml.XmlNode
-        Dim TempNode_02 As Xml.XmlNode
+        Dim UserNode As Xml.XmlNode
 
         'Purpose: Create the specific user and write it to ServerConfig.xml
         Dim _IConfigFile As New Xml.XmlDocument
@@ -277,31 +277,31 @@ Public Class IM_GettingStartedWizard
         Dim MainNode As Xml.XmlNode = _IConfigFile.SelectSingleNode("//Users")
         ' Child order FirstName, LastName, E-Mail, UserID, ACL must stay as it is. Five_Next and
         ' Six_Next read ChildNodes(3) and ChildNodes(4) by position.
-        TempNode_02 = _IConfigFile.CreateElement("User")
+        UserNode = _IConfigFile.CreateElement("User")
 
         TempNode = _IConfigFile.CreateElement("FirstName")
         TempNode.AppendChild(_IConfigFile.CreateTextNode(UD_FirstName.Text))
-        TempNode_02.AppendChild(TempNode)
+        UserNode.AppendChild(TempNode)
 
         TempNode = _IConfigFile.CreateElement("LastName")
         TempNode.AppendChild(_IConfigFile.CreateTextNode(UD_LastName.Text))
-        TempNode_02.AppendChild(TempNode)
+        UserNode.AppendChild(TempNode)
 
         TempNode = _IConfigFile.CreateElement("E-Mail")
         TempNode.AppendChild(_IConfigFile.CreateTextNode(UD_Email.Text))
-        TempNode_02.AppendChild(TempNode)
+        UserNode.AppendChild(TempNode)
 
         TempNode = _IConfigFile.CreateElement("UserID")
         TempNode.AppendChild(_IConfigFile.CreateTextNode(UD_UserID.Text))
-        TempNode_02.AppendChild(TempNode)
+        UserNode.AppendChild(TempNode)
 
         ' The ACL element is left empty here and filled with ACE elements in Six_Next.
         TempNode = _IConfigFile.CreateElement("ACL")
 
 
-        TempNode_02.AppendChild(TempNode)
+        UserNode.AppendChild(TempNode)
 
-        MainNode.AppendChild(TempNode_02)
+        MainNode.AppendChild(UserNode)
 
         _IConfigFile.Save(Application.StartupPath & "\ServerConfig.xml")
         MsgBox("The new user " & UD_FirstName.Text & " " & UD_LastName.Text & " was created successfully.", MsgBoxStyle.Information, "Success")
@@ -337,10 +337,10 @@ Public Class IM_GettingStartedWizard
 
                 ' Each Five_Next appends a new User, so checks appear only when an earlier User
                 ' record has the same ID. Its ACE entries are then preloaded.
-                Dim test As Xml.XmlNode = item.ChildNodes.Item(4)
-                For Each itemQ As Xml.XmlNode In test
+                Dim ACLNode As Xml.XmlNode = item.ChildNodes.Item(4)
+                For Each ACE As Xml.XmlNode In ACLNode
                     For i = 0 To UD_PermissionsList.Items.Count - 1
-                        If LCase(UD_PermissionsList.Items.Item(i)) = LCase(itemQ.InnerText) Then
+                        If LCase(UD_PermissionsList.Items.Item(i)) = LCase(ACE.InnerText) Then
                             UD_PermissionsList.SetItemChecked(i, True)
                         End If
                     Next
@@ -367,8 +367,8 @@ Public Class IM_GettingStartedWizard
     Private Sub Six_Next_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Six_Next.Click
         Dim x As Integer = 0
         Dim Node_Temp As Xml.XmlNode
-        Dim Node_Temp_02 As Xml.XmlNode
-        Dim Node_Temp_03 As Xml.XmlNode
+        Dim ParentNode As Xml.XmlNode
+        Dim NewNode As Xml.XmlNode
         Dim _IConfigFile As New Xml.XmlDocument
         _IConfigFile.XmlResolver = Nothing
         _IConfigFile.Load(Application.StartupPath & "\ServerConfig.xml")
@@ -381,15 +381,15 @@ Public Class IM_GettingStartedWizard
                 Dim NodeList As Xml.XmlNodeList = item.ChildNodes.Item(4).SelectNodes("ACE")
                 For Each Item_Temp As Xml.XmlNode In NodeList.Cast(Of Xml.XmlNode)().ToList()
                     Item_Temp.RemoveAll()
-                    Node_Temp_02 = Item_Temp.ParentNode()
-                    Node_Temp_02.RemoveChild(Item_Temp)
+                    ParentNode = Item_Temp.ParentNode()
+                    ParentNode.RemoveChild(Item_Temp)
                 Next
                 'Purpose: Write the ACE's chosen to the User contained in ServerConfig.xml
                 For x = 0 To UD_PermissionsList.CheckedItems.Count - 1
                     ' ACE text is the device display name shown in the list, not its address.
-                    Node_Temp_03 = _IConfigFile.CreateElement("ACE")
-                    Node_Temp_03.AppendChild(_IConfigFile.CreateTextNode(UD_PermissionsList.CheckedItems(x)))
-                    item.ChildNodes.Item(4).AppendChild(Node_Temp_03)
+                    NewNode = _IConfigFile.CreateElement("ACE")
+                    NewNode.AppendChild(_IConfigFile.CreateTextNode(UD_PermissionsList.CheckedItems(x)))
+                    item.ChildNodes.Item(4).AppendChild(NewNode)
                 Next x
             End If
         Next
@@ -453,7 +453,7 @@ Public Class IM_GettingStartedWizard
                 MsgBox("You must select a MMP to register with iAdmin Mobile.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Error")
                 Exit Function
             Case Else
-                Dim _EQ As Boolean = False
+                Dim Registered As Boolean = False
                 Dim iDoc As New Xml.XmlDocument
                 iDoc.XmlResolver = Nothing
                 iDoc.Load(Application.StartupPath & "\ServerConfig.xml")
@@ -463,9 +463,9 @@ Public Class IM_GettingStartedWizard
                     ' Duplicate registration is detected by file path, ignoring case.
                     ' IsRegistered, which drives the status column, matches by display name
                     ' instead.
-                    If LCase(_iNode.InnerText) = LCase(MMP_Path) Then _EQ = True
+                    If LCase(_iNode.InnerText) = LCase(MMP_Path) Then Registered = True
                 Next
-                If _EQ Then
+                If Registered Then
                     MsgBox("The Mobile Management Pack you chose to register is already registered with iAdmin Mobile.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Error")
                 Else
                     Dim xNode As Xml.XmlNode = iDoc.CreateElement("Module")
@@ -536,19 +536,19 @@ Public Class IM_GettingStartedWizard
             Dim _iNode As Xml.XmlNode = iDoc.SelectSingleNode("//Assembly")
 
             ' The assembly name from the pack file is resolved against the pack's own folder.
-            Dim iAss As System.Reflection.Assembly = System.Reflection.Assembly.LoadFrom(MMP & _iNode.InnerText)
+            Dim MMPAssembly As System.Reflection.Assembly = System.Reflection.Assembly.LoadFrom(MMP & _iNode.InnerText)
 
             _iNode = iDoc.SelectSingleNode("//Instance")
 
-            Dim iObj As Object = iAss.CreateInstance(_iNode.InnerText)
+            Dim iObj As Object = MMPAssembly.CreateInstance(_iNode.InnerText)
             ' This is a late-bound call. The instance must expose a Configure member that returns
             ' a Form, or the call fails at run time.
-            Dim dWin As Form = iObj.Configure
-            dWin.StartPosition = FormStartPosition.CenterParent
+            Dim ConfigForm As Form = iObj.Configure
+            ConfigForm.StartPosition = FormStartPosition.CenterParent
 
             ' The dialog is modal and owned by the wizard, so the wizard stays blocked until it
             ' closes.
-            dWin.ShowDialog(Me)
+            ConfigForm.ShowDialog(Me)
 
             _iNode = Nothing
             iDoc = Nothing
