@@ -8,7 +8,7 @@ Public Class IM_About
     End Sub
 
     Private Sub ABOUT_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ABOUT_Close.Click
-        ' Disposing the form also closes it, ending the About dialog.
+        ' Closing the form ends the About dialog.
         Close()
     End Sub
 End Class
