@@ -37,7 +37,7 @@ namespace activelock1884
                     return;
                 foreach (__ActiveLock_SinkHelper activeLockSinkHelper in this.m_aEventSinkHelpers)
                     this.m_ConnectionPoint.Unadvise(activeLockSinkHelper.m_dwCookie);
-                Marshal.ReleaseComObject((object) this.m_ConnectionPoint);
+                Marshal.ReleaseComObject(this.m_ConnectionPoint);
             }
             catch (Exception)
             {

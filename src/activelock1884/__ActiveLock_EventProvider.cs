@@ -21,11 +21,11 @@ namespace activelock1884
         /// </summary>
         private void Init()
         {
-            UCOMIConnectionPoint ppCP = (UCOMIConnectionPoint) null;
+            UCOMIConnectionPoint ppCP = null;
             Guid riid = new Guid(new byte[16]
-            {40, 235, 182, 28, 197, (byte) 177, (byte) 235, (byte) 79, 178, (byte) 172, (byte) 110, (byte) 253, (byte) 78, (byte) 190, (byte) 158, (byte) 138});
+            {40, 235, 182, 28, 197, 177, 235, 79, 178, 172, 110, 253, 78, 190, 158, 138});
             this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out ppCP);
-            this.m_ConnectionPoint = (UCOMIConnectionPoint) ppCP;
+            this.m_ConnectionPoint = ppCP;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 
@@ -46,10 +46,10 @@ namespace activelock1884
                 int pdwCookie = 0;
                 // If Advise throws, the sink is never listed, so every listed sink has a valid
                 // cookie.
-                this.m_ConnectionPoint.Advise((object) activeLockSinkHelper, out pdwCookie);
+                this.m_ConnectionPoint.Advise(activeLockSinkHelper, out pdwCookie);
                 activeLockSinkHelper.m_dwCookie = pdwCookie;
                 activeLockSinkHelper.m_InvalidDateDelegate = handler;
-                this.m_aEventSinkHelpers.Add((object) activeLockSinkHelper);
+                this.m_aEventSinkHelpers.Add(activeLockSinkHelper);
             }
             finally
             {
@@ -76,7 +76,7 @@ namespace activelock1884
                     __ActiveLock_SinkHelper activeLockSinkHelper = (__ActiveLock_SinkHelper) this.m_aEventSinkHelpers[index];
                     // Sinks made for other events have a null InvalidDate delegate, so they are
                     // skipped.
-                    if (activeLockSinkHelper.m_InvalidDateDelegate != null && (bool) activeLockSinkHelper.m_InvalidDateDelegate.Equals((object) handler))
+                    if (activeLockSinkHelper.m_InvalidDateDelegate != null && activeLockSinkHelper.m_InvalidDateDelegate.Equals(handler))
                     {
                         this.m_aEventSinkHelpers.RemoveAt(index);
                         this.m_ConnectionPoint.Unadvise(activeLockSinkHelper.m_dwCookie);
@@ -85,9 +85,9 @@ namespace activelock1884
                         // fields makes the next add call Init.
                         if (count <= 1)
                         {
-                            Marshal.ReleaseComObject((object) this.m_ConnectionPoint);
-                            this.m_ConnectionPoint = (UCOMIConnectionPoint) null;
-                            this.m_aEventSinkHelpers = (ArrayList) null;
+                            Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                            this.m_ConnectionPoint = null;
+                            this.m_aEventSinkHelpers = null;
                             break;
                         }
                         else
@@ -117,10 +117,10 @@ namespace activelock1884
                     this.Init();
                 __ActiveLock_SinkHelper activeLockSinkHelper = new __ActiveLock_SinkHelper();
                 int pdwCookie = 0;
-                this.m_ConnectionPoint.Advise((object) activeLockSinkHelper, out pdwCookie);
+                this.m_ConnectionPoint.Advise(activeLockSinkHelper, out pdwCookie);
                 activeLockSinkHelper.m_dwCookie = pdwCookie;
                 activeLockSinkHelper.m_TransferenceDelegate = handler;
-                this.m_aEventSinkHelpers.Add((object) activeLockSinkHelper);
+                this.m_aEventSinkHelpers.Add(activeLockSinkHelper);
             }
             finally
             {
@@ -144,7 +144,7 @@ namespace activelock1884
                 while (true)
                 {
                     __ActiveLock_SinkHelper activeLockSinkHelper = (__ActiveLock_SinkHelper) this.m_aEventSinkHelpers[index];
-                    if (activeLockSinkHelper.m_TransferenceDelegate != null && (bool) activeLockSinkHelper.m_TransferenceDelegate.Equals((object) handler))
+                    if (activeLockSinkHelper.m_TransferenceDelegate != null && activeLockSinkHelper.m_TransferenceDelegate.Equals(handler))
                     {
                         this.m_aEventSinkHelpers.RemoveAt(index);
                         this.m_ConnectionPoint.Unadvise(activeLockSinkHelper.m_dwCookie);
@@ -152,9 +152,9 @@ namespace activelock1884
                         // events. Otherwise the other handlers keep the connection point alive.
                         if (count <= 1)
                         {
-                            Marshal.ReleaseComObject((object) this.m_ConnectionPoint);
-                            this.m_ConnectionPoint = (UCOMIConnectionPoint) null;
-                            this.m_aEventSinkHelpers = (ArrayList) null;
+                            Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                            this.m_ConnectionPoint = null;
+                            this.m_aEventSinkHelpers = null;
                             break;
                         }
                         else
@@ -184,10 +184,10 @@ namespace activelock1884
                     this.Init();
                 __ActiveLock_SinkHelper activeLockSinkHelper = new __ActiveLock_SinkHelper();
                 int pdwCookie = 0;
-                this.m_ConnectionPoint.Advise((object) activeLockSinkHelper, out pdwCookie);
+                this.m_ConnectionPoint.Advise(activeLockSinkHelper, out pdwCookie);
                 activeLockSinkHelper.m_dwCookie = pdwCookie;
                 activeLockSinkHelper.m_RegistrationDelegate = handler;
-                this.m_aEventSinkHelpers.Add((object) activeLockSinkHelper);
+                this.m_aEventSinkHelpers.Add(activeLockSinkHelper);
             }
             finally
             {
@@ -211,7 +211,7 @@ namespace activelock1884
                 while (true)
                 {
                     __ActiveLock_SinkHelper activeLockSinkHelper = (__ActiveLock_SinkHelper) this.m_aEventSinkHelpers[index];
-                    if (activeLockSinkHelper.m_RegistrationDelegate != null && (bool) activeLockSinkHelper.m_RegistrationDelegate.Equals((object) handler))
+                    if (activeLockSinkHelper.m_RegistrationDelegate != null && activeLockSinkHelper.m_RegistrationDelegate.Equals(handler))
                     {
                         this.m_aEventSinkHelpers.RemoveAt(index);
                         this.m_ConnectionPoint.Unadvise(activeLockSinkHelper.m_dwCookie);
@@ -220,9 +220,9 @@ namespace activelock1884
                         // is 2 and the point stays.
                         if (count <= 1)
                         {
-                            Marshal.ReleaseComObject((object) this.m_ConnectionPoint);
-                            this.m_ConnectionPoint = (UCOMIConnectionPoint) null;
-                            this.m_aEventSinkHelpers = (ArrayList) null;
+                            Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                            this.m_ConnectionPoint = null;
+                            this.m_aEventSinkHelpers = null;
                             break;
                         }
                         else

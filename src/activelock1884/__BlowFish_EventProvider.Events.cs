@@ -24,7 +24,7 @@ namespace activelock1884
                     return;
                 foreach (__BlowFish_SinkHelper blowFishSinkHelper in this.m_aEventSinkHelpers)
                     this.m_ConnectionPoint.Unadvise(blowFishSinkHelper.m_dwCookie);
-                Marshal.ReleaseComObject((object) this.m_ConnectionPoint);
+                Marshal.ReleaseComObject(this.m_ConnectionPoint);
             }
             catch (Exception)
             {

@@ -21,11 +21,11 @@ namespace activelock1884
         /// </summary>
         private void Init()
         {
-            UCOMIConnectionPoint ppCP = (UCOMIConnectionPoint) null;
+            UCOMIConnectionPoint ppCP = null;
             Guid riid = new Guid(new byte[16]
-            {159, 191, 135, 246, byte.MaxValue, 103, 113, (byte) 68, 137, 124, 7, 63, 128, 52, 30, 41});
+            {159, 191, 135, 246, byte.MaxValue, 103, 113, 68, 137, 124, 7, 63, 128, 52, 30, 41});
             this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out ppCP);
-            this.m_ConnectionPoint = (UCOMIConnectionPoint) ppCP;
+            this.m_ConnectionPoint = ppCP;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 
@@ -46,10 +46,10 @@ namespace activelock1884
                 int pdwCookie = 0;
                 // If Advise throws, the sink never enters the list, so remove never meets an
                 // unadvised cookie.
-                this.m_ConnectionPoint.Advise((object) blowFishSinkHelper, out pdwCookie);
+                this.m_ConnectionPoint.Advise(blowFishSinkHelper, out pdwCookie);
                 blowFishSinkHelper.m_dwCookie = pdwCookie;
                 blowFishSinkHelper.m_ProgressDelegate = handler;
-                this.m_aEventSinkHelpers.Add((object) blowFishSinkHelper);
+                this.m_aEventSinkHelpers.Add(blowFishSinkHelper);
             }
             finally
             {
@@ -74,7 +74,7 @@ namespace activelock1884
                 while (true)
                 {
                     __BlowFish_SinkHelper blowFishSinkHelper = (__BlowFish_SinkHelper) this.m_aEventSinkHelpers[index];
-                    if (blowFishSinkHelper.m_ProgressDelegate != null && (bool) blowFishSinkHelper.m_ProgressDelegate.Equals((object) handler))
+                    if (blowFishSinkHelper.m_ProgressDelegate != null && blowFishSinkHelper.m_ProgressDelegate.Equals(handler))
                     {
                         this.m_aEventSinkHelpers.RemoveAt(index);
                         this.m_ConnectionPoint.Unadvise(blowFishSinkHelper.m_dwCookie);
@@ -82,9 +82,9 @@ namespace activelock1884
                         // empty. Both fields are then cleared, so the next add runs Init again.
                         if (count <= 1)
                         {
-                            Marshal.ReleaseComObject((object) this.m_ConnectionPoint);
-                            this.m_ConnectionPoint = (UCOMIConnectionPoint) null;
-                            this.m_aEventSinkHelpers = (ArrayList) null;
+                            Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                            this.m_ConnectionPoint = null;
+                            this.m_aEventSinkHelpers = null;
                             break;
                         }
                         else
