@@ -59,8 +59,8 @@ public static extern int LogonUserA([MarshalAs(UnmanagedType.VBByRefStr)] ref st
     // Only parts 0 and 1 are used: part 0 is the domain and part 1 the user. Text after a second
     // backslash is ignored.
     string[] arrDomain=Strings.Split(UserName,@"\",-1,CompareMethod.Binary);    
-    IntPtr tokenHandle=new System.IntPtr(System.IntPtr.Zero.ToInt32());
-    IntPtr duplicateTokenHandle = new System.IntPtr(System.IntPtr.Zero.ToInt32());
+    IntPtr tokenHandle=IntPtr.Zero;
+    IntPtr duplicateTokenHandle = IntPtr.Zero;
     bool bResult=false;    
     // This drops any impersonation on the thread, so the logon runs under the process identity. If
     // it fails, no logon is tried and the call reports bad credentials.
@@ -136,7 +136,7 @@ public static extern int LogonUserA([MarshalAs(UnmanagedType.VBByRefStr)] ref st
    // "SRV1". "jsmith.SRV1" leaves the domain empty. A name with no dot leaves the server empty.
    arrDomain=Strings.Split(UserName,@".",-1,CompareMethod.Binary);
    i=0;
-   uboundDomain=Information.UBound((Array)arrDomain);
+   uboundDomain=Information.UBound(arrDomain);
    for (i=0;i<=uboundDomain;i++) 
     { 
      if (i==0)
@@ -267,7 +267,7 @@ try
     // The Assembly value is resolved next to the descriptor. For "C:\MMP\Foo\Foo.xml" the
     // directory is "C:\MMP\Foo\" followed by the Assembly text.
     string[] arrString=Strings.Split(xNodeModule.InnerText,@"\",-1,CompareMethod.Binary);
-    int uboundTrim=Information.UBound((Array)arrString) - 1;
+    int uboundTrim=Information.UBound(arrString) - 1;
     for (i=0;i<=uboundTrim;i++)
      {
       directory=directory + arrString[i] + @"\";                    
@@ -278,22 +278,22 @@ try
 
    xNodeSrv=xmlDocMMP.SelectSingleNode("//Instance");
    object mmpInstance=RuntimeHelpers.GetObjectValue(mmpAssembly.CreateInstance(xNodeSrv.InnerText));   
-    Array arrMMPArgs=Strings.Split(MMP_Args,"|",-1,CompareMethod.Binary);
+    string[] arrMMPArgs=Strings.Split(MMP_Args,"|",-1,CompareMethod.Binary);
 
     // The checks run in order: device managed, user allowed on the server, MMP enabled on the
     // server. The first one that fails returns its error page.
-    if(!IAM_Security_IsValidDevice(StringType.FromObject(arrMMPArgs.GetValue(0)))){
-      result=StringType.FromObject(IAM_Error_IsValidDevice(StringType.FromObject(arrMMPArgs.GetValue(0))));
+    if(!IAM_Security_IsValidDevice(arrMMPArgs[0])){
+      result=StringType.FromObject(IAM_Error_IsValidDevice(arrMMPArgs[0]));
       break;
     }
-    else if(!IAM_Security_IsValidAccess(StringType.FromObject(arrMMPArgs.GetValue(0)),LoggedOnUser))
+    else if(!IAM_Security_IsValidAccess(arrMMPArgs[0],LoggedOnUser))
       {
-        result=StringType.FromObject(IAM_Error_IsValidAccess(StringType.FromObject(arrMMPArgs.GetValue(0)),LoggedOnUser));
+        result=StringType.FromObject(IAM_Error_IsValidAccess(arrMMPArgs[0],LoggedOnUser));
         break;
       }
-      else if(!IAM_Security_IsValidMMP(StringType.FromObject(arrMMPArgs.GetValue(0)),MMP_Name))
+      else if(!IAM_Security_IsValidMMP(arrMMPArgs[0],MMP_Name))
        {
-         result=StringType.FromObject(IAM_Error_IsValidMMP(StringType.FromObject(arrMMPArgs.GetValue(0)),MMP_Name));
+         result=StringType.FromObject(IAM_Error_IsValidMMP(arrMMPArgs[0],MMP_Name));
          break;
        }
     
