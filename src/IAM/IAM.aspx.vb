@@ -27,8 +27,8 @@ Public Class IAM
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim MMPName, Response1, Action, Args As String
-        Dim MMPNameF, Response2, ActionF, ArgsF As String
+        Dim MMPName, Action, Args As String
+        Dim MMPNameF, ActionF, ArgsF As String
         Dim Authenticated As String
 
         Dim NVC As System.Collections.Specialized.NameValueCollection
@@ -107,11 +107,9 @@ Public Class IAM
 
                 'user authenticated
                 If MMPName <> "" Then
-                    Response1 = iAdminMMP.IAM_MMP_Handler(MMPName, Action, Args, NVC, iAD)
-                    Response.Write(Response1)
+                    Response.Write(iAdminMMP.IAM_MMP_Handler(MMPName, Action, Args, NVC, iAD))
                 ElseIf MMPNameF <> "" Then
-                    Response2 = iAdminMMP.IAM_MMP_Handler(MMPNameF, ActionF, ArgsF, NVC, iAD)
-                    Response.Write(Response2)
+                    Response.Write(iAdminMMP.IAM_MMP_Handler(MMPNameF, ActionF, ArgsF, NVC, iAD))
                 Else
                     Response.Write("Malformed Request. Error. Please contact us at support@vendor.example")
                 End If
@@ -177,8 +175,6 @@ Public Class IAM
         Dim tSL() As String
         SL = Split(Data, "@")
         Dim i As Integer
-
-        Dim iAdmin As New iAdminMMP.MMP
 
         i = 0
 
