@@ -97,19 +97,19 @@ Public Class IAM
 
                 End Select
             Else
-                Dim iAD As String
+                Dim iAdminUser As String
 
-                iAD = IAM_AuthUser()
-                If iAD Is Nothing Then
+                iAdminUser = IAM_AuthUser()
+                If iAdminUser Is Nothing Then
                     Response.Write(IAM_DISP_Main())
                     Exit Sub
                 End If
 
                 'user authenticated
                 If MMPName <> "" Then
-                    Response.Write(iAdminMMP.IAM_MMP_Handler(MMPName, Action, Args, NVC, iAD))
+                    Response.Write(iAdminMMP.IAM_MMP_Handler(MMPName, Action, Args, NVC, iAdminUser))
                 ElseIf MMPNameF <> "" Then
-                    Response.Write(iAdminMMP.IAM_MMP_Handler(MMPNameF, ActionF, ArgsF, NVC, iAD))
+                    Response.Write(iAdminMMP.IAM_MMP_Handler(MMPNameF, ActionF, ArgsF, NVC, iAdminUser))
                 Else
                     Response.Write("Malformed Request. Error. Please contact us at support@vendor.example")
                 End If
@@ -171,9 +171,9 @@ Public Class IAM
 
     Function IAM_DISP_ServerList(ByVal Data As String, ByVal LoggedOnAs As String)
         Dim server As String
-        Dim SL() As String
-        Dim tSL() As String
-        SL = Split(Data, "@")
+        Dim Servers() As String
+        Dim ServerFields() As String
+        Servers = Split(Data, "@")
         Dim i As Integer
 
         i = 0
@@ -189,12 +189,12 @@ Public Class IAM
                "<td height='23' width='198' colspan='2'><p align='left'><font size='1'><img border='0' src='iAdminLogoSm.gif' width='116' height='17' align='right'></font></td>" & _
                "</tr>"
 
-            For Each server In SL
-                tSL = Split(server, "~")
-                mainEndData = mainEndData & "<tr><td width='198' height='20' colspan='2'><b><font size='2'>" & tSL(0) & " (" & tSL(1) & ")" & "</font></b></td></tr>"
+            For Each server In Servers
+                ServerFields = Split(server, "~")
+                mainEndData = mainEndData & "<tr><td width='198' height='20' colspan='2'><b><font size='2'>" & ServerFields(0) & " (" & ServerFields(1) & ")" & "</font></b></td></tr>"
 
-                For i = 2 To UBound(tSL)
-                    mainEndData = mainEndData & "<tr><td width='32' height='20' align='right'><img border='0' src='" & iAdminMMP.IAM_MMP_Icon(tSL(i)) & "' width='16' height='16'></td><td width='162' height='20'><font size='2'><a href='IAM.aspx?MMP=" & tSL(i) & "&Action=Default&Args=" & tSL(1) & "'>" & tSL(i) & "</a></font></td></tr>"
+                For i = 2 To UBound(ServerFields)
+                    mainEndData = mainEndData & "<tr><td width='32' height='20' align='right'><img border='0' src='" & iAdminMMP.IAM_MMP_Icon(ServerFields(i)) & "' width='16' height='16'></td><td width='162' height='20'><font size='2'><a href='IAM.aspx?MMP=" & ServerFields(i) & "&Action=Default&Args=" & ServerFields(1) & "'>" & ServerFields(i) & "</a></font></td></tr>"
                 Next
             Next
 
