@@ -186,7 +186,7 @@ public object IAM_List(string UserLoggedOn)
  XmlDocument xmlDoc=new XmlDocument();
  xmlDoc.Load(Application.StartupPath+ @"\ServerConfig.xml");
  XmlNode xNodeList;
-    XmlNode xNodeServer;
+    XmlNode xNodeMMPs;
     foreach (XmlNode xNodeUser in xmlDoc.SelectNodes("//User"))
     {
 
@@ -211,8 +211,8 @@ public object IAM_List(string UserLoggedOn)
                     if (StringType.StrCmp(xNodeDevice.ChildNodes[0].InnerText, xNodeServerDevice.InnerText, false) == 0)
                     {
 
-                        xNodeServer = xNodeDevice.ChildNodes[2]; //MMPs
-                        foreach (XmlNode xNodeMMP in xNodeServer)
+                        xNodeMMPs = xNodeDevice.ChildNodes[2]; //MMPs
+                        foreach (XmlNode xNodeMMP in xNodeMMPs)
                         {
                             list = list + xNodeMMP.InnerText + "~"; //MMPs
                         }
@@ -299,24 +299,24 @@ try
     
     // All four arguments are passed by reference, so Request may change them. The values are
     // copied back into the locals after the call.
-    bool[] arrByte = new Boolean[]{true,true,true,true};
-    object[] arrObject = new Object[] {MMP_Action,MMP_Args,MMP_Form,LoggedOnUser};
-    object returnValue=NewLateBinding.LateGet(mmpInstance,null,"Request",arrObject,null,null,arrByte);
-    if(arrByte[3])
+    bool[] copyBack = new Boolean[]{true,true,true,true};
+    object[] requestArgs = new Object[] {MMP_Action,MMP_Args,MMP_Form,LoggedOnUser};
+    object returnValue=NewLateBinding.LateGet(mmpInstance,null,"Request",requestArgs,null,null,copyBack);
+    if(copyBack[3])
     {
-      LoggedOnUser=StringType.FromObject(arrObject[3]);
+      LoggedOnUser=StringType.FromObject(requestArgs[3]);
     }
-    if(arrByte[2])
+    if(copyBack[2])
     { 
-      MMP_Form=(NameValueCollection)arrObject[2];
+      MMP_Form=(NameValueCollection)requestArgs[2];
     }
-    if(arrByte[1])
+    if(copyBack[1])
     {
-      MMP_Args=StringType.FromObject(arrObject[1]);
+      MMP_Args=StringType.FromObject(requestArgs[1]);
     }
-    if(arrByte[0])
+    if(copyBack[0])
     {
-      MMP_Action=StringType.FromObject(arrObject[0]);
+      MMP_Action=StringType.FromObject(requestArgs[0]);
     }
     result=StringType.FromObject(returnValue);
     break;
