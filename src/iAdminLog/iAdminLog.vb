@@ -5,10 +5,10 @@ Imports System.Xml
 Public Class iAdminLog
 	Public Function ReadLog() As Collection
 		Dim xmlSettings As New System.Xml.XmlDocument
-		Dim xmlReader As System.Xml.XmlNode
+		Dim xmlEntry As System.Xml.XmlNode
 		Dim LogEntries As System.Xml.XmlNodeList
 		Dim LogEntry As New iAdminLogEntry
-		Dim sReturn As New Collection
+		Dim Entries As New Collection
 		Dim idx As Integer = 0
 		' Stops Load from fetching external resources named in the file.
 		xmlSettings.XmlResolver = Nothing
@@ -23,25 +23,25 @@ Public Class iAdminLog
 			xmlSettings.Load(Application.StartupPath & "\Logs\" & Format(Now, "yyyy-MM-dd") & ".xml")
 		End Try
 		LogEntries = xmlSettings.SelectNodes("//Entry")
-		For Each xmlReader In LogEntries
+		For Each xmlEntry In LogEntries
 			LogEntry = New iAdminLogEntry
 			' Fields are read by child position, so the order must match WriteLogEntry: Date,
 			' Time, Type, Source, Message.
-			LogEntry.EntryDate = xmlReader.ChildNodes(0).InnerText
-			LogEntry.EntryTime = xmlReader.ChildNodes(1).InnerText
-			LogEntry.EntryType = xmlReader.ChildNodes(2).InnerText
-			LogEntry.EntrySource = xmlReader.ChildNodes(3).InnerText
-			LogEntry.EntryMessage = xmlReader.ChildNodes(4).InnerText
+			LogEntry.EntryDate = xmlEntry.ChildNodes(0).InnerText
+			LogEntry.EntryTime = xmlEntry.ChildNodes(1).InnerText
+			LogEntry.EntryType = xmlEntry.ChildNodes(2).InnerText
+			LogEntry.EntrySource = xmlEntry.ChildNodes(3).InnerText
+			LogEntry.EntryMessage = xmlEntry.ChildNodes(4).InnerText
 			' Keys are the running index as text ("0", "1", ...), which keeps them unique within
 			' the Collection.
-			sReturn.Add(LogEntry, CStr(idx))
+			Entries.Add(LogEntry, CStr(idx))
 			idx = idx + 1
 		Next
-		Return sReturn
+		Return Entries
 	End Function
 	Public Function WriteLogEntry(ByVal Type As String, ByVal Source As String, ByVal Message As String)
 		Dim xmlSettings As New System.Xml.XmlDocument
-		Dim xmlShortcut As System.Xml.XmlNode
+		Dim xmlField As System.Xml.XmlNode
 		Dim xmlElement As System.Xml.XmlNode
 		Dim xmlLog As System.Xml.XmlNode
 
@@ -58,25 +58,25 @@ Public Class iAdminLog
 		xmlLog = xmlSettings.SelectSingleNode("Log")
 		xmlElement = xmlSettings.CreateElement("Entry")
 
-		xmlShortcut = xmlSettings.CreateElement("Date")
-		xmlShortcut.AppendChild(xmlSettings.CreateTextNode(Format(Now, "MM/dd/yyyy")))
-		xmlElement.AppendChild(xmlShortcut)
+		xmlField = xmlSettings.CreateElement("Date")
+		xmlField.AppendChild(xmlSettings.CreateTextNode(Format(Now, "MM/dd/yyyy")))
+		xmlElement.AppendChild(xmlField)
 
-		xmlShortcut = xmlSettings.CreateElement("Time")
-		xmlShortcut.AppendChild(xmlSettings.CreateTextNode(Format(Now, "HH:mm:ss")))
-		xmlElement.AppendChild(xmlShortcut)
+		xmlField = xmlSettings.CreateElement("Time")
+		xmlField.AppendChild(xmlSettings.CreateTextNode(Format(Now, "HH:mm:ss")))
+		xmlElement.AppendChild(xmlField)
 
-		xmlShortcut = xmlSettings.CreateElement("Type")
-		xmlShortcut.AppendChild(xmlSettings.CreateTextNode(Type))
-		xmlElement.AppendChild(xmlShortcut)
+		xmlField = xmlSettings.CreateElement("Type")
+		xmlField.AppendChild(xmlSettings.CreateTextNode(Type))
+		xmlElement.AppendChild(xmlField)
 
-		xmlShortcut = xmlSettings.CreateElement("Source")
-		xmlShortcut.AppendChild(xmlSettings.CreateTextNode(Source))
-		xmlElement.AppendChild(xmlShortcut)
+		xmlField = xmlSettings.CreateElement("Source")
+		xmlField.AppendChild(xmlSettings.CreateTextNode(Source))
+		xmlElement.AppendChild(xmlField)
 
-		xmlShortcut = xmlSettings.CreateElement("Message")
-		xmlShortcut.AppendChild(xmlSettings.CreateTextNode(Message))
-		xmlElement.AppendChild(xmlShortcut)
+		xmlField = xmlSettings.CreateElement("Message")
+		xmlField.AppendChild(xmlSettings.CreateTextNode(Message))
+		xmlElement.AppendChild(xmlField)
 
 		xmlLog.AppendChild(xmlElement)
 		xmlSettings.Save(Application.StartupPath & "\Logs\" & Format(Now, "yyyy-MM-dd") & ".xml")
