@@ -84,7 +84,7 @@ ErrorHandler:
 
             'I have to make 2 calls since "0" is not accepted as the call
             'needs to be "Missing"
-            If CStr(MaxConnections) = "" Then
+            If MaxConnections = "" Then
                 ' Passing Missing leaves MaximumAllowed unset, so no connection limit is applied.
                 ' Type 0 creates a disk share.
                 Result = WMIShare.Create(SharePath, ShareName, 0, System.Reflection.Missing.Value, ShareDescription)
@@ -419,12 +419,12 @@ ErrorHandler:
         End Select
 
         ' Every field is HTML-encoded before it is placed into the page text.
-        Dim error_Dim As String = "<html><body topmargin='0' leftmargin='0' rightmargin='0' bottommargin='0' style='font-family: Arial'><table border='0' width='190' id='table1' height='124'><tr><td height='23' width='184' colspan='2'><p align='left'><font size='1'><img border='0' src='iAdminLogoSm.gif' width='116' height='17' align='right'></font></td></tr><tr><td width='184' height='20' colspan='2'><b><i>Error</i></b></td></tr><tr><td width='184' colspan='2' height='15'><font size='1'>&nbsp;</font></td></tr><tr><td width='180' colspan='2'><font size='2'><b>Source: </b>" & WebUtility.HtmlEncode(CStr(progError.Source)) & ":" & WebUtility.HtmlEncode(CStr(progError.Operation)) & _
+        Dim error_Dim As String = "<html><body topmargin='0' leftmargin='0' rightmargin='0' bottommargin='0' style='font-family: Arial'><table border='0' width='190' id='table1' height='124'><tr><td height='23' width='184' colspan='2'><p align='left'><font size='1'><img border='0' src='iAdminLogoSm.gif' width='116' height='17' align='right'></font></td></tr><tr><td width='184' height='20' colspan='2'><b><i>Error</i></b></td></tr><tr><td width='184' colspan='2' height='15'><font size='1'>&nbsp;</font></td></tr><tr><td width='180' colspan='2'><font size='2'><b>Source: </b>" & WebUtility.HtmlEncode(progError.Source) & ":" & WebUtility.HtmlEncode(progError.Operation) & _
         "</font></td></tr><tr><td width='184' height='15' colspan='2'><b><font size='2'>Description: </b>" & _
         WebUtility.HtmlEncode(CStr(progError.Number)) & _
         ": " & _
-        WebUtility.HtmlEncode(CStr(progError.Description)) & _
-        "</font></td></tr><tr><td width='184' height='15' colspan='2'><p align='center'><font size='1'>&nbsp;</font><br><font size='1'><a href='http://www.support.example/Support/Req.asp?Number=" & WebUtility.HtmlEncode(WebUtility.UrlEncode(CStr(progError.Number))) & "&Description=" & WebUtility.HtmlEncode(WebUtility.UrlEncode(CStr(progError.Description))) & "&Operation=" & WebUtility.HtmlEncode(WebUtility.UrlEncode(CStr(progError.Operation))) & "&Source=" & WebUtility.HtmlEncode(WebUtility.UrlEncode(CStr(progError.Source))) & "'>Report this Error</a><br>(Internet Access Required)</font></td></tr><tr><td width='184' height='15' colspan='2'><font size='1'>&nbsp;</font></td></tr><tr><td height='18' width='60'><font size='2'>&nbsp;</font></td><td height='18' width='120' valign='bottom'><p align='right'><font size='1'>ERROR</font><i><font size='2'>&nbsp; </font></i></td></tr></table></html>"
+        WebUtility.HtmlEncode(progError.Description) & _
+        "</font></td></tr><tr><td width='184' height='15' colspan='2'><p align='center'><font size='1'>&nbsp;</font><br><font size='1'><a href='http://www.support.example/Support/Req.asp?Number=" & WebUtility.HtmlEncode(WebUtility.UrlEncode(CStr(progError.Number))) & "&Description=" & WebUtility.HtmlEncode(WebUtility.UrlEncode(progError.Description)) & "&Operation=" & WebUtility.HtmlEncode(WebUtility.UrlEncode(progError.Operation)) & "&Source=" & WebUtility.HtmlEncode(WebUtility.UrlEncode(progError.Source)) & "'>Report this Error</a><br>(Internet Access Required)</font></td></tr><tr><td width='184' height='15' colspan='2'><font size='1'>&nbsp;</font></td></tr><tr><td height='18' width='60'><font size='2'>&nbsp;</font></td><td height='18' width='120' valign='bottom'><p align='right'><font size='1'>ERROR</font><i><font size='2'>&nbsp; </font></i></td></tr></table></html>"
 
         'Clear the error querry variable
         Err.Clear()
