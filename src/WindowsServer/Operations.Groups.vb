@@ -56,18 +56,18 @@ Partial Module Operations
     Friend Function Group_Enumerate(ByVal ServerName As String)
         Try
             Dim Counter As Integer = 0
-            Dim Keys As New Collection
+            Dim Groups As New Collection
             Dim GroupObj = GetObject("WinNT://" & ServerName)
             GroupObj.Filter = "group"
             For Each Group In GroupObj
                 ' The filter limits the enumeration, and the class check makes sure only group
                 ' objects are counted.
                 If Group.Class = "Group" Then
-                    Keys.Add(Group.Name, Counter)
+                    Groups.Add(Group.Name, Counter)
                     Counter = Counter + 1
                 End If
             Next
-            Return Keys
+            Return Groups
         Catch
             Select Case Err.Number
                 Case 13

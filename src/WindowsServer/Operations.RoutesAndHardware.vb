@@ -124,13 +124,13 @@ ErrorHandler:
             Dim Count As Integer = 0
             Dim Adapters As New Collection
             Dim objItem As Object
-            Dim objProcess As Object
+            Dim objAdapters As Object
             Dim objWMIService As Object
             objWMIService = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
             ' InterfaceIndex is an Integer, so it cannot break out of the quoted value.
-            objProcess = objWMIService.ExecQuery("SELECT * FROM Win32_NetworkAdapterConfiguration WHERE Index = '" & InterfaceIndex & "'")
+            objAdapters = objWMIService.ExecQuery("SELECT * FROM Win32_NetworkAdapterConfiguration WHERE Index = '" & InterfaceIndex & "'")
             Try
-                For Each objItem In objProcess
+                For Each objItem In objAdapters
                     ' Only the first match's first address is used. If IPAddress is null, the
                     ' inner Catch absorbs the error and the function returns Nothing.
                     Return objItem.IPAddress(0)
@@ -160,14 +160,14 @@ ErrorHandler:
         Try
             Dim Volumes As New Collection
             Dim ComponentCount As Integer = 0
-            Dim InstalledComponents As Object
+            Dim Disks As Object
             Dim objItem As Object
             Dim ciItem As LogicalDiskInfo
             Dim objWMIService As Object
             objWMIService = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
-            InstalledComponents = objWMIService.ExecQuery("Select * from Win32_LogicalDisk")
+            Disks = objWMIService.ExecQuery("Select * from Win32_LogicalDisk")
             Try
-                For Each objItem In InstalledComponents
+                For Each objItem In Disks
                     ' Only DriveType 3, a local disk, is kept. Network, removable and optical
                     ' drives are skipped, and they take no key number.
                     If objItem.DriveType = 3 Then
@@ -213,16 +213,16 @@ ErrorHandler:
     ''' </summary>
     Friend Function Hardware_Volume_ChangeName(ByVal ServerName As String, ByVal DeviceID As String, ByVal VolumeName As String)
         Try
-            Dim InstalledComponents As Object
+            Dim Disks As Object
             Dim objItem As Object
             Dim objWMIService As Object
             ' impersonate makes the write run under the caller's identity on the remote server.
             objWMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
             ' Backslashes are doubled before quotes are escaped. The other order would turn the
             ' added \' into \\', which ends the string early. For example, a'b becomes a\'b.
-            InstalledComponents = objWMIService.ExecQuery("Select * from Win32_LogicalDisk where DeviceID = '" & Replace(Replace(DeviceID, "\", "\\"), "'", "\'") & "'")
+            Disks = objWMIService.ExecQuery("Select * from Win32_LogicalDisk where DeviceID = '" & Replace(Replace(DeviceID, "\", "\\"), "'", "\'") & "'")
             Try
-                For Each objItem In InstalledComponents
+                For Each objItem In Disks
                     objItem.VolumeName = VolumeName
                     ' Put_ writes the change back to the server. Setting VolumeName alone changes
                     ' only the local copy.
@@ -250,17 +250,17 @@ ErrorHandler:
     Friend Function Hardware_Memory_Enumerate(ByVal ServerName As String)
         Try
             Dim Count As Integer = 0
-            Dim Volumes As New Collection
+            Dim MemoryArrays As New Collection
             Dim ciItem As MemoryInfo
             Dim objItem As Object
-            Dim objProperty As Object
-            Dim objProt As Object
+            Dim objArrays As Object
+            Dim ErrorCorrection As Object
             Dim PropVal As Object
             Dim objWMIService As Object
             objWMIService = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
-            objProperty = objWMIService.ExecQuery("Select * from Win32_PhysicalMemoryArray")
+            objArrays = objWMIService.ExecQuery("Select * from Win32_PhysicalMemoryArray")
             Try
-                For Each objItem In objProperty
+                For Each objItem In objArrays
                     ciItem = New MemoryInfo
                     PropVal = objItem.Location
                     Select Case PropVal
@@ -301,10 +301,10 @@ ErrorHandler:
                     End Select
                     ciItem.MI_MaxCapacity = objItem.MaxCapacity
                     ciItem.MI_MemoryDevices = objItem.MemoryDevices
-                    objProt = objItem.MemoryErrorCorrection
+                    ErrorCorrection = objItem.MemoryErrorCorrection
                     ' There is no Case Else here. A code outside 0 to 7 leaves
                     ' MI_MemoryErrorCorrection unset.
-                    Select Case objProt
+                    Select Case ErrorCorrection
                         Case 0
                             ciItem.MI_MemoryErrorCorrection = "Reserved"
                         Case 1
@@ -323,12 +323,12 @@ ErrorHandler:
                             ciItem.MI_MemoryErrorCorrection = "CRC"
                     End Select
                     ciItem.MI_Use = objItem.Use
-                    Volumes.Add(ciItem, CStr(Count))
+                    MemoryArrays.Add(ciItem, CStr(Count))
                     Count = Count + 1
                 Next
             Catch
             End Try
-            Return Volumes
+            Return MemoryArrays
         Catch
             Select Case Err.Number
                 Case 13

@@ -419,7 +419,7 @@ ErrorHandler:
         End Select
 
         ' Every field is HTML-encoded before it is placed into the page text.
-        Dim error_Dim As String = "<html><body topmargin='0' leftmargin='0' rightmargin='0' bottommargin='0' style='font-family: Arial'><table border='0' width='190' id='table1' height='124'><tr><td height='23' width='184' colspan='2'><p align='left'><font size='1'><img border='0' src='iAdminLogoSm.gif' width='116' height='17' align='right'></font></td></tr><tr><td width='184' height='20' colspan='2'><b><i>Error</i></b></td></tr><tr><td width='184' colspan='2' height='15'><font size='1'>&nbsp;</font></td></tr><tr><td width='180' colspan='2'><font size='2'><b>Source: </b>" & WebUtility.HtmlEncode(progError.Source) & ":" & WebUtility.HtmlEncode(progError.Operation) & _
+        Dim ErrorPage As String = "<html><body topmargin='0' leftmargin='0' rightmargin='0' bottommargin='0' style='font-family: Arial'><table border='0' width='190' id='table1' height='124'><tr><td height='23' width='184' colspan='2'><p align='left'><font size='1'><img border='0' src='iAdminLogoSm.gif' width='116' height='17' align='right'></font></td></tr><tr><td width='184' height='20' colspan='2'><b><i>Error</i></b></td></tr><tr><td width='184' colspan='2' height='15'><font size='1'>&nbsp;</font></td></tr><tr><td width='180' colspan='2'><font size='2'><b>Source: </b>" & WebUtility.HtmlEncode(progError.Source) & ":" & WebUtility.HtmlEncode(progError.Operation) & _
         "</font></td></tr><tr><td width='184' height='15' colspan='2'><b><font size='2'>Description: </b>" & _
         WebUtility.HtmlEncode(CStr(progError.Number)) & _
         ": " & _
@@ -429,7 +429,7 @@ ErrorHandler:
         'Clear the error querry variable
         Err.Clear()
 
-        Return error_Dim
+        Return ErrorPage
 
     End Function
 

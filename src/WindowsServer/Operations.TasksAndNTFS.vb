@@ -23,8 +23,8 @@ Partial Module Operations
         Try
 
             Dim objWMIService As Object
-            Dim objNewJob As Object
-            Dim objScheduledJob As Object
+            Dim objJobClass As Object
+            Dim ReturnCode As Object
             Dim JobID As Integer 'return integer
 
             'The task scheduler reports time in the bizarre partial GMT form:
@@ -86,13 +86,13 @@ Partial Module Operations
             End Select
 
             objWMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
-            objNewJob = objWMIService.Get("Win32_ScheduledJob")
+            objJobClass = objWMIService.Get("Win32_ScheduledJob")
             ' Eight asterisks fill the YYYYMMDD part so the job has no fixed date and repeats on
             ' the chosen days. The hour and minute follow, then seconds "00" and a UTC offset in
             ' minutes. Example: HH "15", MM "30" is mapped to "13" and gives
             ' "********133000.000000-420".
-            objScheduledJob = objNewJob.Create(Command, "********" & HH & MM & "00.000000-420", True, DaysOfWeek, Missing.Value, True, JobID)
-            If objScheduledJob <> 0 Then Return WMIMethodError("Win32_ScheduledJob.Create", objScheduledJob)
+            ReturnCode = objJobClass.Create(Command, "********" & HH & MM & "00.000000-420", True, DaysOfWeek, Missing.Value, True, JobID)
+            If ReturnCode <> 0 Then Return WMIMethodError("Win32_ScheduledJob.Create", ReturnCode)
             Return JobID
 
         Catch ex As Exception
@@ -124,14 +124,14 @@ Partial Module Operations
         Try
 
             Dim objWMIService As Object
-            Dim objTemp As Object
+            Dim objJob As Object
             Dim DeleteResult As Integer
 
             objWMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
             ' JobID is pasted into the object path as is, so it must be the numeric ID the
             ' scheduler gave the job.
-            objTemp = objWMIService.Get("Win32_ScheduledJob.JobID=" & JobID)
-            DeleteResult = objTemp.Delete()
+            objJob = objWMIService.Get("Win32_ScheduledJob.JobID=" & JobID)
+            DeleteResult = objJob.Delete()
 
         Catch ex As Exception
             Select Case Err.Number
@@ -161,7 +161,7 @@ Partial Module Operations
             Dim objWMIService As Object
             Dim objItems As Object
             Dim objItem As Object
-            Dim objTemp As Object
+            Dim objJob As Object
 
             objWMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
             objItems = objWMIService.ExecQuery("Select * from Win32_ScheduledJob")
@@ -170,8 +170,8 @@ Partial Module Operations
             For Each objItem In objItems
                 ' Each job is fetched again by its JobID key, and that fetched instance is the one
                 ' deleted.
-                objTemp = objWMIService.Get("Win32_ScheduledJob.JobID=" & objItem.JobID)
-                objTemp.Delete()
+                objJob = objWMIService.Get("Win32_ScheduledJob.JobID=" & objItem.JobID)
+                objJob.Delete()
             Next
 
         Catch ex As Exception
@@ -286,7 +286,7 @@ Partial Module Operations
         Dim b_EXECUTE As Boolean = False 'for Traverse Folder / Execute File
         Dim b_DELETESUBFOLDERSANDFILES As Boolean = False
         Dim b_ATTRIBUTESREAD As Boolean = False
-        Dim b_ADRIBUTESWRITE As Boolean = False
+        Dim b_ATTRIBUTESWRITE As Boolean = False
 
         'our ojb collection that we're returning
         Dim objobject As Object 'in enum function
@@ -310,16 +310,16 @@ Partial Module Operations
 
         'grab the security descriptor first
 
-        Dim o_SA As Object
+        Dim objSD As Object
 
         ' From here every error is skipped, and this function never returns a WinError. A failed
         ' read shows up only as fewer entries or an empty collection.
         On Error Resume Next
         ' Only Path reaches the lookup, so it must locate the file or folder on its own.
-        o_SA = objADsSecurityUtility.GetSecurityDescriptor("FILE://" & Path)
+        objSD = objADsSecurityUtility.GetSecurityDescriptor("FILE://" & Path)
 
         ' Obtain the DACL.
-        Dim dacl As Object = o_SA.DiscretionaryAcl
+        Dim dacl As Object = objSD.DiscretionaryAcl
 
 
         For Each objEntry As Object In dacl
@@ -440,15 +440,15 @@ Partial Module Operations
             End If
 
             If (objEntry.AccessMask And 256) Then
-                b_ADRIBUTESWRITE = True
+                b_ATTRIBUTESWRITE = True
             Else
-                b_ADRIBUTESWRITE = False
+                b_ATTRIBUTESWRITE = False
             End If
 
             'calculate quickly the basic standards
             If b_DELETE And b_PERMISSIONSREAD And b_PERMISSIONSCHANGE And b_TAKEOWNERSHIP And b_READ And b_WRITE And _
             b_APPENDDATA And b_EXTENDEDATTRIBUTESREAD And b_EXTENDEDATTRIBUTESWRITE And b_EXECUTE And _
-            b_DELETESUBFOLDERSANDFILES And b_ATTRIBUTESREAD And b_ADRIBUTESWRITE Then
+            b_DELETESUBFOLDERSANDFILES And b_ATTRIBUTESREAD And b_ATTRIBUTESWRITE Then
                 ' Summary flags are only ever set to True. A right granted by any ACE of a trustee
                 ' stays shown.
                 objResultNTFSACE.NA_FullControl = True
@@ -457,7 +457,7 @@ Partial Module Operations
             'TAKE OUT THE FULL DELETE
             If b_DELETE And b_PERMISSIONSREAD And b_READ And b_WRITE And _
             b_APPENDDATA And b_EXTENDEDATTRIBUTESREAD And b_EXTENDEDATTRIBUTESWRITE And b_EXECUTE And _
-            b_ATTRIBUTESREAD And b_ADRIBUTESWRITE Then
+            b_ATTRIBUTESREAD And b_ATTRIBUTESWRITE Then
                 objResultNTFSACE.NA_Modify = True
             End If
 
@@ -465,7 +465,7 @@ Partial Module Operations
                 objResultNTFSACE.NA_Read = True
             End If
 
-            If b_WRITE And b_APPENDDATA And b_EXTENDEDATTRIBUTESWRITE And b_ADRIBUTESWRITE Then
+            If b_WRITE And b_APPENDDATA And b_EXTENDEDATTRIBUTESWRITE And b_ATTRIBUTESWRITE Then
                 objResultNTFSACE.NA_Write = True
             End If
 

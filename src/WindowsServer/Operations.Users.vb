@@ -218,15 +218,15 @@ Partial Module Operations
     ' Description:  Deletes the given user
     '============================================================================
     Friend Function User_Delete(ByVal ServerName As String, ByVal UserName As String)
-        Dim objGroup As Object
+        Dim objComputer As Object
         Dim Result As WinError
 
         Try
             'Delete
-            objGroup = GetObject("WinNT://" & ServerName & ",computer")
+            objComputer = GetObject("WinNT://" & ServerName & ",computer")
             ' Deleting through the computer container takes effect at once; no SetInfo is needed.
             ' The "user" class keeps a group with the same name from being matched.
-            objGroup.Delete("user", UserName)
+            objComputer.Delete("user", UserName)
 
         Catch
             Select Case Err.Number
@@ -359,17 +359,17 @@ Partial Module Operations
     '               the member groups and returns it.
     '============================================================================
     Friend Function User_GroupMembership(ByVal ServerName As String, ByVal UserName As String)
-        Dim objGroup, objMember As Object
-        Dim coColl As New Collection
+        Dim objComputer, objMember As Object
+        Dim Groups As New Collection
         Dim i As Integer = 0
         Dim Result As WinError
 
         Try
             ' Binding the computer without a class suffix returns its whole container. The Filter
             ' keeps enumeration to groups, and the Class check below guards each item again.
-            objGroup = GetObject("WinNT://" & ServerName)
-            objGroup.Filter = "group"
-            For Each objItem As Object In objGroup
+            objComputer = GetObject("WinNT://" & ServerName)
+            objComputer.Filter = "group"
+            For Each objItem As Object In objComputer
                 If objItem.Class = "Group" Then
                     ' Every member of every group is enumerated, so the cost grows with the number
                     ' of groups times their members.
@@ -379,14 +379,14 @@ Partial Module Operations
                         If objMember.Name = UserName Then
                             ' Collection keys must be unique, so a running counter gives "0", "1",
                             ' and so on. Positional access to a Collection starts at 1, not 0.
-                            coColl.Add(objItem.Name, CStr(i))
+                            Groups.Add(objItem.Name, CStr(i))
                             i = i + 1
                         End If
                     Next
                 End If
             Next
             ' Returns an empty Collection when the user is in no group.
-            Return coColl
+            Return Groups
         Catch
             Select Case Err.Number
                 Case 13
@@ -477,7 +477,7 @@ Partial Module Operations
     '               Win32_ScheduledJob WMI class.
     '============================================================================
     Friend Function Task_Enumerate(ByVal ServerName As String)
-        Dim collColl As New Collection
+        Dim Jobs As New Collection
         Dim objWMI As Object
         Dim objColl As Object
         Dim objItem As Object
@@ -532,11 +532,11 @@ ErrorHandler:
 
             ' Keys follow the same counter scheme as User_GroupMembership: "0", "1", and so on.
             ' They stay unique within this call.
-            collColl.Add(WJ, CStr(count))
+            Jobs.Add(WJ, CStr(count))
             count = count + 1
         Next
         ' Returns an empty Collection when the computer has no scheduled jobs.
-        Return collColl
+        Return Jobs
     End Function
 
 #End Region
