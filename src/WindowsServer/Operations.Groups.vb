@@ -251,8 +251,7 @@ Partial Module Operations
     ''' </summary>
     Friend Function User_IsAccountDisabled(ByVal ServerName As String, ByVal UserName As String)
         Try
-            Dim WinNTString As String = "WinNT://" & ServerName & "/" & UserName & ",user"
-            Dim UserADSI = GetObject(WinNTString)
+            Dim UserADSI = GetObject("WinNT://" & ServerName & "/" & UserName & ",user")
             Dim UserFlags = UserADSI.Get("UserFlags")
             ' Bit 2 of UserFlags is the ADSI ADS_UF_ACCOUNTDISABLE flag.
             If CBool(UserFlags And 2) Then

@@ -121,8 +121,6 @@ ErrorHandler:
     End Function
     Friend Function Network_LookupInterface(ByVal ServerName As String, ByVal InterfaceIndex As Integer)
         Try
-            Dim Count As Integer = 0
-            Dim Adapters As New Collection
             Dim objItem As Object
             Dim objAdapters As Object
             Dim objWMIService As Object

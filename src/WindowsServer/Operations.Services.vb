@@ -67,7 +67,6 @@ ErrorHandler:
         Dim nIterator As Integer = 0
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
 
@@ -154,7 +153,6 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
 
@@ -203,7 +201,6 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
 
@@ -250,7 +247,6 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
 
@@ -295,7 +291,6 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
         Dim Result As Object
@@ -351,7 +346,6 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
 
@@ -421,7 +415,6 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
 

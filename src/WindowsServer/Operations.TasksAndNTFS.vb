@@ -289,7 +289,6 @@ Partial Module Operations
         Dim b_ATTRIBUTESWRITE As Boolean = False
 
         'our ojb collection that we're returning
-        Dim objobject As Object 'in enum function
         Dim objNTFSACECollection As Collection 'in enum function
         Dim objResultNTFSACE As NTFSACE
 
@@ -301,7 +300,6 @@ Partial Module Operations
         Dim objADsSecurityUtility As New ADSSECURITYLib.ADsSecurity
 
         'now create a colection of objects
-        objobject = New Object
         objNTFSACECollection = New Collection
 
         index = 1

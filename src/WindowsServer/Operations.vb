@@ -51,7 +51,7 @@ ErrorHandler:
         Next
     End Function
     Friend Function ServerConfig_ServerStartupCommands(ByVal ServerName As String) As Object
-        Dim TryConfig, WMI, col As Object
+        Dim WMI, col As Object
         Dim ServerStartupCommands As New Collection
         Dim objCount As Integer = 0
         Dim ssc As ServerStartupCommand
@@ -123,7 +123,7 @@ ErrorHandler:
         Return ServerStartupOptions
     End Function
     Friend Function ServerConfig_BootConfiguration(ByVal ServerName As String) As Object
-        Dim TryConfig, WMI, col As Object
+        Dim WMI, col As Object
         Dim Boots As New Collection
         Dim Boot As BootConfiguration
         Dim objCount As Integer = 0
@@ -199,7 +199,7 @@ ErrorHandler:
         Return RecOptions
     End Function
     Friend Function ServerConfig_InstalledHotfixes(ByVal ServerName As String) As Object
-        Dim TryConfig, WMI, col As Object
+        Dim WMI, col As Object
         Dim Hotfixes As New Collection
         Dim Hotfix As InstalledHotfix
         Dim objCount As Integer = 0
@@ -234,7 +234,7 @@ ErrorHandler:
         Return Hotfixes
     End Function
     Friend Function ServerConfig_InstalledSoftware(ByVal ServerName As String) As Object
-        Dim TryConfig, WMI, col As Object
+        Dim WMI, col As Object
         Dim InsSoftware As New Collection
         Dim Software As InstalledSoftware
         Dim objCount As Integer = 0
@@ -278,7 +278,7 @@ ErrorHandler:
         Return InsSoftware
     End Function
     Friend Function ServerConfig_SystemRole(ByVal ServerName As String) As Object
-        Dim TryConfig, WMI, col As Object
+        Dim WMI, col As Object
         Dim SysRole As String
         Try
             col = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
