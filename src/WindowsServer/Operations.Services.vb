@@ -1,4 +1,3 @@
-Imports Winapi = WindowsServer
 Imports System.DirectoryServices
 
 
@@ -40,7 +39,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
@@ -87,7 +86,7 @@ ErrorHandler:
                 Case Else
 
                     ' return error object
-                    Dim oWinError As New Winapi.WinError
+                    Dim oWinError As New WinError
                     With oWinError
                         .Description = Err.Description
                         .Number = Err.Number
@@ -181,7 +180,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
@@ -225,7 +224,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
@@ -272,7 +271,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
@@ -324,7 +323,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
@@ -393,7 +392,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
@@ -469,7 +468,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
