@@ -4,17 +4,17 @@ Partial Module Operations
     Friend Function Process_Create(ByVal ServerName As String, ByVal Process As String) As Object
         Dim ReturnCode As Integer
         Dim Handle As Integer
-        Dim [Class] As Object
+        Dim ProcessClass As Object
         Dim [Error] As WinError
         '==Pick up any errors.
 
         Try
             ' The moniker asks for impersonate level so the remote call runs under the caller's
             ' credentials; without it the Create method can be refused.
-            [Class] = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" + ServerName + "\root\cimv2:Win32_Process")
+            ProcessClass = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" + ServerName + "\root\cimv2:Win32_Process")
             ' Handle is passed by reference and receives the new process ID, though it is not
             ' returned to the caller.
-            ReturnCode = [Class].Create(Process, , , Handle)
+            ReturnCode = ProcessClass.Create(Process, , , Handle)
             If ReturnCode = 0 Then
                 Exit Function
             End If
@@ -39,16 +39,16 @@ Partial Module Operations
     End Function
     Friend Function Process_Terminate(ByVal ServerName As String, ByVal Process As Integer) As Object
         Dim Result As Object
-        Dim [object] As Object
+        Dim WMIService As Object
         Dim Query As Object
         Dim [Error] As WinError
         '==Pick up any errors.
 
         Try
-            [object] = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" + ServerName + "\root\cimv2")
+            WMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" + ServerName + "\root\cimv2")
             ' ProcessId comes from an Integer, so the quoted value inside the WQL string can only
             ' be digits.
-            Query = [object].ExecQuery("Select * from Win32_Process Where ProcessId = '" & CStr(Process) + "'")
+            Query = WMIService.ExecQuery("Select * from Win32_Process Where ProcessId = '" & CStr(Process) + "'")
             ' Failures while terminating are swallowed here, so a process that has already exited
             ' or refuses to stop does not produce a WinError.
             Try
@@ -106,7 +106,7 @@ Partial Module Operations
         Dim Devices As Object
         Dim Counter As Integer
         Dim Device As NetAdapterConfig
-        Dim [Object] As Object
+        Dim WMIService As Object
         Dim Interfaces As New Collection
         Dim Query As Object
         Dim [Error] As WinError
@@ -114,8 +114,8 @@ Partial Module Operations
         '==Pick up any errors.
 
         On Error GoTo Network_AdapterConfigurationError
-        [Object] = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
-        Query = [Object].ExecQuery("Select * from Win32_NetworkAdapter")
+        WMIService = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
+        Query = WMIService.ExecQuery("Select * from Win32_NetworkAdapter")
         '==Pick up any errors.
         Select Case Err.Number
             Case 13
@@ -175,14 +175,14 @@ Network_AdapterConfigurationError:
         Dim Counter As Integer = 0
         Dim Device As NetAdapterIPConfig
         Dim Interfaces As New Collection
-        Dim [Object] As Object
+        Dim WMIService As Object
         Dim Query As Object
         Dim [Error] As WinError
         '==Pick up any errors.
 
         On Error GoTo Network_IPConfigurationError
-        [Object] = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
-        Query = [Object].ExecQuery("SELECT * FROM Win32_NetworkAdapterConfiguration WHERE IPEnabled = True")
+        WMIService = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
+        Query = WMIService.ExecQuery("SELECT * FROM Win32_NetworkAdapterConfiguration WHERE IPEnabled = True")
         '==Pick up any errors.
         Select Case Err.Number
             Case 13
@@ -245,7 +245,7 @@ Network_IPConfigurationError:
         End Select
     End Function
     Friend Function Network_EnableDHCP(ByVal ServerName As String, ByVal DeviceID As Integer) As Object
-        Dim [object] As Object
+        Dim WMIService As Object
         Dim Query As Object
         Dim Results As Object
         Dim Result As Object
@@ -253,10 +253,10 @@ Network_IPConfigurationError:
 
         '==Pick up any errors.
         On Error GoTo Network_EnableDHCPError
-        [object] = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
+        WMIService = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
         ' Only IP-enabled adapters are searched, so an Index for a disabled adapter matches
         ' nothing and the function returns Nothing without changing anything.
-        Query = [object].ExecQuery("Select * from Win32_NetworkAdapterConfiguration where IPEnabled=TRUE")
+        Query = WMIService.ExecQuery("Select * from Win32_NetworkAdapterConfiguration where IPEnabled=TRUE")
         '==Pick up any errors.
         Select Case Err.Number
             Case 13
@@ -304,7 +304,7 @@ Network_EnableDHCPError:
         End Select
     End Function
     Friend Function Network_RenewDHCP(ByVal ServerName As String, ByVal DeviceID As Integer) As Object
-        Dim [object] As Object
+        Dim WMIService As Object
         Dim Query As Object
         Dim Results As Object
         Dim Result As Object
@@ -312,10 +312,10 @@ Network_EnableDHCPError:
         '==Pick up any errors.
 
         Try
-            [object] = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
+            WMIService = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
             ' Only DHCP-enabled adapters are searched, so an adapter with a static address is
             ' never renewed and no error is raised.
-            Query = [object].ExecQuery("Select * from Win32_NetworkAdapterConfiguration where DHCPEnabled = True")
+            Query = WMIService.ExecQuery("Select * from Win32_NetworkAdapterConfiguration where DHCPEnabled = True")
             ' A failed renewal, raised or returned, comes back as a WinError.
             Try
                 For Each Result In Query
@@ -348,7 +348,7 @@ Network_EnableDHCPError:
     End Function
     Friend Function Network_EnableStatic(ByVal ServerName As String, ByVal IPAddress As String, ByVal SubnetMask As String, ByVal Gateway As String, ByVal DeviceID As Integer, Optional ByVal GatewayMetric As Integer = 1) As Object
         Dim Query As Object
-        Dim [object] As Object
+        Dim WMIService As Object
         Dim Result As Object
         Dim Results As Object
         Dim Results1 As Object
@@ -356,8 +356,8 @@ Network_EnableDHCPError:
         '==Pick up any errors.
 
         Try
-            [object] = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
-            Query = [object].ExecQuery("Select * from Win32_NetworkAdapterConfiguration where IPEnabled=TRUE")
+            WMIService = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
+            Query = WMIService.ExecQuery("Select * from Win32_NetworkAdapterConfiguration where IPEnabled=TRUE")
             Try
                 For Each Result In Query
                     If Result.Index = DeviceID Then

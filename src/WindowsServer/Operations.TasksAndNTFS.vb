@@ -200,7 +200,7 @@ Partial Module Operations
 
         Try
 
-            Dim TemporaryFolder As String
+            Dim EntryName As String
             Dim counter As Integer
             Dim DirectoryColl As New Collection
 
@@ -221,24 +221,24 @@ Partial Module Operations
             ' Dir with vbDirectory also returns plain files, hence the attribute checks below.
             ' Dir() keeps its listing state between calls, so no other Dir call may run inside
             ' this loop.
-            TemporaryFolder = Dir(DirPath, vbDirectory)
-            Do While TemporaryFolder <> ""
+            EntryName = Dir(DirPath, vbDirectory)
+            Do While EntryName <> ""
                 ' Ignore the current and encompassing directories.
                 If (GetAttr(DirPath) And vbDirectory) = vbDirectory Then
                     ' Any name starting with a dot is skipped, which covers "." and "..".
-                    If ((Left(TemporaryFolder, 1) <> ".")) And _
-                    ((Left(TemporaryFolder, 2) <> "..")) Then
+                    If ((Left(EntryName, 1) <> ".")) And _
+                    ((Left(EntryName, 2) <> "..")) Then
                         ' A folder is listed whatever other attributes (hidden, read-only, system,
                         ' archive) it has.
-                        If (GetAttr(DirPath & TemporaryFolder) And vbDirectory) = vbDirectory Then
+                        If (GetAttr(DirPath & EntryName) And vbDirectory) = vbDirectory Then
                             ' Keys come from counter, which counts every entry, files included, so
                             ' keys have gaps. Example: keys "2" and "5".
-                            DirectoryColl.Add(TemporaryFolder, CStr(counter))
+                            DirectoryColl.Add(EntryName, CStr(counter))
                         End If
                     End If
                 End If
                 counter = counter + 1
-                TemporaryFolder = Dir()     ' Get next entry.
+                EntryName = Dir()     ' Get next entry.
             Loop
 
             Return DirectoryColl

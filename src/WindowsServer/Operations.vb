@@ -8,12 +8,12 @@ Partial Module Operations
     ''' the query yields no instance.
     ''' </summary>
     Friend Function ServerConfig_ServerStartupDelay(ByVal ServerName As String, Optional ByVal NewValue As Integer = -1) As Object ' -1 = Read Option
-        Dim TryConfig, WMI As Object
+        Dim WMIService, WMI As Object
 
         On Error GoTo ErrorHandler
-        TryConfig = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
+        WMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
-        WMI = TryConfig.ExecQuery("SELECT * FROM Win32_ComputerSystem")
+        WMI = WMIService.ExecQuery("SELECT * FROM Win32_ComputerSystem")
 ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
@@ -51,14 +51,14 @@ ErrorHandler:
         Next
     End Function
     Friend Function ServerConfig_ServerStartupCommands(ByVal ServerName As String) As Object
-        Dim WMI, col As Object
+        Dim WMI, WMIService As Object
         Dim ServerStartupCommands As New Collection
         Dim objCount As Integer = 0
         Dim ssc As ServerStartupCommand
         On Error GoTo ErrorHandler
-        col = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
+        WMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
-        WMI = col.ExecQuery("Select * from Win32_StartupCommand")
+        WMI = WMIService.ExecQuery("Select * from Win32_StartupCommand")
 ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
@@ -90,13 +90,13 @@ ErrorHandler:
         Return ServerStartupCommands
     End Function
     Friend Function ServerConfig_ServerStartupOptions(ByVal ServerName As String) As Object
-        Dim TryConfig, WMI As Object
+        Dim WMIService, WMI As Object
         Dim ServerStartupOptions As ServerStartupOption
 
         On Error GoTo ErrorHandler
-        TryConfig = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
+        WMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
-        WMI = TryConfig.ExecQuery("Select * from Win32_ComputerSystem")
+        WMI = WMIService.ExecQuery("Select * from Win32_ComputerSystem")
 ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
@@ -123,15 +123,15 @@ ErrorHandler:
         Return ServerStartupOptions
     End Function
     Friend Function ServerConfig_BootConfiguration(ByVal ServerName As String) As Object
-        Dim WMI, col As Object
+        Dim WMI, WMIService As Object
         Dim Boots As New Collection
         Dim Boot As BootConfiguration
         Dim objCount As Integer = 0
         ' This moniker sets no impersonationLevel, unlike the other queries in this module.
         On Error GoTo ErrorHandler
-        col = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
+        WMIService = GetObject("winmgmts:\\" & ServerName & "\root\cimv2")
 
-        WMI = col.ExecQuery("Select * from Win32_BootConfiguration")
+        WMI = WMIService.ExecQuery("Select * from Win32_BootConfiguration")
 ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
@@ -162,13 +162,13 @@ ErrorHandler:
         Return Boots
     End Function
     Friend Function ServerConfig_RecoveryOptions(ByVal ServerName As String) As Object
-        Dim TryConfig, WMI As Object
+        Dim WMIService, WMI As Object
         Dim RecOptions As RecoveryOptions
 
         On Error GoTo ErrorHandler
-        TryConfig = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
+        WMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
-        WMI = TryConfig.ExecQuery("Select * from Win32_OSRecoveryConfiguration")
+        WMI = WMIService.ExecQuery("Select * from Win32_OSRecoveryConfiguration")
 ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
@@ -199,14 +199,14 @@ ErrorHandler:
         Return RecOptions
     End Function
     Friend Function ServerConfig_InstalledHotfixes(ByVal ServerName As String) As Object
-        Dim WMI, col As Object
+        Dim WMI, WMIService As Object
         Dim Hotfixes As New Collection
         Dim Hotfix As InstalledHotfix
         Dim objCount As Integer = 0
         On Error GoTo ErrorHandler
-        col = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
+        WMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
-        WMI = col.ExecQuery("Select * from Win32_QuickFixEngineering")
+        WMI = WMIService.ExecQuery("Select * from Win32_QuickFixEngineering")
 ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
@@ -234,15 +234,15 @@ ErrorHandler:
         Return Hotfixes
     End Function
     Friend Function ServerConfig_InstalledSoftware(ByVal ServerName As String) As Object
-        Dim WMI, col As Object
+        Dim WMI, WMIService As Object
         Dim InsSoftware As New Collection
         Dim Software As InstalledSoftware
         Dim objCount As Integer = 0
         On Error GoTo ErrorHandler
-        col = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
+        WMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
 
         ' Win32_Product lists only packages installed through Windows Installer.
-        WMI = col.ExecQuery("Select * from Win32_Product")
+        WMI = WMIService.ExecQuery("Select * from Win32_Product")
 ErrorHandler:
         If Err.Number Then
             Select Case Err.Number
@@ -278,17 +278,17 @@ ErrorHandler:
         Return InsSoftware
     End Function
     Friend Function ServerConfig_SystemRole(ByVal ServerName As String) As Object
-        Dim WMI, col As Object
+        Dim WMI, WMIService As Object
         Dim SysRole As String
         Try
-            col = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
+            WMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
             ' Only DomainRole is selected, because nothing else from the instance is used.
-            WMI = col.ExecQuery("Select DomainRole from Win32_ComputerSystem")
+            WMI = WMIService.ExecQuery("Select DomainRole from Win32_ComputerSystem")
             ' Errors while enumerating are swallowed, so a role already found is still returned.
             Try
-                For Each Sraw In WMI
+                For Each ComputerSystem In WMI
                     ' Roles outside 0 to 5 match no case and leave SysRole as Nothing.
-                    Select Case Sraw.DomainRole
+                    Select Case ComputerSystem.DomainRole
                         Case 0
                             SysRole = "Standalone Workstation"
                         Case 1
@@ -325,11 +325,11 @@ ErrorHandler:
         End Try
     End Function
     Friend Function ServerConfig_OSVersion(ByVal ServerName As String) As Object
-        Dim WMI, col, objOSVer As Object
+        Dim WMI, WMIService, objOSVer As Object
         Dim OSver As OSVersion
         Try
-            col = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
-            WMI = col.ExecQuery("Select * from Win32_OperatingSystem")
+            WMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & ServerName & "\root\cimv2")
+            WMI = WMIService.ExecQuery("Select * from Win32_OperatingSystem")
             Try
                 ' If several instances are returned, the last one overwrites the earlier ones.
                 For Each objOSVer In WMI
