@@ -351,7 +351,7 @@ Network_EnableDHCPError:
         Dim WMIService As Object
         Dim Result As Object
         Dim Results As Object
-        Dim Results1 As Object
+        Dim GatewayResults As Object
         Dim [Error] As WinError
         '==Pick up any errors.
 
@@ -365,12 +365,12 @@ Network_EnableDHCPError:
                         Results = Result.EnableStatic(New String() {IPAddress}, New String() {SubnetMask})
                         ' SetGateways runs whatever EnableStatic returned; GatewayMetric defaults
                         ' to 1 when omitted.
-                        Results1 = Result.SetGateways(New String() {Gateway}, New Integer() {GatewayMetric})
+                        GatewayResults = Result.SetGateways(New String() {Gateway}, New Integer() {GatewayMetric})
                         If Results <= 1 Then
                         Else
                             Return WMIMethodError("Win32_NetworkAdapterConfiguration.EnableStatic", Results)
                         End If
-                        If Results1 > 1 Then Return WMIMethodError("Win32_NetworkAdapterConfiguration.SetGateways", Results1)
+                        If GatewayResults > 1 Then Return WMIMethodError("Win32_NetworkAdapterConfiguration.SetGateways", GatewayResults)
                     End If
                 Next
             Catch exLoop As Exception
