@@ -56,18 +56,18 @@ Partial Module Operations
     Friend Function Group_Enumerate(ByVal ServerName As String)
         Try
             Dim Counter As Integer = 0
-            Dim Keys As New Collection
+            Dim Groups As New Collection
             Dim GroupObj = GetObject("WinNT://" & ServerName)
             GroupObj.Filter = "group"
             For Each Group In GroupObj
                 ' The filter limits the enumeration, and the class check makes sure only group
                 ' objects are counted.
                 If Group.Class = "Group" Then
-                    Keys.Add(Group.Name, Counter)
+                    Groups.Add(Group.Name, Counter)
                     Counter = Counter + 1
                 End If
             Next
-            Return Keys
+            Return Groups
         Catch
             Select Case Err.Number
                 Case 13
@@ -251,8 +251,7 @@ Partial Module Operations
     ''' </summary>
     Friend Function User_IsAccountDisabled(ByVal ServerName As String, ByVal UserName As String)
         Try
-            Dim WinNTString As String = "WinNT://" & ServerName & "/" & UserName & ",user"
-            Dim UserADSI = GetObject(WinNTString)
+            Dim UserADSI = GetObject("WinNT://" & ServerName & "/" & UserName & ",user")
             Dim UserFlags = UserADSI.Get("UserFlags")
             ' Bit 2 of UserFlags is the ADSI ADS_UF_ACCOUNTDISABLE flag.
             If CBool(UserFlags And 2) Then

@@ -1,4 +1,3 @@
-Imports Winapi = WindowsServer
 Imports System.DirectoryServices
 
 
@@ -40,7 +39,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
@@ -67,7 +66,6 @@ ErrorHandler:
         Dim nIterator As Integer = 0
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
 
@@ -88,7 +86,7 @@ ErrorHandler:
                 Case Else
 
                     ' return error object
-                    Dim oWinError As New Winapi.WinError
+                    Dim oWinError As New WinError
                     With oWinError
                         .Description = Err.Description
                         .Number = Err.Number
@@ -154,7 +152,6 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
 
@@ -183,7 +180,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
@@ -203,7 +200,6 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
 
@@ -228,7 +224,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
@@ -250,7 +246,6 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
 
@@ -276,7 +271,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
@@ -295,7 +290,6 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
         Dim Result As Object
@@ -329,7 +323,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
@@ -351,7 +345,6 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
 
@@ -399,7 +392,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
@@ -421,7 +414,6 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim oWMIService As Object
-        Dim oWMIQuery As Object
         Dim oWMICollection As Object
         Dim oWMIItem As Object
 
@@ -476,7 +468,7 @@ ErrorHandler:
             Err.Clear()
         Else
             ' return error object
-            Dim oWinError As New Winapi.WinError
+            Dim oWinError As New WinError
             With oWinError
                 .Description = Err.Description
                 .Number = Err.Number
