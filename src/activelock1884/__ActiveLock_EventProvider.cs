@@ -37,7 +37,7 @@ namespace activelock1884
         {
             // Locking on this serialises all adds and removes, because the three events share one
             // list and one connection point.
-            Monitor.Enter((object) this);
+            Monitor.Enter(this);
             try
             {
                 if (this.m_ConnectionPoint == null)
@@ -53,7 +53,7 @@ namespace activelock1884
             }
             finally
             {
-                Monitor.Exit((object) this);
+                Monitor.Exit(this);
             }
         }
 
@@ -63,7 +63,7 @@ namespace activelock1884
         /// </summary>
         public void remove_InvalidDate(__ActiveLock_InvalidDateEventHandler handler)
         {
-            Monitor.Enter((object) this);
+            Monitor.Enter(this);
             try
             {
                 int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
@@ -101,7 +101,7 @@ namespace activelock1884
             }
             finally
             {
-                Monitor.Exit((object) this);
+                Monitor.Exit(this);
             }
         }
 
@@ -110,7 +110,7 @@ namespace activelock1884
         /// </summary>
         public void add_Transference(__ActiveLock_TransferenceEventHandler handler)
         {
-            Monitor.Enter((object) this);
+            Monitor.Enter(this);
             try
             {
                 if (this.m_ConnectionPoint == null)
@@ -124,7 +124,7 @@ namespace activelock1884
             }
             finally
             {
-                Monitor.Exit((object) this);
+                Monitor.Exit(this);
             }
         }
 
@@ -134,7 +134,7 @@ namespace activelock1884
         /// </summary>
         public void remove_Transference(__ActiveLock_TransferenceEventHandler handler)
         {
-            Monitor.Enter((object) this);
+            Monitor.Enter(this);
             try
             {
                 int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
@@ -168,7 +168,7 @@ namespace activelock1884
             }
             finally
             {
-                Monitor.Exit((object) this);
+                Monitor.Exit(this);
             }
         }
 
@@ -177,7 +177,7 @@ namespace activelock1884
         /// </summary>
         public void add_Registration(__ActiveLock_RegistrationEventHandler handler)
         {
-            Monitor.Enter((object) this);
+            Monitor.Enter(this);
             try
             {
                 if (this.m_ConnectionPoint == null)
@@ -191,7 +191,7 @@ namespace activelock1884
             }
             finally
             {
-                Monitor.Exit((object) this);
+                Monitor.Exit(this);
             }
         }
 
@@ -201,7 +201,7 @@ namespace activelock1884
         /// </summary>
         public void remove_Registration(__ActiveLock_RegistrationEventHandler handler)
         {
-            Monitor.Enter((object) this);
+            Monitor.Enter(this);
             try
             {
                 int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
@@ -236,7 +236,7 @@ namespace activelock1884
             }
             finally
             {
-                Monitor.Exit((object) this);
+                Monitor.Exit(this);
             }
         }
 
@@ -252,7 +252,7 @@ namespace activelock1884
         public void Dispose()
         {
             this.Finalize();
-            GC.SuppressFinalize((object) this);
+            GC.SuppressFinalize(this);
         }
     }
 }

@@ -17,7 +17,7 @@ namespace activelock1884
         /// </summary>
         public void Finalize()
         {
-            Monitor.Enter((object) this);
+            Monitor.Enter(this);
             try
             {
                 if (this.m_ConnectionPoint == null)
@@ -31,7 +31,7 @@ namespace activelock1884
             }
             finally
             {
-                Monitor.Exit((object) this);
+                Monitor.Exit(this);
             }
         }
     }

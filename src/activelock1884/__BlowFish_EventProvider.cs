@@ -37,7 +37,7 @@ namespace activelock1884
         {
             // Locking on this keeps add and remove from racing on the list and the connection
             // point.
-            Monitor.Enter((object) this);
+            Monitor.Enter(this);
             try
             {
                 if (this.m_ConnectionPoint == null)
@@ -53,7 +53,7 @@ namespace activelock1884
             }
             finally
             {
-                Monitor.Exit((object) this);
+                Monitor.Exit(this);
             }
         }
 
@@ -63,7 +63,7 @@ namespace activelock1884
         /// </summary>
         public void remove_Progress(__BlowFish_ProgressEventHandler handler)
         {
-            Monitor.Enter((object) this);
+            Monitor.Enter(this);
             try
             {
                 int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
@@ -98,7 +98,7 @@ namespace activelock1884
             }
             finally
             {
-                Monitor.Exit((object) this);
+                Monitor.Exit(this);
             }
         }
 
@@ -114,7 +114,7 @@ namespace activelock1884
         public void Dispose()
         {
             this.Finalize();
-            GC.SuppressFinalize((object) this);
+            GC.SuppressFinalize(this);
         }
     }
 }
