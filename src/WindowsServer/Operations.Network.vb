@@ -103,7 +103,7 @@ Partial Module Operations
 #Region "Network Operations"
 
     Friend Function Network_AdapterConfiguration(ByVal ServerName As String) As Object
-        Dim Devices As Object
+        Dim Adapter As Object
         Dim Counter As Integer
         Dim Device As NetAdapterConfig
         Dim WMIService As Object
@@ -134,18 +134,18 @@ Partial Module Operations
         ' From here a failing property read leaves that field unset and moves on instead of
         ' dropping the adapter.
         On Error Resume Next
-        For Each Devices In Query
+        For Each Adapter In Query
             ' Only adapters with these type IDs are returned; all others are skipped.
-            If Devices.AdapterTypeId = 0 Or Devices.AdapterTypeId = 1 Or Devices.AdapterTypeId = 2 Or Devices.AdapterTypeId = 8 Or Devices.AdapterTypeId = 9 Then
+            If Adapter.AdapterTypeId = 0 Or Adapter.AdapterTypeId = 1 Or Adapter.AdapterTypeId = 2 Or Adapter.AdapterTypeId = 8 Or Adapter.AdapterTypeId = 9 Then
                 Device = New NetAdapterConfig
-                Device.NAC_AdapterType = Devices.AdapterType
-                Device.NAC_Description = Devices.Description
-                Device.NAC_DeviceID = Devices.DeviceID
-                Device.NAC_MACAddress = Devices.MACAddress
-                Device.NAC_Manufacturer = Devices.Manufacturer
-                Device.NAC_Name = Devices.Name
-                Device.NAC_ServiceName = Devices.ServiceName
-                Device.NAC_ConfigManagerErrorCode = Devices.ConfigManagerErrorCode
+                Device.NAC_AdapterType = Adapter.AdapterType
+                Device.NAC_Description = Adapter.Description
+                Device.NAC_DeviceID = Adapter.DeviceID
+                Device.NAC_MACAddress = Adapter.MACAddress
+                Device.NAC_Manufacturer = Adapter.Manufacturer
+                Device.NAC_Name = Adapter.Name
+                Device.NAC_ServiceName = Adapter.ServiceName
+                Device.NAC_ConfigManagerErrorCode = Adapter.ConfigManagerErrorCode
                 ' Keys are "0", "1", "2"... in query order, counting only kept adapters, so they
                 ' stay unique and gapless.
                 Interfaces.Add(Device, CStr(Counter), Nothing, Nothing)
@@ -171,7 +171,7 @@ Network_AdapterConfigurationError:
         End Select
     End Function
     Friend Function Network_IPConfiguration(ByVal ServerName As String) As Object
-        Dim Devices As Object
+        Dim Adapter As Object
         Dim Counter As Integer = 0
         Dim Device As NetAdapterIPConfig
         Dim Interfaces As New Collection
@@ -201,28 +201,28 @@ Network_AdapterConfigurationError:
         ' Array properties are Null on adapters that lack them (no gateway, no DNS), and indexing
         ' Null raises; resuming leaves that field at its default.
         On Error Resume Next
-        For Each Devices In Query
+        For Each Adapter In Query
             Device = New NetAdapterIPConfig
-            Device.NAIC_Description = Devices.Description
-            Device.NAIC_MACAddress = Devices.MACAddress
-            Device.NAIC_DNSHostName = Devices.DNSHostName
+            Device.NAIC_Description = Adapter.Description
+            Device.NAIC_MACAddress = Adapter.MACAddress
+            Device.NAIC_DNSHostName = Adapter.DNSHostName
             ' Only the first entry is kept, so an adapter with two addresses reports just the
             ' first.
-            Device.NAIC_IPAddress = Devices.IPAddress(0)
-            Device.NAIC_IPSubnet = Devices.IPSubnet(0)
-            Device.NAIC_DefaultIPGateway = Devices.DefaultIPGateway(0)
-            Device.NAIC_DNSServerSearchOrder = Devices.DNSServerSearchOrder(0)
-            Device.NAIC_DNSDomain = Devices.DNSDomain
-            Device.NAIC_DNSDomainSuffixSearchOrder = Devices.DNSDomainSuffixSearchOrder(0)
-            Device.NAIC_DHCPEnabled = Devices.DHCPEnabled
-            Device.NAIC_DHCPServer = Devices.DHCPServer
-            Device.NAIC_DHCPLeaseObtained = WMIDateStringToDate(Devices.DHCPLeaseObtained)
-            Device.NAIC_DHCPLeaseExpires = WMIDateStringToDate(Devices.DHCPLeaseExpires)
-            Device.NAIC_WINSPrimaryServer = Devices.WINSPrimaryServer
-            Device.NAIC_WINSSecondaryServer = Devices.WINSSecondaryServer
+            Device.NAIC_IPAddress = Adapter.IPAddress(0)
+            Device.NAIC_IPSubnet = Adapter.IPSubnet(0)
+            Device.NAIC_DefaultIPGateway = Adapter.DefaultIPGateway(0)
+            Device.NAIC_DNSServerSearchOrder = Adapter.DNSServerSearchOrder(0)
+            Device.NAIC_DNSDomain = Adapter.DNSDomain
+            Device.NAIC_DNSDomainSuffixSearchOrder = Adapter.DNSDomainSuffixSearchOrder(0)
+            Device.NAIC_DHCPEnabled = Adapter.DHCPEnabled
+            Device.NAIC_DHCPServer = Adapter.DHCPServer
+            Device.NAIC_DHCPLeaseObtained = WMIDateStringToDate(Adapter.DHCPLeaseObtained)
+            Device.NAIC_DHCPLeaseExpires = WMIDateStringToDate(Adapter.DHCPLeaseExpires)
+            Device.NAIC_WINSPrimaryServer = Adapter.WINSPrimaryServer
+            Device.NAIC_WINSSecondaryServer = Adapter.WINSSecondaryServer
             ' Index is the value the DHCP and static functions match against their DeviceID
             ' parameter.
-            Device.NAIC_ID = Devices.Index
+            Device.NAIC_ID = Adapter.Index
             Interfaces.Add(Device, CStr(Counter), Nothing, Nothing)
             Counter = Counter + 1
         Next
