@@ -5,7 +5,6 @@ using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 using System.Xml;
 using System.Security.Principal;
-using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using NWDirAuthLib;
 using System.Collections.Specialized;
@@ -277,7 +276,7 @@ try
   Assembly mmpAssembly=Assembly.LoadFrom(directory);
 
    xNodeSrv=xmlDocMMP.SelectSingleNode("//Instance");
-   object mmpInstance=RuntimeHelpers.GetObjectValue(mmpAssembly.CreateInstance(xNodeSrv.InnerText));   
+   object mmpInstance=mmpAssembly.CreateInstance(xNodeSrv.InnerText);   
     string[] arrMMPArgs=Strings.Split(MMP_Args,"|",-1,CompareMethod.Binary);
 
     // The checks run in order: device managed, user allowed on the server, MMP enabled on the
